@@ -1,0 +1,8 @@
+namespace XPS_Printer
+{
+    using System.Windows.Forms;
+    
+    public partial class frmExceptionDetails : Form
+    {
+    }
+}

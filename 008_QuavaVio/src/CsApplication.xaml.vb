@@ -1,0 +1,212 @@
+Imports System.Collections.ObjectModel
+Imports System.Data.OleDb
+Imports System.IO
+Imports System.Printing
+Imports System.Runtime.InteropServices
+Imports System.Security
+Imports System.Threading
+Imports Irricalc.Classes
+Imports Microsoft.VisualBasic.FileIO
+Imports Microsoft.Win32
+Imports Spire.Pdf
+Imports WW.Cad.Drawing
+Imports WW.Math
+Imports WW.Tools
+Imports Xceed.Wpf.Toolkit
+
+
+Partial Public Class CsApplication
+    Inherits System.Windows.Window
+
+    'Private entities in clipboard
+
+
+    ''' <summary>
+    ''' A System.Drawing.Bitmap holds a GDI+ handle. The previous image has to be disposed when a
+    ''' new one is assigned, or its handle stays alive until finalization.
+    ''' </summary>
+    Friend customColorImage As Drawing.Bitmap
+
+    Private alDrawingHost As CsDrawingHost
+
+   
+    Public showStartupAfterSubscription As Boolean
+    Public passedMachineIdCheck As Boolean
+
+#Region "Control Properties"
+
+#Region " Menu Controls "
+
+    ''' <summary>
+    ''' Every WithEvents field follows the same rule. A method with a Handles clause on it is
+    ''' attached to whatever object the field currently holds. Assigning a new control moves the
+    ''' handler to that control, and assigning Nothing detaches it.
+    ''' </summary>
+    Friend WithEvents menuMain As System.Windows.Controls.Menu
+
+
+    'File Menu
+    Friend WithEvents menuFile As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileNew As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileNewDrawing As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileTemplate As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileOpen As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileClose As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileSave As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileSaveAs As System.Windows.Controls.MenuItem
+    Friend WithEvents menuDrawingBackupExplorer As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileImport As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileExport As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFilePageSetup As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFilePrint As System.Windows.Controls.MenuItem
+    ''' <summary>
+    ''' There are exactly four fixed slots for recently opened drawings, so a longer list has no
+    ''' item to show its fifth and later entries.
+    ''' </summary>
+    Friend WithEvents menuFileLastDrawing1 As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileLastDrawing2 As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileLastDrawing3 As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileLastDrawing4 As System.Windows.Controls.MenuItem
+    Friend WithEvents menuFileExit As System.Windows.Controls.MenuItem
+
+
+    'Edit Menu
+    Friend WithEvents menuEdit As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditUndo As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditRedo As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditCut As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditCopy As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditPaste As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditPasteContinuous As System.Windows.Controls.MenuItem
+    Friend WithEvents menuEditDelete As System.Windows.Controls.MenuItem
+
+    'View Menu
+
+    'Draw Menu
+
+    'Irrigation Menu
+
+    'Landscape Menu
+
+    'Lighting Menu
+
+    'Drainage Menu
+
+    'Tools Menu
+
+    'Help Menu
+
+#End Region
+
+#Region " Toolbar Controls "
+
+    'Main Toolbar
+
+    'Properties Toolbar
+
+    'Status Controls
+
+#End Region
+
+    'Tools Toolbar
+
+    'Dimensions Toolbar
+
+    'Irrigation Toolbar
+
+    'Reports Toolbar
+
+    'Lighting Toolbar
+
+    'Drainage Toolbar
+
+
+    'Main Grid
+
+    'Document Grid
+
+    Friend WithEvents txtFocus As Windows.Controls.TextBox
+
+
+    'Splash Screen
+    Friend WithEvents panelSplash As Windows.Controls.Grid
+    Friend WithEvents lblSplashVersion As Windows.Controls.Label
+
+    'Startup Screen
+    Friend WithEvents panelStartup As Windows.Controls.Grid
+    Friend WithEvents lvStartupOpenDrawing As Windows.Controls.ListView
+    Friend WithEvents lvStartupNewDrawing As Windows.Controls.ListView
+    Friend WithEvents lvStartupGettingStarted As Windows.Controls.ListView
+    ''' <summary>
+    ''' The WPF WebBrowser hosts a native window, so it is always drawn above WPF content in its
+    ''' area. No WPF element, such as the splash panel, can cover it, and opacity, clipping and
+    ''' transforms on it or its parents are not applied to it. It has to be hidden when something
+    ''' must appear over it.
+    ''' </summary>
+    Friend WithEvents webCommunity As System.Windows.Controls.WebBrowser
+
+
+    'Symbol Library window
+    Friend WithEvents panelSymbolLibraryAutomobiles As Windows.Controls.StackPanel
+    Friend WithEvents panelSymbolLibraryPergolas As Windows.Controls.StackPanel
+
+    'Miscellaneous Symbols
+    Friend WithEvents panelSymbolLibraryMiscellaneous As Windows.Controls.StackPanel
+
+    'Boats
+    Friend WithEvents panelSymbolLibraryBoats As Windows.Controls.StackPanel
+
+    'Kitchens
+    Friend WithEvents panelSymbolLibraryKitchens As Windows.Controls.StackPanel
+
+    'Signs
+    Friend WithEvents panelSymbolLibrarySigns As Windows.Controls.StackPanel
+
+    'Furniture
+    Friend WithEvents panelSymbolLibraryFurniture As Windows.Controls.StackPanel
+
+    'Pools
+    Friend WithEvents panelSymbolLibraryPools As Windows.Controls.StackPanel
+
+    'Arrow Symbols
+    Friend WithEvents panelSymbolLibraryArrows As Windows.Controls.StackPanel
+
+    'Document Toolbar Window
+    Friend WithEvents tabSheets As Windows.Controls.TabControl
+
+#End Region
+
+    ''' <summary>
+    ''' These are Windows Forms timers inside a WPF window. Tick is raised through the message loop
+    ''' of the thread that created the timer, so a timer created on the UI thread can touch WPF
+    ''' controls in its handler without going through the Dispatcher. A timer raises nothing until
+    ''' Start is called or Enabled is set to True, and setting Interval below 1 throws.
+    ''' </summary>
+    Friend WithEvents movementTimer As System.Windows.Forms.Timer
+    Friend WithEvents startupTimer As System.Windows.Forms.Timer
+    Friend WithEvents sessionTimer As System.Windows.Forms.Timer
+
+    ''' <summary>
+    ''' All of these flags start as False, so each one stays off until it is set.
+    ''' </summary>
+    Dim appActivated As Boolean
+    Dim cancelSaveOnClose As Boolean
+    Friend cancelCloseEvents As Boolean
+    Dim continueLoading As Boolean
+
+    'Subscription
+
+    'Command Line
+    Friend CommandLineUtility As CsCommandLineUtility
+
+    'Startup window item collections
+    Private recentDrawings As ObservableCollection(Of CsListViewItem)
+    Private templateDrawings As ObservableCollection(Of CsListViewItem)
+    ''' <summary>
+    ''' These hold MenuItem elements, not data. A WPF element can have only one logical parent, so
+    ''' each item can sit in one menu at a time. Adding the same instance to a second menu throws.
+    ''' </summary>
+    Friend menuTemplateDrawings As ObservableCollection(Of System.Windows.Controls.MenuItem)
+
+    Private gettingStartedItems As ObservableCollection(Of CsListViewItem)
+End Class

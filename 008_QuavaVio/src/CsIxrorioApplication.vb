@@ -1,0 +1,3 @@
+Public Class CsIxrorioApplication
+
+End Class

@@ -1,0 +1,10 @@
+Imports GalnoVik
+
+Partial Public Class CsMaterialEstimateForm
+    Inherits Form
+
+#Region "Variables"
+
+#End Region
+
+End Class

@@ -1,0 +1,3 @@
+Public Class CsPdf
+
+End Class

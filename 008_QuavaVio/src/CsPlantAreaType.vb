@@ -1,0 +1,7 @@
+''' <summary>
+''' Triangular is 0, so an unset area type reads as Triangular.
+''' </summary>
+Public Enum CsPlantAreaType
+    Triangular
+    Square
+End Enum

@@ -1,0 +1,7 @@
+''' <summary>
+''' Common 0 and Botanical 1, the same values as in CsQuantityLabelNameType.
+''' </summary>
+Public Enum CsPlantNameType
+    Common
+    Botanical
+End Enum

@@ -1,0 +1,53 @@
+Partial Class CsQuickSelect
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents cmbEntityType As System.Windows.Forms.ComboBox
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents cmbProperties As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmbOperator As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cmbValue As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents tsProperties As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsColor As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents tsColorInherited As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorBlack As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorDarkGrey As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorGray As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorLightGray As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorWhite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorRed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorOrange As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorYellow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorLime As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorGreen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorAqua As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorRoyalBlue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorBlue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorViolet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorMagenta As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsColorCustom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyle As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents tsActiveLineStyleInherited As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleContinous As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleDot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleDash As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleLongDash As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleLongDashDash As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleDashDot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleDashDotx2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineStyleDashDotx3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineThickness As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents tsActiveLineThicknessInherited As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsActiveLineThicknessCustom As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents txtValue As System.Windows.Forms.TextBox
+    Friend WithEvents btnSelectionModifierNew As System.Windows.Forms.Button
+    Friend WithEvents btnSelectionModifierAdd As System.Windows.Forms.Button
+    Friend WithEvents btnSelectionModifierRemove As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+End Class

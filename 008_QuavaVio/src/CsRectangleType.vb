@@ -1,0 +1,7 @@
+''' <summary>
+''' CenterAndCorner is 0, the value an unset rectangle type holds.
+''' </summary>
+Public Enum CsRectangleType
+    CenterAndCorner
+    CornerAndCorner
+End Enum

@@ -1,0 +1,4 @@
+Imports ADODB
+Public Class CsSettingsBackup
+
+End Class

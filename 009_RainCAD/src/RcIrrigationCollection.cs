@@ -1,0 +1,5 @@
+using System.Collections.ObjectModel;
+using RainCAD;
+public class RcIrrigationCollection : Collection<RcIrrigationObject>
+{
+}
