@@ -1,5 +1,6 @@
 using System.Collections.ObjectModel;
 using RainCAD;
+namespace RainCAD;
 public class RcIrrigationCollection : Collection<RcIrrigationObject>
 {
 }

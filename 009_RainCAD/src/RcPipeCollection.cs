@@ -1,5 +1,6 @@
 using System.Collections.ObjectModel;
 using RainCAD;
+namespace RainCAD;
 /// <summary>
 /// Pipes are keyed by Handle. Adding two pipes with the same Handle throws.
 /// </summary>

@@ -1,5 +1,6 @@
 using System.Collections.ObjectModel;
 using RainCAD;
+namespace RainCAD;
 /// <summary>
 /// Runs are keyed by their computed Key. Changing a run's pipes or nodes after it is added leaves
 /// its stored key out of date.

@@ -1,5 +1,6 @@
 using System.Collections.ObjectModel;
 using RainCAD;
+namespace RainCAD;
 /// <summary>
 /// Zones are keyed by Key, so duplicate keys throw when added.
 /// </summary>

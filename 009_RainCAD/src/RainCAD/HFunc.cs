@@ -816,6 +816,7 @@ namespace RainCAD
             // Clearing the valve first lets the checks below spot a second valve or a
             // valve-in-head conflict.
             Zone.Valve = null;
+            Zone.Sprinklers = new RcSprinklerCollection(); Zone.LateralPipe = new RcPipeCollection(); Zone.DripTubing = new RcDripTubingCollection(); Zone.Filters = new RcFilterCollection();
 
             foreach (var Valve in Valves)
             {

@@ -113,6 +113,7 @@ namespace RainCAD
                         }
                         break;
                     case RcObjectType.RcFilter:
+                        ((RcFilter)o).assigned = false;
                         hFilters.Add((RcFilter)o);
                         break;
                     case RcObjectType.RcPipe:
@@ -378,6 +379,8 @@ namespace RainCAD
             foreach (RcRunSet rs1 in Runsets)
             {
                 RcRunSet rs = rs1;
+                rs.WaterSources = new RcWaterSourceCollection(); rs.Backflows = new RcBackflowCollection(); rs.MasterValves = new RcControlValveCollection();
+                rs.Filters = new RcFilterCollection(); rs.PipeRuns = new RcPipeRunCollection(); rs.Loops = new RcPipeLoopCollection(); rs.Nodes = new RcNodeCollection();
                 foreach (RcWaterSource ws in hWaterSources)
                 {
                     rs.WaterSources.Add(ws.Clone());
@@ -456,6 +459,13 @@ namespace RainCAD
             foreach (RcRunSet rs in Runsets)
             {
                 rs.CalculateHydraulics((pi / pc) / 100);
+                // The run set works on copies of the mainline; its results go back to the drawn pipes.
+                foreach (RcPipeRun run in rs.PipeRuns)
+                    foreach (RcPipe cp in run.RunPipe)
+                    {
+                        RcPipe p = hMainlinePipe[cp.Handle];
+                        p.Flow = cp.Flow; p.FlowDirection = cp.FlowDirection; p.Velocity = cp.Velocity; p.FrictionLoss = cp.FrictionLoss;
+                    }
                 setProgress(0, (pi / pc) * 100, "Calculating mainline network.");
             }
             return true;

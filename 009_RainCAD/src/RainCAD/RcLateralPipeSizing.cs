@@ -409,7 +409,8 @@ namespace RainCAD
                                 p = p2;
                                 p.SetSizeFromPipe(r.PipeSize);
                                 p.Flow = r.Flow;
-                                p.Velocity = r.Velocity;
+                                // Velocity is worked again, since upsizing may have changed the run size.
+                                p.Velocity = r.Velocity = 0.4085 * (r.Flow / (r.PipeSize.InsideDiameterInInches * r.PipeSize.InsideDiameterInInches));
                                 try
                                 {
                                     p.FrictionLoss = 0.433 * ((0.2083 * Math.Pow((100 / r.PipeSize.CFactor), 1.852)) * (Math.Pow(r.Flow, 1.852) / Math.Pow(r.PipeSize.InsideDiameterInInches, 4.866))) / 100 * p.Length;

@@ -8,6 +8,8 @@ namespace RainCAD
     /// </summary>
     public class RcPipe : RcIrrigationObject
     {
+        /// <summary>Values of FlowDirection: Forward is flow from FNode to TNode.</summary>
+        public enum PipeFlowDirection { Backwards = 0, Forward = 1 }
         public RcPoint StartPoint = new RcPoint();
         public RcPoint EndPoint = new RcPoint();
 

@@ -7,7 +7,6 @@ namespace RainCAD
     internal bool Assigned = false;
     /// <summary>
     /// Builds a key from the sorted, de-duplicated node Ids of the loop's runs, joined with "-".
-    /// The loop stops one short, so the largest Id is left out.
     /// </summary>
     public string Key
     {
@@ -49,7 +48,7 @@ namespace RainCAD
         }
         System.Array.Sort(tempIds);
         resultStr = "";
-        for (int i = 0; i < tempIds.Length - 1; i++)
+        for (int i = 0; i < tempIds.Length; i++)
         {
           if (resultStr == "")
           {

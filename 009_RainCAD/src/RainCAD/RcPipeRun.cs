@@ -66,13 +66,13 @@ namespace RainCAD
           }
         }
         int[] tempIds = new int[nodes.Count];
-        for (int i = 0; i < nodes.Count - 1; i++)
+        for (int i = 0; i < nodes.Count; i++)
         {
           tempIds[i] = nodes[i].Id;
         }
         System.Array.Sort(tempIds);
         keyStr = this.FNode.Id + "-" + this.TNode.Id + "-||";
-        for (int i = 0; i < tempIds.Length - 1; i++)
+        for (int i = 0; i < tempIds.Length; i++)
         {
           keyStr = keyStr + "-" + tempIds[i];
         }

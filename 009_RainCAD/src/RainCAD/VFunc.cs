@@ -28,7 +28,7 @@ namespace RainCAD
         /// at start, 1 at end) and v is the signed perpendicular offset as a fraction of the
         /// length.
         /// </summary>
-        public static double nearestPointDistance(RcPoint point, RcPoint segmentStartPoint,  RcPoint segmentEndPoint, bool TreatSegmentAsLine)
+        public static double nearestPointDistance(RcPoint point, RcPoint segmentStartPoint,  RcPoint segmentEndPoint, bool TreatSegmentAsLine = false)
         {
             double distance = 0.0;
             try
