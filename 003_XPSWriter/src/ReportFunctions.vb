@@ -31,10 +31,10 @@ Module modMain
     ''' <summary>
     ''' Copies alpha, red, green and blue unchanged from the WPF colour type to the WinForms one.
     ''' </summary>
-    Public Function convColor(ByVal color As System.Windows.Media.Color) As Drawing.Color
-        Dim newClr As Drawing.Color
+    Public Function convColor(ByVal color As System.Windows.Media.Color) As System.Drawing.Color
+        Dim newClr As System.Drawing.Color
 
-        newClr = Drawing.Color.FromArgb(color.A, color.R, color.G, color.B)
+        newClr = System.Drawing.Color.FromArgb(color.A, color.R, color.G, color.B)
 
         Return newClr
     End Function
@@ -42,7 +42,7 @@ Module modMain
     ''' <summary>
     ''' Reverse of the conversion above, carrying all four channels across as bytes.
     ''' </summary>
-    Public Function convColor(ByVal color As Drawing.Color) As System.Windows.Media.Color
+    Public Function convColor(ByVal color As System.Drawing.Color) As System.Windows.Media.Color
         Dim newClr As System.Windows.Media.Color
 
         newClr = System.Windows.Media.Color.FromArgb(color.A, color.R, color.G, color.B)
@@ -100,7 +100,7 @@ Friend Class ReportFunctions
     ''' </summary>
     Public Shared Function InsertNumCommas(ByVal number As Double, Optional ByVal numDecimals As Integer = 0) As String
         Dim decPos, i, digitCount As Integer
-        Dim numStr As String = CStr(Math.Round(number, numDecimals))
+        Dim numStr As String = Math.Round(number, numDecimals).ToString(System.Globalization.CultureInfo.InvariantCulture)
         Dim intLength As Integer = numStr.Length
 
         ' Only digits before the '.' are grouped.

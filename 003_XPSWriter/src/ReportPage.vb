@@ -77,7 +77,7 @@ Public Class ReportPage
         Dim sizeText As System.Windows.Rect
 
         ' Footer goes below the bottom of the page bounds at 0.104 inch, about 10 units.
-        Me.DrawText(New System.Windows.Point(Report.PageBounds.Left + Report.PageBounds.Width / 2 - sSize.Width / 2, Report.PageBounds.Bottom + sizeText.Height), txt, 0.104, ReportHorizontalTextAlignment.Center, System.Windows.Media.Colors.Black)
+        Me.DrawText(New System.Windows.Point(Report.PageBounds.Left + Report.PageBounds.Width / 2, Report.PageBounds.Bottom + sizeText.Height), txt, 0.104, ReportHorizontalTextAlignment.Center, System.Windows.Media.Colors.Black)
 
         pContent = New System.Windows.Documents.PageContent
         fPage = New System.Windows.Documents.FixedPage
