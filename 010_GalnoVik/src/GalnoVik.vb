@@ -60,35 +60,36 @@ Public Class ReportSettings
     Public PaperOrientation As ReportPaperOrientation
     Public PaperSize As SizeF
     Public ReportFontName As String
-    Public TitleFontSize As Double
+    Public TitleFontSize As Double = 0.2
     ''' <summary>
-    ''' These are WPF colours, not System.Drawing colours. Any colour left unset is the all-zero
-    ''' value, which has zero alpha and draws as fully transparent.
+    ''' Font sizes, thicknesses and the grid and bar colours have defaults in inches, as the pages
+    ''' are drawn in inches. The colours are WPF colours, not System.Drawing colours. Any other
+    ''' colour left unset is the all-zero value, which has zero alpha and draws as fully transparent.
     ''' </summary>
     Public TitleBackgroundColor, TitleTextColor As Windows.Media.Color
-    Public GroupFontSize As Double
+    Public GroupFontSize As Double = 0.15
     Public GroupBackgroundColor, GroupTextColor As Windows.Media.Color
-    Public ColumnFontSize As Double
+    Public ColumnFontSize As Double = 0.125
     Public ColumnBackgroundColor, ColumnTextColor As Windows.Media.Color
-    Public ItemTypeFontSize As Double
+    Public ItemTypeFontSize As Double = 0.125
     Public ItemTypeBackgroundColor, ItemTypeTextColor As Windows.Media.Color
-    Public ItemFontSize As Double
+    Public ItemFontSize As Double = 0.125
     Public ItemBackgroundColor, ItemTextColor As Windows.Media.Color
-    Public GridColor As Windows.Media.Color
-    Public GridThickness As Double
-    Public BarColor As Windows.Media.Color
-    Public BarThickness As Double
+    Public GridColor As Windows.Media.Color = Windows.Media.Colors.Gray
+    Public GridThickness As Double = 0.01
+    Public BarColor As Windows.Media.Color = Windows.Media.Colors.Black
+    Public BarThickness As Double = 0.02
     Public HighlightAlternatingItems As Boolean
     Public ItemHighlightColor As Windows.Media.Color
-    Public FooterFontSize As Double
+    Public FooterFontSize As Double = 0.1
     Public LandscapeNameDisplay As LandscapeNameDisplayType
     Public TaxDirectLabor As Boolean
     Public ApplyDiscountRate As Boolean
     Public ShowPartNumberInMaterialList As Boolean
     Public ShowGrid As Boolean
     Public ShowPlantCareGeneralNotes As Boolean
-    Public Fields As Collection(Of ReportField)
-    Public FieldLabels As ReportFieldLabels
+    Public Fields As New Collection(Of ReportField)
+    Public FieldLabels As New ReportFieldLabels
 
     ''' <summary>
     ''' Returns whether the selected fields includes a Total field

@@ -265,9 +265,9 @@ Public Class ReportDocument
                 End Select
                 If sfd.ShowDialog = Forms.DialogResult.OK Then
                     Try
-                        ' File.Copy does not overwrite. An existing target raises an error, and
-                        ' the empty Catch absorbs it without a message.
-                        IO.File.Copy(FileName, sfd.FileName)
+                        ' The dialog has already asked before replacing an existing file, so the
+                        ' copy overwrites it.
+                        System.IO.File.Copy(FileName, sfd.FileName, True)
                     Catch ex As Exception
                     End Try
                 End If
@@ -501,68 +501,7 @@ Public Class ReportDocument
     ''' LandscapeNameDisplay, then by original order. Repeated plants stay repeated.
     ''' </summary>
     Public Sub reorderPlants()
-
-        Dim plantCategories As New Collection
-        Dim plantLevelOnes As New Collection
-        Dim plantLevelTwos As New Collection
-
-        For Each p As ReportPlant In PlantCareItems
-
-            Try
-                ' Collection.Add throws on a key that already exists. The empty Catch therefore
-                ' keeps one entry per distinct name.
-                plantCategories.Add(p.CategoryName, p.CategoryName)
-            Catch ex As Exception
-            End Try
-
-            Try
-                If Settings.LandscapeNameDisplay = LandscapeNameDisplayType.Common Then
-                    plantLevelOnes.Add(p.CommonName, p.CommonName)
-                Else
-                    plantLevelOnes.Add(p.BotanicalName, p.BotanicalName)
-                End If
-            Catch ex As Exception
-            End Try
-
-        Next
-        Dim i As Integer = 0
-        Dim j As Integer
-        Dim s As String
-        ' A count of zero gives an upper bound of -1, which is an empty array.
-        Dim plantCategoriesArray(plantCategories.Count - 1) As String
-        For Each s In plantCategories
-            plantCategoriesArray(i) = s
-            i += 1
-        Next
-
-        Array.Sort(plantCategoriesArray)
-
-
-        i = 0
-        Dim plantLevelOnesArray(plantLevelOnes.Count - 1) As String
-        For Each s In plantLevelOnes
-            plantLevelOnesArray(i) = s
-            i += 1
-        Next
-        Array.Sort(plantLevelOnesArray)
-
-        ' The scan costs categories × names × plants comparisons. For example, 10 categories, 40
-        ' names and 50 plants make 20,000 comparisons.
-        For i = 0 To plantCategoriesArray.Length - 1
-            For j = 0 To plantLevelOnesArray.Length - 1
-                For Each p As ReportPlant In PlantCareItems
-                    If p.CategoryName = plantCategoriesArray(i) And ((Settings.LandscapeNameDisplay = LandscapeNameDisplayType.Common And p.CommonName = plantLevelOnesArray(j)) Or (Settings.LandscapeNameDisplay = LandscapeNameDisplayType.Botanical And p.BotanicalName = plantLevelOnesArray(j))) Then
-                        plantLevelTwos.Add(p)
-                    End If
-                Next
-            Next
-        Next
-
-        PlantCareItems.Clear()
-        For Each p As ReportPlant In plantLevelTwos
-            PlantCareItems.Add(p)
-        Next
-
+        ReportPlant.reorderPlants(PlantCareItems, Settings.LandscapeNameDisplay)
     End Sub
 
     ''' <summary>
@@ -637,7 +576,7 @@ Public Class ReportDocument
         Try
             ' Any existing file is removed first. A failed delete is ignored, and Package.Open
             ' with FileMode.Create then overwrites or throws on its own.
-            IO.File.Delete(FileName)
+            System.IO.File.Delete(FileName)
         Catch ex As Exception
         End Try
 
@@ -780,10 +719,10 @@ Public Class ReportDocument
 
         End If
 
-        If ts.Height > r.Height Then
+        If ts.Height > clRect.Height Then
             CurrPage.currPoint.Y += ts.Height
         Else
-            CurrPage.currPoint.Y += r.Height
+            CurrPage.currPoint.Y += clRect.Height
         End If
 
         ' Adds a 2/4 = 0.5 in gap below the block.
@@ -876,7 +815,7 @@ Public Class ReportDocument
 
         Else
 
-            x1 = PageBounds.Y + (PageBounds.Width / 2)
+            x1 = PageBounds.X + (PageBounds.Width / 2)
 
         End If
 
@@ -1411,6 +1350,96 @@ Public Class ReportDocument
 
     End Sub
 
+
+#Region "buildXPSPlantCare"
+
+    ''' <summary>
+    ''' Lays the plants out as buildExcelPlantCare does: a name band per plant, the picture at the
+    ''' left, label and value pairs in two columns beside it, then the general notes across the page.
+    ''' </summary>
+    Private Sub buildXPSPlantCare()
+
+        Dim fl As ReportFieldLabels = Settings.FieldLabels
+        Dim lineHeight As Double = GetTextSize("A", Settings.ItemFontSize, Settings.ReportFontName).Height
+        Dim pictureWidth As Double = 2
+        Dim col2 As Double = PageBounds.X + pictureWidth + Spacer
+        Dim col5 As Double = col2 + ((PageBounds.Right - col2) / 2)
+        Dim w2, w5 As Double
+
+        ' Values start after the widest bold label of their column.
+        For Each l As String In New String() {fl.CommonName, fl.BotanicalName, fl.PlantType, fl.SoilPreference, fl.Exposure, fl.WaterRequirement, fl.GrowthRate, fl.LifeSpan, fl.FoliageColor, fl.FallColor, fl.FlowerColor, fl.FlowerSize, fl.FlowerSeason, fl.Fragrance}
+            w2 = Math.Max(w2, GetTextSize(l, Settings.ItemFontSize, Settings.ReportFontName, True).Width + (TextPaddingX * 2))
+        Next
+        For Each l As String In New String() {fl.MatureHeight, fl.MatureDiameter, fl.FireResistance}
+            w5 = Math.Max(w5, GetTextSize(l, Settings.ItemFontSize, Settings.ReportFontName, True).Width + (TextPaddingX * 2))
+        Next
+
+        Dim field = Sub(x As Double, w As Double, label As String, value As String)
+                        CurrPage.DrawText(New Point(x, CurrPage.currPoint.Y), label, Settings.ItemFontSize, ReportHorizontalTextAlignment.Left, Settings.ItemTextColor, Settings.ReportFontName, True)
+                        If value <> "" Then CurrPage.DrawText(New Point(x + w, CurrPage.currPoint.Y), value, Settings.ItemFontSize, ReportHorizontalTextAlignment.Left, Settings.ItemTextColor, Settings.ReportFontName)
+                    End Sub
+        Dim nextLine = Sub(lines As Integer)
+                           CurrPage.currPoint.Y += lineHeight * lines
+                           CheckForPageWrap(CurrPage.currPoint.Y)
+                       End Sub
+
+        For Each p As ReportPlant In PlantCareItems
+
+            ' A plant starts on a new page unless its band, picture and fields fit, about 4 in.
+            CurrPage.currPoint.X = PageBounds.Left
+            CheckForPageWrap(CurrPage.currPoint.Y + 4)
+
+            Dim r As New Rect(PageBounds.X, CurrPage.currPoint.Y, PageBounds.Width, Settings.GroupFontSize * (1 + (1 / 4)))
+            CurrPage.DrawRectangle(r, Settings.GroupBackgroundColor, Settings.GroupBackgroundColor, BorderSize)
+            Dim s As String = If(Settings.LandscapeNameDisplay = LandscapeNameDisplayType.Common, p.CommonName, p.BotanicalName) & ""
+            Dim ts As Size = GetTextSize(s, Settings.GroupFontSize, Settings.ReportFontName, True)
+            CurrPage.DrawText(New Point(r.X + TitlePadding, r.Y + (r.Height / 2) - (ts.Height / 2)), s, Settings.GroupFontSize, ReportHorizontalTextAlignment.Left, Settings.GroupTextColor, Settings.ReportFontName, True)
+            CurrPage.currPoint.Y += r.Height + SmallSpacer
+
+            Dim picturePage As Integer = Pages.Count
+            Dim pictureRect As New Rect(PageBounds.X, CurrPage.currPoint.Y, pictureWidth, 0)
+            If p.ImagePath <> "" Then
+                Try
+                    Dim bi As New BitmapImage(New Uri(p.ImagePath))
+                    pictureRect.Height = (pictureWidth / bi.Width) * bi.Height
+                    ' As with the logo, PDF output leaves the picture out here and buildPDFReport
+                    ' draws it onto the converted page.
+                    If Settings.ReportFormat = ReportFormat.XPS Then
+                        CurrPage.DrawImage(p.ImagePath, pictureRect)
+                    Else
+                        plantCareImages.Add(New ReportImage With {.ImagePath = p.ImagePath, .ImageRect = pictureRect, .Page = picturePage})
+                    End If
+                Catch ex As Exception
+                End Try
+            End If
+
+            field(col2, w2, fl.CommonName, p.CommonName) : nextLine(1)
+            field(col2, w2, fl.BotanicalName, p.BotanicalName) : nextLine(2)
+            field(col2, w2, fl.PlantType, p.PlantType) : nextLine(1)
+            field(col2, w2, fl.SoilPreference, p.SoilPreference) : nextLine(2)
+            field(col2, w2, fl.Exposure, p.Exposure) : field(col5, w5, fl.MatureHeight, p.MatureHeight) : nextLine(1)
+            field(col2, w2, fl.WaterRequirement, p.WaterRequirement) : field(col5, w5, fl.MatureDiameter, p.MatureDiameter) : nextLine(1)
+            field(col2, w2, fl.GrowthRate, p.GrowthRate) : field(col5, w5, fl.FireResistance, p.FireResistance) : nextLine(1)
+            field(col2, w2, fl.LifeSpan, p.LifeSpan) : nextLine(2)
+            field(col2, w2, fl.FoliageColor, p.FoliageColor) : nextLine(1)
+            field(col2, w2, fl.FallColor, p.FallColor) : nextLine(1)
+            field(col2, w2, fl.FlowerColor, p.FlowerColor) : nextLine(1)
+            field(col2, w2, fl.FlowerSize, p.FlowerSize) : nextLine(1)
+            field(col2, w2, fl.FlowerSeason, p.FlowerSeason) : nextLine(1)
+            field(col2, w2, fl.Fragrance, p.Fragrance) : nextLine(2)
+
+            ' The notes start below the picture when it reaches further down this page.
+            If Pages.Count = picturePage And CurrPage.currPoint.Y < pictureRect.Bottom + lineHeight Then CurrPage.currPoint.Y = pictureRect.Bottom + lineHeight
+            CheckForPageWrap(CurrPage.currPoint.Y)
+            field(PageBounds.X, 0, fl.GeneralNotes, "") : nextLine(1)
+            If p.GeneralNotes <> "" Then DrawAutoWrapText(New Point(PageBounds.X, CurrPage.currPoint.Y), p.GeneralNotes, Settings.ItemFontSize, ReportHorizontalTextAlignment.Left, Settings.ItemTextColor, Settings.ReportFontName)
+            nextLine(1)
+
+        Next
+
+    End Sub
+
+#End Region
 
 #Region "Excel Report"
 
@@ -2079,11 +2108,7 @@ Public Class ReportDocument
             End Select
 
             CurrRow.Cells(cellIndex).Style.Font = New ExcelCellFont(Settings.ReportFontName, Settings.ItemFontSize * 96, convColor(Settings.ItemTextColor))
-            If highlight Then
-                CurrRow.Cells(cellIndex).Style.BackgroundColor = convColor(Settings.ItemHighlightColor)
-            Else
-                CurrRow.Cells(cellIndex).Style.BackgroundColor = convColor(Settings.ItemBackgroundColor)
-            End If
+            CurrRow.Cells(cellIndex).Style.BackgroundColor = convColor(bgr)
             Select Case alignment
                 Case ReportHorizontalTextAlignment.Left
                     CurrRow.Cells(cellIndex).Style.HorizontalAlignment = TypeOfHAlignment.Left
@@ -2340,9 +2365,9 @@ Public Class ReportDocument
         Dim ex As Exception
         ' If an existing file cannot be deleted or a new one created, the report stops with a
         ' message and nothing is written.
-        If IO.File.Exists(FileName) Then
+        If System.IO.File.Exists(FileName) Then
             Try
-                IO.File.Delete(FileName)
+                System.IO.File.Delete(FileName)
             Catch ex
                 MsgBox("Error overwriting existing file: " & ex.Message)
                 Exit Sub
@@ -2351,7 +2376,7 @@ Public Class ReportDocument
 
 
         Try
-            tw = IO.File.CreateText(FileName)
+            tw = System.IO.File.CreateText(FileName)
         Catch ex
             MsgBox("Error creating file:  " & ex.Message)
             Exit Sub
@@ -2361,7 +2386,7 @@ Public Class ReportDocument
 
             For Each rf As ReportField In Settings.Fields
                 If s <> "" Then s &= ","
-                s &= rf.DisplayName
+                s &= csvValue(rf.DisplayName)
             Next
 
             tw.WriteLine(s)
@@ -2454,7 +2479,7 @@ Public Class ReportDocument
                 Case ReportFieldType.ListPrice
                     s = convToMoney(item.ListPrice)
                 Case ReportFieldType.DiscountRate
-                    s = convToMoney(item.DiscountRate)
+                    s = item.DiscountRate & "%"
                 Case ReportFieldType.LaborRate
                     s = convToMoney(item.LaborRate)
                 Case ReportFieldType.WholeSaleCost
@@ -2465,7 +2490,7 @@ Public Class ReportDocument
                     s = convToMoney(item.TotalWithLabor)
             End Select
             If s2 <> "" Then s2 &= ","
-            s2 &= s
+            s2 &= csvValue(s)
         Next
 
         tw.WriteLine(s2)
@@ -2475,12 +2500,12 @@ Public Class ReportDocument
     Private Sub buildCsvPlantCare()
 
         ' This header order has to match the value order in the row line below.
-        Dim s As String = Settings.FieldLabels.CommonName & "," & Settings.FieldLabels.BotanicalName & "," & Settings.FieldLabels.ClimateZone & "," & Settings.FieldLabels.PlantType & "," & Settings.FieldLabels.SoilPreference & "," & Settings.FieldLabels.Exposure & "," & Settings.FieldLabels.WaterRequirement & "," & Settings.FieldLabels.GrowthRate & "," & Settings.FieldLabels.LifeSpan & "," & Settings.FieldLabels.MatureHeight & "," & Settings.FieldLabels.MatureDiameter & "," & Settings.FieldLabels.FireResistance & "," & Settings.FieldLabels.FoliageColor & "," & Settings.FieldLabels.FallColor & "," & Settings.FieldLabels.FlowerColor & "," & Settings.FieldLabels.FlowerSize & "," & Settings.FieldLabels.FlowerSeason & "," & Settings.FieldLabels.Fragrance & "," & Settings.FieldLabels.GeneralNotes & "," & "Image"
+        Dim s As String = csvLine(Settings.FieldLabels.CommonName, Settings.FieldLabels.BotanicalName, Settings.FieldLabels.ClimateZone, Settings.FieldLabels.PlantType, Settings.FieldLabels.SoilPreference, Settings.FieldLabels.Exposure, Settings.FieldLabels.WaterRequirement, Settings.FieldLabels.GrowthRate, Settings.FieldLabels.LifeSpan, Settings.FieldLabels.MatureHeight, Settings.FieldLabels.MatureDiameter, Settings.FieldLabels.FireResistance, Settings.FieldLabels.FoliageColor, Settings.FieldLabels.FallColor, Settings.FieldLabels.FlowerColor, Settings.FieldLabels.FlowerSize, Settings.FieldLabels.FlowerSeason, Settings.FieldLabels.Fragrance, Settings.FieldLabels.GeneralNotes, "Image")
         tw.WriteLine(s)
 
         For Each p As ReportPlant In PlantCareItems
             ' Line breaks in notes become the marker |CRLF|, so each plant stays on one line.
-            s = p.CommonName & "," & p.BotanicalName & "," & p.ClimateZone & "," & p.PlantType & "," & p.SoilPreference & "," & p.Exposure & "," & p.WaterRequirement & "," & p.GrowthRate & "," & p.LifeSpan & "," & p.MatureHeight & "," & p.MatureDiameter & "," & p.FireResistance & "," & p.FoliageColor & "," & p.FallColor & "," & p.FlowerColor & "," & p.FlowerSize & "," & p.FlowerSeason & "," & p.Fragrance & "," & p.GeneralNotes.Replace(vbCrLf, "|CRLF|") & "," & p.ImagePath
+            s = csvLine(p.CommonName, p.BotanicalName, p.ClimateZone, p.PlantType, p.SoilPreference, p.Exposure, p.WaterRequirement, p.GrowthRate, p.LifeSpan, p.MatureHeight, p.MatureDiameter, p.FireResistance, p.FoliageColor, p.FallColor, p.FlowerColor, p.FlowerSize, p.FlowerSeason, p.Fragrance, (p.GeneralNotes & "").Replace(vbCrLf, "|CRLF|"), p.ImagePath)
             tw.WriteLine(s)
         Next
 
@@ -2592,7 +2617,7 @@ Public Class ReportDocument
         Try
             ' Runs on its own thread. ReportCompleted is set only when the copy succeeds;
             ' otherwise the caller's wait runs to its timeout.
-            IO.File.Copy(FileName, xpsFileName)
+            System.IO.File.Copy(FileName, xpsFileName)
             ReportCompleted = True
         Catch ex As Exception
         End Try

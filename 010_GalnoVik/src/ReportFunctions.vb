@@ -165,8 +165,9 @@ Class ReportFunctions
     ' COMMA / DECIMAL INSERT ROUTINE ----------------------------------------------
     ' ---------------------------------------------------------------------
     Public Shared Function InsertNumCommas(ByVal number As Double, Optional ByVal numDecimals As Integer = 0) As String
-        ' Example: 1234567.891 with 2 decimals becomes "1234567.89", then "1,234,567.89".
-        Dim numString As String = CStr(Math.Round(number, numDecimals))
+        ' Example: 1234567.891 with 2 decimals becomes "1234567.89", then "1,234,567.89". The
+        ' number is written with a "." in every culture, as the commas below assume.
+        Dim numString As String = Math.Round(number, numDecimals).ToString(System.Globalization.CultureInfo.InvariantCulture)
         Dim numLength As Integer = numString.Length
         Dim decPosition As Integer
         Dim show As Integer

@@ -53,10 +53,9 @@ Friend Class ReportPage
         PageNumber = Report.Pages.Count
         font = "Page " & PageNumber
         fte = ReportFunctions.GetTextSize(font, Settings.FooterFontSize, "Arial", False, False, False)
-        ' The footer is centred by subtracting half its measured width from the middle of
-        ' PageBounds; bounds from 0.5 with width 7.5 and text 1 wide give x = 0.5 + 3.75 - 0.5
-        ' = 3.75.
-        Call ReportFunctions.DrawText(dc, New Point(Report.PageBounds.Left + (Report.PageBounds.Width / 2) - (fte.Width / 2), Report.PageBounds.Bottom + footerRect.Height), _
+        ' Center alignment centres the footer on the point, the middle of PageBounds; bounds
+        ' from 0.5 with width 7.5 give x = 0.5 + 3.75 = 4.25.
+        Call ReportFunctions.DrawText(dc, New Point(Report.PageBounds.Left + (Report.PageBounds.Width / 2), Report.PageBounds.Bottom + footerRect.Height), _
          font, Settings.FooterFontSize, ReportHorizontalTextAlignment.Center, Colors.Black, "Arial", False, False, False)
 
         pContent = New PageContent
@@ -135,7 +134,7 @@ Friend Class ReportPage
 
     Public Sub DrawRectangle(ByVal rect As Rect, _
      ByVal borderColor As Color, ByVal backgroundColor As Color, _
-     ByVal penThickness As Double)
+     Optional ByVal penThickness As Double = BorderSize)
         dc.DrawRectangle(New SolidColorBrush(backgroundColor), _
          New Pen(New SolidColorBrush(borderColor), penThickness), rect)
     End Sub
