@@ -72,7 +72,7 @@ Public Class SFDataGrid
 
         ' One extra pixel each way keeps the closing grid lines at X = nWidth and Y = nHeight
         ' inside the image. Columns of 60 and 80 give a bitmap 141 pixels wide.
-        dataBitmap = New Bitmap(nWidth + 1, nHeight + 1, Imaging.PixelFormat.Format16bppRgb565)
+        dataBitmap = New Bitmap(nWidth + 1, nHeight + 1, Imaging.PixelFormat.Format32bppRgb)
         g = Graphics.FromImage(dataBitmap)
         g.Clear(Color.White)
         For i = 1 To Records.Count
@@ -191,6 +191,7 @@ Public Class SFDataGrid
 
     Public Sub clear()
         ' Only the records are cleared. Columns stay defined.
+        txtEdit.Visible = False
         Records = New Collection
         selectedRowIndex = 0
         selectedColumnIndex = 0
@@ -224,15 +225,15 @@ Public Class SFDataGrid
             End If
         End If
 
-        ' Rows are 16 pixels high, so a click at Y = 20 selects row 2. A click right of the last
-        ' column leaves selectedColumnIndex at -1.
+        ' Rows are 16 pixels high, so a click at Y = 20 selects row 2. The closing line at the right
+        ' edge belongs to the last column.
         selectedRowIndex = Math.Ceiling(e.Y / 16)
         selectedColumnIndex = -1
         Dim eX, itmp, niX As Integer
 
         For itmp = 1 To Columns.Count
             eX = niX + Columns(itmp).Width
-            If e.X >= niX And e.X < eX Then
+            If e.X >= niX And e.X <= eX Then
                 selectedColumnIndex = itmp
             End If
             niX = eX
@@ -425,9 +426,8 @@ Public Class SFDataGrid
                 newX = (selectedColumnIndex + 1)
                 doNext = True
             ElseIf selectedRowIndex < Records.Count Then
-                selectedColumnIndex = 1
                 newY = (selectedRowIndex + 1)
-                newX = selectedColumnIndex
+                newX = 1
                 doNext = True
             End If
         ElseIf e.KeyCode = Keys.Escape Then

@@ -153,7 +153,8 @@ Public Class SFPanel
 
     Public Property HeaderFont() As Font
         Get
-            Return pHeaderFont
+            ' A panel given no header font or colour draws its title in its own Font and ForeColor.
+            Return If(pHeaderFont, Font)
         End Get
         Set(ByVal Value As Font)
             pHeaderFont = Value
@@ -175,7 +176,7 @@ Public Class SFPanel
 
     Public Property HeaderFontColor() As Color
         Get
-            Return pHeaderFontColor
+            Return If(pHeaderFontColor.IsEmpty, ForeColor, pHeaderFontColor)
         End Get
         Set(ByVal Value As Color)
             pHeaderFontColor = Value
