@@ -26,9 +26,9 @@ Public Class IcApdArea
     End Sub
     Public Sub calculateResults()
         Try
-            ' The area is converted to acres or hectares before it goes into the formula. The
-            ' declared area type is not consulted here.
-            Dim totalArea As Double = convTotalAreaFromSquareFeet(totalIrrigatedArea, IcTotalIrrigatedAreaType.AcresOrHectors)
+            ' The area (square feet) is converted to acres, since 27154 is gallons per acre-inch; the
+            ' result is GPM in both unit systems.
+            Dim totalArea As Double = totalIrrigatedArea / 43560
             ' This turns the worst month's total into a daily rate, then multiplies by 7 for a
             ' weekly figure. For example, 6 over 30 days is 0.2 per day, or 1.4 per week.
             Dim avgETo As Double = (etoData.WorstRate / etoData.WorstMonthDays) * 7

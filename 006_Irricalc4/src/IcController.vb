@@ -106,6 +106,7 @@ Public Class IcController
         ' This must stay after calculateTotalRuntimePerMonth. It changes DBI, so the monthly
         ' totals are built from the DBI values as they were before this step.
         fixDBIs()
+        Return True
 
     End Function
     '-------------------------------------------------
@@ -567,9 +568,9 @@ Public Class IcController
                     Next
 
                     'now sent the daily irrigation time to the lower available days.
-                    lowestDBI = getHighestAvailableDbi(lowestDBI)
-                    ' A Double is passed to an Integer parameter, so VB rounds it to the nearest
-                    ' even integer. For example, 2.5 becomes 2 and 3.5 becomes 4.
+                    lowestDBI = getHighestAvailableDbi(Int(lowestDBI))
+                    ' The DBI is rounded down first, so the interval never exceeds the computed
+                    ' one. For example, 3.5 (DTI 2) becomes 3.
                     For Each pStation In thisProgram.stations
                         'store our max
                         pStation.setNewDbiAndRecalcMinutes(j, lowestDBI)

@@ -75,6 +75,7 @@ Public Class IcEtoData
         strSql = strSql & " WHERE Area = '" + Replace(Area, "'", "''") + "' AND Location = '" + Replace(Location, "'", "''") + "'"
 
         conn.Execute(strSql)
+        Return True
 
     End Function
 

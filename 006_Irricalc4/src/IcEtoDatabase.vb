@@ -80,7 +80,7 @@ Public Class IcEtoDatabase
         sql = "SELECT * FROM EtoAreas ORDER BY Name ASC"
         rs.Open(sql, conn)
         While Not rs.EOF
-            nodarea = tvMain.Nodes.Add(rs("Name").Value)
+            nodarea = tvMain.Nodes.Add(rs("Name").Value, rs("Name").Value)
             ' The Id in Tag is what the rename and delete statements use to find the row.
             nodarea.Tag = rs("Id").Value
             ' Rows whose Area starts with this name are set to exactly this name, because the
@@ -91,7 +91,7 @@ Public Class IcEtoDatabase
 
             'add treenode for each location
             While Not rs2.EOF
-                nodloc = nodarea.Nodes.Add(rs2("Location").Value)
+                nodloc = nodarea.Nodes.Add(rs2("Location").Value, rs2("Location").Value)
                 nodloc.Tag = rs2("Id").Value
 
                 rs2.MoveNext()

@@ -252,7 +252,7 @@ Public Class IcReport
 
 
         xpsDoc.DrawText(New Point(x1, xpsDoc.CurrPage.CurrPoint.Y), Project.SiteAddress)
-        xpsDoc.DrawText(New Point(x2, xpsDoc.CurrPage.CurrPoint.Y), [String].Concat(Project.ContactCity, ", ", Project.ContactState, " ", Project.ContactState))
+        xpsDoc.DrawText(New Point(x2, xpsDoc.CurrPage.CurrPoint.Y), [String].Concat(Project.ContactCity, ", ", Project.ContactState, " ", Project.ContactZip))
         xpsDoc.NewLine(1)
 
         xpsDoc.DrawText(New Point(x1, xpsDoc.CurrPage.CurrPoint.Y), [String].Concat(Project.SiteCity, ", ", Project.SiteState, " ", Project.SiteZip))
@@ -267,6 +267,113 @@ Public Class IcReport
 
         xpsDoc.NewLine(1)
 
+    End Sub
+
+    ''' <summary>
+    ''' The schedule of each controller, program by program: per station the minutes per cycle and,
+    ''' with details shown, the cycles per day and days between irrigations, month by month.
+    ''' </summary>
+    Private Sub calculateSchedulingByProgram(ByRef Project As IcProject)
+        xpsDoc = New ReportDocument
+        writeHeader(xpsDoc, Project, "Scheduling Report by Program")
+        For Each ctrl As IcController In Project.Controllers
+            writeScheduleTitle(ctrl, "Program / Station")
+            For Each prog As IcControllerProgram In ctrl.CalculatedSchedule.programs
+                writeRow("Program " & prog.programId & " per day", Function(j) convRuntimeHoursAndMinutes(prog.TotalRuntimePerDay(j)))
+                For Each st As IcStation In prog.stations
+                    writeStationRows(st.stationNumber & " " & st.name, st)
+                Next
+            Next
+            writeRow("Total per month", Function(j) convRuntimeHoursAndMinutes(ctrl.CalculatedSchedule.totalRuntimePerMonth(j)))
+        Next
+        xpsDoc.SaveDocument(reportFileName)
+    End Sub
+
+    ''' <summary>The same schedule station by station, with a station's part on each of its programs.</summary>
+    Private Sub calculateSchedulingByStation(ByRef Project As IcProject)
+        xpsDoc = New ReportDocument
+        writeHeader(xpsDoc, Project, "Scheduling Report by Station")
+        For Each ctrl As IcController In Project.Controllers
+            writeScheduleTitle(ctrl, "Station / Program")
+            For Each st As IcStation In ctrl.stations
+                For Each prog As IcControllerProgram In ctrl.CalculatedSchedule.programs
+                    For Each ps As IcStation In prog.stations
+                        If ps.key = st.key Then writeStationRows(st.stationNumber & " " & st.name & " - " & prog.programId, ps)
+                    Next
+                Next
+            Next
+            writeRow("Total per month", Function(j) convRuntimeHoursAndMinutes(ctrl.CalculatedSchedule.totalRuntimePerMonth(j)))
+        Next
+        xpsDoc.SaveDocument(reportFileName)
+    End Sub
+
+    ''' <summary>Each controller's watering day options and programs, and each station's values.</summary>
+    Private Sub calculateControllerStationInformation(ByRef Project As IcProject)
+        xpsDoc = New ReportDocument
+        writeHeader(xpsDoc, Project, "Controller/Station Information")
+        xpsDoc.CurrFontStyle.Size = 0.1
+        For Each ctrl As IcController In Project.Controllers
+            xpsDoc.CurrFontStyle.Bold = True
+            writeRow(ctrl.manufacturerName & " " & ctrl.name & ", " & ctrl.numberOfStations & " stations", Nothing)
+            xpsDoc.CurrFontStyle.Bold = False
+            Dim days As New List(Of String)
+            If ctrl.wdOdd Then days.Add("odd days")
+            If ctrl.wdEven Then days.Add("even days")
+            If ctrl.wdEvery2ndDay Then days.Add("every 2nd day")
+            If ctrl.wdEvery3rdDay Then days.Add("every 3rd day")
+            If ctrl.wdEvery5thDay Then days.Add("every 5th day")
+            If ctrl.wdVariable Then days.Add("variable up to " & ctrl.wdVariableNumber & " days")
+            For Each n In {ctrl.wdCalendarDays1, ctrl.wdCalendarDays2, ctrl.wdCalendarDays3}.Where(Function(d) d > 0)
+                days.Add(n & "-day calendar")
+            Next
+            writeRow("Watering days: " & String.Join(", ", days), Nothing)
+            For Each prog As IcControllerProgram In ctrl.programs
+                writeRow("Program " & prog.programId & ": " & prog.startTimes & " starts, " & prog.minimum & " to " & prog.maximum & " minutes, looping " & prog.loopingYesNo, Nothing)
+            Next
+            For Each st As IcStation In ctrl.stations
+                writeRow(st.name & ": " & getIrrigationType(st.irrigationType) & ", programs " & st.programAssignment &
+                    ", precipitation rate " & Math.Round(convIcInMmToUnits(st.precipitationRate), 2) & " " & getIcPrecipRateLabel(False) &
+                    ", infiltration rate " & Math.Round(convIcInMmToUnits(st.infiltrationRate), 2) & " " & getIcPrecipRateLabel(False) &
+                    ", efficiency " & st.stationEfficiency & ", allowable depletion " & st.allowableDepletion, Nothing)
+                writeRow("   Plant factor", Function(j) st.MPF(j).ToString)
+                writeRow("   Root depth " & getIcFeetMeterLabel(True), Function(j) Math.Round(convIcFeetToUnits(st.MRD(j)), 2).ToString)
+            Next
+            xpsDoc.NewLine(1)
+        Next
+        xpsDoc.SaveDocument(reportFileName)
+    End Sub
+
+    ' Calculates the controller's schedule for the chosen report type and writes its title and month row.
+    Private Sub writeScheduleTitle(ctrl As IcController, caption As String)
+        ctrl.Calculate(CType(cmbReportType.SelectedIndex, IcSchedulingReportType))
+        xpsDoc.CurrFontStyle.Size = 0.1
+        xpsDoc.CurrFontStyle.Bold = True
+        writeRow(ctrl.manufacturerName & " " & ctrl.name, Nothing)
+        writeRow(caption, Function(j) getAbbreviatedMonthName(j))
+        xpsDoc.CurrFontStyle.Bold = False
+    End Sub
+
+    Private Sub writeStationRows(label As String, st As IcStation)
+        writeRow(label, Function(j) convRuntime(st.Minutes(j), chkShowSeconds.Checked))
+        If chkShowDetails.Checked Then
+            writeRow("   Cycles per day", Function(j) Math.Round(st.Cycles(j), 1).ToString)
+            writeRow("   Days between", Function(j) Math.Round(st.DBI(j), 1).ToString)
+        End If
+    End Sub
+
+    ' One line: the label at the left, then (when cell is given) one right-aligned value per month.
+    Private Sub writeRow(label As String, cell As Func(Of Integer, String))
+        Dim labelWidth As Double = 1.6
+        Dim colWidth As Double = (xpsDoc.PageBounds.Width - labelWidth) / 12
+        xpsDoc.DrawText(New Point(xpsDoc.PageBounds.Left, xpsDoc.CurrPage.CurrPoint.Y), label)
+        If cell IsNot Nothing Then
+            xpsDoc.CurrFontStyle.HorizonalAlignment = ReportHorizontalTextAlignment.Right
+            For j = 0 To 11
+                xpsDoc.DrawText(New Point(xpsDoc.PageBounds.Left + labelWidth + colWidth * (j + 1), xpsDoc.CurrPage.CurrPoint.Y), cell(j))
+            Next
+            xpsDoc.CurrFontStyle.HorizonalAlignment = ReportHorizontalTextAlignment.Left
+        End If
+        xpsDoc.NewLine(1)
     End Sub
 
     Private Sub IcReport_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

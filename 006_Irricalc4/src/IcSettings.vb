@@ -44,7 +44,7 @@ Public Class IcSettings
 
         CompanyLogo = LoadIrricalcSetting("CompanyLogo", "")
         CompanyName = LoadIrricalcSetting("CompanyName", "")
-        CompanyAddress1 = LoadIrricalcSetting("CompanyAddress", "")
+        CompanyAddress1 = LoadIrricalcSetting("CompanyAddress1", "")
         CompanyAddress2 = LoadIrricalcSetting("CompanyAddress2", "")
         CompanyCity = LoadIrricalcSetting("CompanyCity", "")
         CompanyState = LoadIrricalcSetting("CompanyState", "")

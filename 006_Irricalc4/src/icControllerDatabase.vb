@@ -58,11 +58,11 @@ Public Class IcControllerDatabase
         Me.HelpProvider.SetHelpKeyword(Me, "")
         Me.HelpProvider.SetHelpNavigator(Me, HelpNavigator.KeywordIndex)
 
-        sfGridProgramStarts.addColumn("Program", 70, SFDataGrid.SFGridAlignment.Center)
-        sfGridProgramStarts.addColumn("Starts", 70, SFDataGrid.SFGridAlignment.Left)
-        sfGridProgramStarts.addColumn("Minimum", 70, SFDataGrid.SFGridAlignment.Left)
-        sfGridProgramStarts.addColumn("Maximum", 70, SFDataGrid.SFGridAlignment.Left)
-        sfGridProgramStarts.addColumn("Looping", 80, SFDataGrid.SFGridAlignment.Center)
+        sfGridProgramStarts.addColumn("Program", 70, SFDataGrid.SFDataType.DataString)
+        sfGridProgramStarts.addColumn("Starts", 70, SFDataGrid.SFDataType.DataInteger)
+        sfGridProgramStarts.addColumn("Minimum", 70, SFDataGrid.SFDataType.DataInteger)
+        sfGridProgramStarts.addColumn("Maximum", 70, SFDataGrid.SFDataType.DataInteger)
+        sfGridProgramStarts.addColumn("Looping", 80, SFDataGrid.SFDataType.DataString)
 
         Me.TopMost = App.TopMost
 
