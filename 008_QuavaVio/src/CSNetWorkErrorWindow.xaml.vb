@@ -1,3 +1,6 @@
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Media
 Imports System.Windows.Media.Animation
 
 Public Class CsNetworkErrorWindow

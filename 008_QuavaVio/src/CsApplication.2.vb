@@ -174,6 +174,7 @@ Partial Public Class CsApplication
                 PageSetupForm = New CsPageSetupForm
                 OpenForm(PageSetupForm)
             End If
+            PageSetupForm.PageSetupType = pageSetupType
         End If
     End Sub
     Private Sub showPageSetupBackup(pageSetupType As CsPageSetupForm.CsPageSetupType)

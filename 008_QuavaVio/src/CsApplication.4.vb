@@ -15,16 +15,10 @@ Partial Public Class CsApplication
     ''' this window. Renaming or removing one can break callers outside this class as well as
     ''' any Handles clause that names it.
     ''' </summary>
-    Friend WithEvents tbTools As System.Windows.Controls.ToolBar
-    Friend WithEvents tbBtnSelect As System.Windows.Controls.Button
-    Friend WithEvents tbBtnQuickSelect As System.Windows.Controls.Button
-    Friend WithEvents tbBtnLine As System.Windows.Controls.Button
     Friend WithEvents tbBtnRevisionCloud As System.Windows.Controls.Button
     Friend WithEvents tbBtnCurve As System.Windows.Controls.Button
     Friend WithEvents tbBtnArcCenter As System.Windows.Controls.Button
     Friend WithEvents tbBtnArcThrough As System.Windows.Controls.Button
-    Friend WithEvents tbBtnCircle As System.Windows.Controls.Button
-    Friend WithEvents tbBtnRectangle As System.Windows.Controls.Button
     Friend WithEvents tbBtnBoundary As System.Windows.Controls.Button
     Friend WithEvents tbBtnText As System.Windows.Controls.Button
     Friend WithEvents tbBtnLeader As System.Windows.Controls.Button
@@ -32,10 +26,6 @@ Partial Public Class CsApplication
     Friend WithEvents tbBtnDoorWindow As System.Windows.Controls.Button
     Friend WithEvents tbBtnAnchor As System.Windows.Controls.Button
     Friend WithEvents imgAnchor As System.Windows.Controls.Image
-    Friend WithEvents tbModify As System.Windows.Controls.ToolBar
-    Friend WithEvents tbBtnMove As System.Windows.Controls.Button
-    Friend WithEvents tbBtnRotate As System.Windows.Controls.Button
-    Friend WithEvents tbBtnScale As System.Windows.Controls.Button
     Friend WithEvents tbBtnGroupDefine As System.Windows.Controls.Button
     Friend WithEvents tbBtnGroupExplode As System.Windows.Controls.Button
     Friend WithEvents tbBtnBreak As System.Windows.Controls.Button
@@ -46,7 +36,6 @@ Partial Public Class CsApplication
     Friend WithEvents tbBtnOffset As System.Windows.Controls.Button
     Friend WithEvents tbBtnArray As System.Windows.Controls.Button
     Friend WithEvents tbBtnMirror As System.Windows.Controls.Button
-    Friend WithEvents tbDimensions As System.Windows.Controls.ToolBar
     Friend WithEvents tbBtnDimQuick As System.Windows.Controls.Button
     Friend WithEvents tbBtnDimHorizontal As System.Windows.Controls.Button
     Friend WithEvents tbBtnDimVertical As System.Windows.Controls.Button
@@ -55,6 +44,5 @@ Partial Public Class CsApplication
     Friend WithEvents tbBtnDimDiameter As System.Windows.Controls.Button
     Friend WithEvents tbBtnDimAngular As System.Windows.Controls.Button
     Friend WithEvents tbBtnMeasurement As System.Windows.Controls.Button
-    Friend WithEvents tbIrrigation As System.Windows.Controls.ToolBar
 
 End Class

@@ -60,10 +60,8 @@ Partial Public Class CsApplication
     ''' The ToolBar fields are WithEvents too, so toolbar-level events can be handled apart from the
     ''' buttons inside them.
     ''' </summary>
-    Friend WithEvents tbReports As System.Windows.Controls.ToolBar
     Friend WithEvents tbReportsLegend As System.Windows.Controls.Button
     Friend WithEvents tbReportsMaterialEstimate As System.Windows.Controls.Button
-    Friend WithEvents tbLandscape As System.Windows.Controls.ToolBar
     Friend WithEvents tbLandscapePlants As System.Windows.Controls.Button
     Friend WithEvents tbLandscapeAccessories As System.Windows.Controls.Button
     Friend WithEvents tbLandscapeAreaVolumeCalcs As System.Windows.Controls.Button
@@ -74,7 +72,6 @@ Partial Public Class CsApplication
     ''' This is a Button, not a ToolBar, so handlers for it take Button events.
     ''' </summary>
     Friend WithEvents tbMiscellaneous As System.Windows.Controls.Button
-    Friend WithEvents tbLighting As System.Windows.Controls.ToolBar
     Friend WithEvents tbLightFixtures As System.Windows.Controls.Button
     Friend WithEvents tbLightTransformers As System.Windows.Controls.Button
     Friend WithEvents tbLightAccessories As System.Windows.Controls.Button
@@ -82,7 +79,6 @@ Partial Public Class CsApplication
     Friend WithEvents tbLightPipeHop As System.Windows.Controls.Button
     Friend WithEvents tbLightTotalWattage As System.Windows.Controls.Button
     Friend WithEvents tbLightVoltageDrop As System.Windows.Controls.Button
-    Friend WithEvents tbDrainage As System.Windows.Controls.ToolBar
     Friend WithEvents tbDrainEquipment As System.Windows.Controls.Button
     Friend WithEvents tbDrainLinearDrains As System.Windows.Controls.Button
     Friend WithEvents tbDrainPipe As System.Windows.Controls.Button

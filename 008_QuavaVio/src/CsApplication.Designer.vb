@@ -1,6 +1,5 @@
 Partial Public Class CsApplication
     Inherits System.Windows.Window
-    Implements System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
     
     Friend WithEvents menuLandscapeAccessories As System.Windows.Controls.MenuItem
     
@@ -12,7 +11,6 @@ Partial Public Class CsApplication
     
     Friend WithEvents menuLandscapeTiedAssemblies As System.Windows.Controls.MenuItem
     
-    Friend WithEvents menuLighting As System.Windows.Controls.MenuItem
     
     Friend WithEvents menuLightingFixtures As System.Windows.Controls.MenuItem
     
@@ -30,7 +28,6 @@ Partial Public Class CsApplication
     
     Friend WithEvents menuLightingTiedAssemblies As System.Windows.Controls.MenuItem
     
-    Friend WithEvents menuDrainage As System.Windows.Controls.MenuItem
     
     Friend WithEvents menuDrainageEquipment As System.Windows.Controls.MenuItem
     
@@ -46,7 +43,6 @@ Partial Public Class CsApplication
     
     Friend WithEvents menuDrainageTiedAssemblies As System.Windows.Controls.MenuItem
     
-    Friend WithEvents menuTools As System.Windows.Controls.MenuItem
     
     Friend WithEvents menuToolsImageManagement As System.Windows.Controls.MenuItem
     

@@ -40,9 +40,6 @@ Partial Public Class CsApplication
 
     Friend WithEvents menuDrawRepeatLastCommand As System.Windows.Controls.MenuItem
     Friend WithEvents menuDrawRepeatLastCommandSeparator As System.Windows.Controls.Separator
-    Friend WithEvents panelDocuments As System.Windows.Controls.WrapPanel
-    Friend WithEvents canvasActiveDocument As System.Windows.Controls.Canvas
-    Friend WithEvents txtCommandLine As System.Windows.Controls.TextBox
 
 
     ''' <summary>

@@ -46,11 +46,8 @@ Partial Public Class CsApplication
 
 
     'File Menu
-    Friend WithEvents menuFile As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileNew As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileNewDrawing As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileTemplate As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileOpen As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileClose As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileSave As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileSaveAs As System.Windows.Controls.MenuItem
@@ -63,15 +60,9 @@ Partial Public Class CsApplication
     ''' There are exactly four fixed slots for recently opened drawings, so a longer list has no
     ''' item to show its fifth and later entries.
     ''' </summary>
-    Friend WithEvents menuFileLastDrawing1 As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileLastDrawing2 As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileLastDrawing3 As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileLastDrawing4 As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileExit As System.Windows.Controls.MenuItem
 
 
     'Edit Menu
-    Friend WithEvents menuEdit As System.Windows.Controls.MenuItem
     Friend WithEvents menuEditUndo As System.Windows.Controls.MenuItem
     Friend WithEvents menuEditRedo As System.Windows.Controls.MenuItem
     Friend WithEvents menuEditCut As System.Windows.Controls.MenuItem
@@ -125,54 +116,36 @@ Partial Public Class CsApplication
 
     'Document Grid
 
-    Friend WithEvents txtFocus As Windows.Controls.TextBox
 
 
     'Splash Screen
-    Friend WithEvents panelSplash As Windows.Controls.Grid
-    Friend WithEvents lblSplashVersion As Windows.Controls.Label
 
     'Startup Screen
-    Friend WithEvents panelStartup As Windows.Controls.Grid
-    Friend WithEvents lvStartupOpenDrawing As Windows.Controls.ListView
-    Friend WithEvents lvStartupNewDrawing As Windows.Controls.ListView
-    Friend WithEvents lvStartupGettingStarted As Windows.Controls.ListView
     ''' <summary>
     ''' The WPF WebBrowser hosts a native window, so it is always drawn above WPF content in its
     ''' area. No WPF element, such as the splash panel, can cover it, and opacity, clipping and
     ''' transforms on it or its parents are not applied to it. It has to be hidden when something
     ''' must appear over it.
     ''' </summary>
-    Friend WithEvents webCommunity As System.Windows.Controls.WebBrowser
 
 
     'Symbol Library window
-    Friend WithEvents panelSymbolLibraryAutomobiles As Windows.Controls.StackPanel
-    Friend WithEvents panelSymbolLibraryPergolas As Windows.Controls.StackPanel
 
     'Miscellaneous Symbols
-    Friend WithEvents panelSymbolLibraryMiscellaneous As Windows.Controls.StackPanel
 
     'Boats
-    Friend WithEvents panelSymbolLibraryBoats As Windows.Controls.StackPanel
 
     'Kitchens
-    Friend WithEvents panelSymbolLibraryKitchens As Windows.Controls.StackPanel
 
     'Signs
-    Friend WithEvents panelSymbolLibrarySigns As Windows.Controls.StackPanel
 
     'Furniture
-    Friend WithEvents panelSymbolLibraryFurniture As Windows.Controls.StackPanel
 
     'Pools
-    Friend WithEvents panelSymbolLibraryPools As Windows.Controls.StackPanel
 
     'Arrow Symbols
-    Friend WithEvents panelSymbolLibraryArrows As Windows.Controls.StackPanel
 
     'Document Toolbar Window
-    Friend WithEvents tabSheets As Windows.Controls.TabControl
 
 #End Region
 

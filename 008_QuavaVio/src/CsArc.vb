@@ -247,7 +247,7 @@ Public Class CsArc
         lineHitPointPen.DashStyle = DashStyles.Solid
         If Path.StrokeContains(lineHitPointPen, hitPoint, 0.001, ToleranceType.Relative) = True Then
             Return True
-        ElseIf Not Me.Fill.Type = CsFillType.NoFill Then
+        ElseIf Not Me.Fill.Type = CsFillType.None Then
             If Path.FillContains(hitPoint, 0.001, ToleranceType.Relative) = True Then
                 Return True
             Else
@@ -641,7 +641,7 @@ Public Class CsArc
                     ' With a fill the figure becomes a pie slice (centre to start, the arc, then
                     ' back to the centre), so both the fill and FillContains cover the wedge.
                     ' Without a fill only the open arc is built.
-                    If Not Me.Fill.Type = CsFillType.NoFill Then
+                    If Not Me.Fill.Type = CsFillType.None Then
                         pathFigure.StartPoint = Me.centerPoint
                         Dim line As New LineSegment
                         line.Point = Me.startPoint
@@ -662,7 +662,7 @@ Public Class CsArc
                         arcPath.IsLargeArc = False
                     End If
                     pathFigure.Segments.Add(arcPath)
-                    If Not Me.Fill.Type = CsFillType.NoFill Then
+                    If Not Me.Fill.Type = CsFillType.None Then
                         Dim line As New LineSegment
                         line.Point = Me.centerPoint
                         pathFigure.Segments.Add(line)
@@ -776,13 +776,13 @@ Public Class CsArc
         ' GDI+ takes the start angle and sweep in degrees. A fill adds lines to and from the
         ' centre, so the printed fill is the same pie slice as on screen.
         If Me.Angle < 360 Then
-            If Not Me.Fill.Type = CsFillType.NoFill Then
+            If Not Me.Fill.Type = CsFillType.None Then
                 gdiPath.AddLine(convPoint(Me.centerPoint), convPoint(Me.startPoint))
             End If
             ' A failing AddArc is ignored so the fill, outline and data object still print.
             Try
                 gdiPath.AddArc(New RectangleF(Me.centerPoint.X - Me.Radius, Me.centerPoint.Y - Me.Radius, Me.Radius * 2, Me.Radius * 2), StartAngle, Angle)
-                If Not Me.Fill.Type = CsFillType.NoFill Then
+                If Not Me.Fill.Type = CsFillType.None Then
                     gdiPath.AddLine(convPoint(Me.endPoint), convPoint(Me.centerPoint))
                 End If
             Catch ex As Exception
@@ -794,8 +794,8 @@ Public Class CsArc
         End If
         setEntityBrushAndPen(Me, fillBrush, linehitpointpen, CsUpdateType.Redraw)
 
-        Dim gdiFill As Drawing.Brush = convBrush(fillBrush, Me)
-        Dim gdiPen As Drawing.Pen = convPen(linehitpointpen)
+        Dim gdiFill As System.Drawing.Brush = convBrush(fillBrush, Me)
+        Dim gdiPen As System.Drawing.Pen = convPen(linehitpointpen)
         If Me.Document.ShowFills = False Then gdiFill = Nothing
         If Not gdiFill Is Nothing Then
             ' A path gradient is painted by FillPathWithPathGradient, and FillPath still runs

@@ -285,7 +285,7 @@ Partial Public Class CsArea
         bw.Write(Me.IncludeInLegend4)
         bw.Write(Me.IncludeInLegend5)
     End Sub
-    Friend Overloads Overrides Sub Update(ByRef dc As System.Windows.Media.DrawingContext, ByVal UpdateType As modMain.CsUpdateType)
+    Friend Overloads Overrides Sub Update(ByRef dc As System.Windows.Media.DrawingContext, ByVal UpdateType As CsUpdateType)
 
     End Sub
     Public Overrides Sub PrintGDIPlus(ByRef g As System.Drawing.Graphics)

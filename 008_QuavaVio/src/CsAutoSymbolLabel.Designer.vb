@@ -91,7 +91,7 @@ Partial Class CsAutoSymbolLabel
         'SfPanel2
         '
         Me.SfPanel2.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidBrush
+        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel2.BodyBackgroundGradientEndColor = System.Drawing.Color.Silver
         Me.SfPanel2.BodyBackgroundGradientStartColor = System.Drawing.SystemColors.Control
         Me.SfPanel2.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -107,7 +107,7 @@ Partial Class CsAutoSymbolLabel
         Me.SfPanel2.Controls.Add(Me.cmbSelectionType)
         Me.SfPanel2.Controls.Add(Me.Label3)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradientBrush
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -258,7 +258,7 @@ Partial Class CsAutoSymbolLabel
         'SfPanel3
         '
         Me.SfPanel3.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidBrush
+        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel3.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel3.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel3.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -280,7 +280,7 @@ Partial Class CsAutoSymbolLabel
         Me.SfPanel3.Controls.Add(Me.cmbDescriptionType)
         Me.SfPanel3.Controls.Add(Me.Label6)
         Me.SfPanel3.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradientBrush
+        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel3.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -402,7 +402,7 @@ Partial Class CsAutoSymbolLabel
         'SfPanel1
         '
         Me.SfPanel1.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidBrush
+        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel1.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -421,7 +421,7 @@ Partial Class CsAutoSymbolLabel
         Me.SfPanel1.Controls.Add(Me.cmbFont)
         Me.SfPanel1.Controls.Add(Me.Label1)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradientBrush
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

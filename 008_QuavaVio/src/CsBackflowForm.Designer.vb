@@ -51,7 +51,7 @@ Partial Class CsBackflowForm
         'SfPanel2
         '
         Me.SfPanel2.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel2.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -65,7 +65,7 @@ Partial Class CsBackflowForm
         Me.SfPanel2.Controls.Add(Me.chkShowFlowLoss)
         Me.SfPanel2.Controls.Add(Me.lvMain)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -131,7 +131,7 @@ Partial Class CsBackflowForm
         'sfPanelProperties
         '
         Me.sfPanelProperties.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelProperties.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelProperties.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelProperties.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelProperties.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelProperties.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -151,7 +151,7 @@ Partial Class CsBackflowForm
         Me.sfPanelProperties.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.sfPanelProperties.Enabled = False
         Me.sfPanelProperties.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.sfPanelProperties.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.sfPanelProperties.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelProperties.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelProperties.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelProperties.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -267,7 +267,7 @@ Partial Class CsBackflowForm
         'SfPanel1
         '
         Me.SfPanel1.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel1.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -283,7 +283,7 @@ Partial Class CsBackflowForm
         Me.SfPanel1.Controls.Add(Me.cmbManufacturers)
         Me.SfPanel1.Controls.Add(Me.Label2)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -198,7 +198,7 @@ Public Class CsBackflowForm
                     newBackflow.SymbolReference = sym
                     sym.Color.Inherited = False
                     sym.Color.Color = newBackflow.Color
-                    sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(Device.Backflow))
+                    sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsBackflow))
                     csApp.ActiveDocument.ClearCurrentEntity()
                     ' This flag is True only while CurrEntity and Mode are assigned.
                     csApp.ActiveDocument.CancelCurrEntityClear = True

@@ -103,8 +103,6 @@ Public Class CsBoundary
                             Case CsDataObjectType.CsDripTubing
                                 Dim t As CsDripTubing = sEntity.DataObject
                                 If t.Type = CsDripTubingType.SingleLine Then useEntity = False
-                            Case CsDataObjectType.CsPoint
-                                useEntity = False
                         End Select
                     End If
                     If useEntity Then

@@ -88,9 +88,9 @@ Public Class CsCommandLineUtility
             _isEditing = value
 
             If _isEditing = True Then
-                tbox.Style = My.Application.FindResource("CommandLineTextboxEditing")
+                tbox.Style = Application.Current.FindResource("CommandLineTextboxEditing")
             Else
-                tbox.Style = My.Application.FindResource("CommandLineTextboxNotEditing")
+                tbox.Style = Application.Current.FindResource("CommandLineTextboxNotEditing")
             End If
         End Set
     End Property
@@ -263,11 +263,11 @@ Public Class CsCommandLineUtility
 
 
                     If cmdLineNewPointValue.HasValue Then
-                        tbox.Style = My.Application.FindResource("CommandLineTextboxEditing")
+                        tbox.Style = Application.Current.FindResource("CommandLineTextboxEditing")
                         csApp.ActiveDocument.processLeftMouseButtonMouseDown(cmdLineNewPointValue.Value, True)
                         Me.IsEditing = False
                     Else
-                        tbox.Style = My.Application.FindResource("CommandLineTextboxError")
+                        tbox.Style = Application.Current.FindResource("CommandLineTextboxError")
                     End If
 
                     e.Handled = True
@@ -276,7 +276,7 @@ Public Class CsCommandLineUtility
                 Case Key.Escape
                     Me.Text = lastText
                     Me.IsEditing = False
-                    tbox.Style = My.Application.FindResource("CommandLineTextboxEditing")
+                    tbox.Style = Application.Current.FindResource("CommandLineTextboxEditing")
                 Case Else
                     ' Other keys are marked handled only on KeyUp; their text has already gone
                     ' into the box.
@@ -296,9 +296,9 @@ Public Class CsCommandLineUtility
         If CBool(Me.IsEditing) Then
             Dim cmdLineVal As CsCommandLineValue = validateCommandLineTextBox(tbox.Text)
             If cmdLineVal IsNot Nothing Then
-                tbox.Style = My.Application.FindResource("CommandLineTextboxEditing")
+                tbox.Style = Application.Current.FindResource("CommandLineTextboxEditing")
             Else
-                tbox.Style = My.Application.FindResource("CommandLineTextboxError")
+                tbox.Style = Application.Current.FindResource("CommandLineTextboxError")
             End If
         End If
     End Sub

@@ -171,7 +171,7 @@ Partial Public Class CsDimension
                 SheetNumber = Document.ActiveSheetNumber
 
                 'depending on settings, place this object where the user tells us to
-                If csApp.Settings.DimPresetLayerPlacement = CsEnums.PresetLayerPlacement.UseLayer Then
+                If csApp.Settings.DimPresetLayerPlacement = CsDimAddToLayer.UseLayer Then
                     ' The preset layer is created when missing. An existing one is recolored
                     ' to the configured color whenever the two differ.
                     If Document.Layers.Contains(csApp.Settings.DimPresetLayerName) Then

@@ -354,7 +354,7 @@ Public Class CsDistribution
                                     t = ent.DataObject
                                     ' Unzoned tubing, or tubing with type None, is kept aside and
                                     ' later attached to any boundary it connects to.
-                                    If t.Type <> CsDripTubingType.None And t.ZoneId > 0 Then
+                                    If t.Type <> CsDripTubingType.SingleLine And t.ZoneId > 0 Then
                                         Try
                                             dripZones.Add(t.ZoneId, CStr(t.ZoneId))
                                         Catch ex As Exception

@@ -103,7 +103,7 @@ Partial Class CsDrainageCalculations
         Me.SfPanel2.Controls.Add(Me.SfPanel1)
         Me.SfPanel2.Controls.Add(Me.SfPanel3)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Left
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -171,7 +171,7 @@ Partial Class CsDrainageCalculations
         Me.SfPanel1.Controls.Add(Me.btnAddArea)
         Me.SfPanel1.Controls.Add(Me.btnRenameArea)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -271,7 +271,7 @@ Partial Class CsDrainageCalculations
         Me.SfPanel3.Controls.Add(Me.btnBreakAreas)
         Me.SfPanel3.Controls.Add(Me.btnCombineAreas)
         Me.SfPanel3.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel3.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -365,7 +365,7 @@ Partial Class CsDrainageCalculations
         Me.sfPanelAreaProperties.Controls.Add(Me.Label8)
         Me.sfPanelAreaProperties.Controls.Add(Me.Label2)
         Me.sfPanelAreaProperties.Dock = System.Windows.Forms.DockStyle.Top
-        Me.sfPanelAreaProperties.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.sfPanelAreaProperties.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelAreaProperties.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelAreaProperties.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelAreaProperties.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -541,7 +541,7 @@ Partial Class CsDrainageCalculations
         Me.SfPanel4.Controls.Add(Me.picRainfallMap)
         Me.SfPanel4.Controls.Add(Me.cmbMapType)
         Me.SfPanel4.Dock = System.Windows.Forms.DockStyle.Top
-        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel4.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

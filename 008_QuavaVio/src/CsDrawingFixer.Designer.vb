@@ -76,7 +76,7 @@ Partial Class CsDrawingFixer
         'SfPanel5
         '
         Me.SfPanel5.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel5.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel5.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel5.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel5.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel5.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -89,7 +89,7 @@ Partial Class CsDrawingFixer
         Me.SfPanel5.Collapsed = False
         Me.SfPanel5.Controls.Add(Me.lvAreas)
         Me.SfPanel5.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel5.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.SfPanel5.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel5.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel5.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel5.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -5,4 +5,5 @@ Public Enum CsDrawingLoadType
     Normal
     Template
     Backup
+    LoadSymbol
 End Enum

@@ -53,7 +53,7 @@ Partial Class CsEvalForm
         Me.SfPanel1.BodyBorderTopLeftRadius = 0.0R
         Me.SfPanel1.BodyBorderTopRightRadius = 0.0R
         Me.SfPanel1.Collapsed = False
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -92,7 +92,7 @@ Partial Class CsEvalForm
         Me.SfPanel2.BodyBorderTopLeftRadius = 0.0R
         Me.SfPanel2.BodyBorderTopRightRadius = 0.0R
         Me.SfPanel2.Collapsed = False
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -133,7 +133,7 @@ Partial Class CsEvalForm
         Me.SfPanel3.Collapsed = False
         Me.SfPanel3.Controls.Add(Me.lvMain)
         Me.SfPanel3.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel3.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -211,7 +211,7 @@ Partial Class CsEvalForm
         Me.SfPanel4.Controls.Add(Me.btnClose)
         Me.SfPanel4.Controls.Add(Me.Label1)
         Me.SfPanel4.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel4.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

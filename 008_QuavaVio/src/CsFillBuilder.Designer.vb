@@ -139,7 +139,7 @@ Partial Class CsFillBuilder
         'SfPanel1
         '
         Me.SfPanel1.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel1.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -158,7 +158,7 @@ Partial Class CsFillBuilder
         Me.SfPanel1.Controls.Add(Me.cmbRenderType)
         Me.SfPanel1.Controls.Add(Me.Label1)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -293,7 +293,7 @@ Partial Class CsFillBuilder
         'SfPanel4
         '
         Me.SfPanel4.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel4.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel4.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel4.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel4.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel4.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -305,7 +305,7 @@ Partial Class CsFillBuilder
         Me.SfPanel4.BodyBorderTopRightRadius = 0.0R
         Me.SfPanel4.Collapsed = False
         Me.SfPanel4.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel4.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -346,7 +346,7 @@ Partial Class CsFillBuilder
         'SfPanel3
         '
         Me.SfPanel3.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel3.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel3.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel3.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -363,7 +363,7 @@ Partial Class CsFillBuilder
         Me.SfPanel3.Controls.Add(Me.Label8)
         Me.SfPanel3.Controls.Add(Me.Label4)
         Me.SfPanel3.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel3.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel3.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -449,7 +449,7 @@ Partial Class CsFillBuilder
         'SfPanel5
         '
         Me.SfPanel5.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel5.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel5.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel5.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel5.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel5.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -471,7 +471,7 @@ Partial Class CsFillBuilder
         Me.SfPanel5.Controls.Add(Me.Label20)
         Me.SfPanel5.Controls.Add(Me.Label21)
         Me.SfPanel5.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel5.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel5.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel5.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel5.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel5.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -599,7 +599,7 @@ Partial Class CsFillBuilder
         'SfPanel6
         '
         Me.SfPanel6.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel6.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel6.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel6.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel6.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel6.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -621,7 +621,7 @@ Partial Class CsFillBuilder
         Me.SfPanel6.Controls.Add(Me.Label28)
         Me.SfPanel6.Controls.Add(Me.Label29)
         Me.SfPanel6.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel6.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel6.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel6.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel6.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel6.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -762,7 +762,7 @@ Partial Class CsFillBuilder
         'SfPanel7
         '
         Me.SfPanel7.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel7.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel7.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel7.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel7.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel7.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -789,7 +789,7 @@ Partial Class CsFillBuilder
         Me.SfPanel7.Controls.Add(Me.Label34)
         Me.SfPanel7.Controls.Add(Me.Label35)
         Me.SfPanel7.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel7.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel7.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel7.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel7.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel7.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -958,7 +958,7 @@ Partial Class CsFillBuilder
         'SfPanel9
         '
         Me.SfPanel9.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel9.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel9.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel9.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel9.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel9.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -977,7 +977,7 @@ Partial Class CsFillBuilder
         Me.SfPanel9.Controls.Add(Me.Label10)
         Me.SfPanel9.Controls.Add(Me.Label14)
         Me.SfPanel9.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel9.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel9.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel9.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel9.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel9.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -1105,7 +1105,7 @@ Partial Class CsFillBuilder
         'SfPanel8
         '
         Me.SfPanel8.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel8.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel8.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel8.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel8.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel8.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -1118,7 +1118,7 @@ Partial Class CsFillBuilder
         Me.SfPanel8.Collapsed = False
         Me.SfPanel8.Controls.Add(Me.Label6)
         Me.SfPanel8.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel8.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel8.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel8.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel8.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel8.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -1170,7 +1170,7 @@ Partial Class CsFillBuilder
         'SfPanel10
         '
         Me.SfPanel10.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel10.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel10.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel10.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel10.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel10.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -1183,7 +1183,7 @@ Partial Class CsFillBuilder
         Me.SfPanel10.Collapsed = False
         Me.SfPanel10.Controls.Add(Me.dgTemplates)
         Me.SfPanel10.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel10.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel10.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel10.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel10.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel10.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -1266,7 +1266,7 @@ Partial Class CsFillBuilder
         'SfPanel2
         '
         Me.SfPanel2.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel2.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -1279,7 +1279,7 @@ Partial Class CsFillBuilder
         Me.SfPanel2.Collapsed = False
         Me.SfPanel2.Controls.Add(Me.ElementHost)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Right
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -129,7 +129,7 @@ Partial Public Class CsFillBuilder
     ''' <summary>
     ''' Dim at class level makes the field Private.
     ''' </summary>
-    Dim pShowHideEntityOutline As Boolean
+    Dim pShowHideEntityOutline As Boolean = True
     Private pFormType As CsFillFormType
     ''' <summary>
     ''' WPF objects belong to the thread that creates them. This control must be constructed and

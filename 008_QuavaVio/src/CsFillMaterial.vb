@@ -199,7 +199,7 @@ Partial Public Class CsFillMaterial
         Return ReturnValue
     End Function
 
-    Friend Overloads Overrides Sub Update(ByRef dc As System.Windows.Media.DrawingContext, ByVal UpdateType As modMain.CsUpdateType)
+    Friend Overloads Overrides Sub Update(ByRef dc As System.Windows.Media.DrawingContext, ByVal UpdateType As CsUpdateType)
 
     End Sub
     Public Overrides Sub PrintGDIPlus(ByRef g As System.Drawing.Graphics)

@@ -93,7 +93,7 @@ Partial Class CsFixtureDatabase
         'sfPanelCategories
         '
         Me.sfPanelCategories.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelCategories.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelCategories.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelCategories.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelCategories.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelCategories.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -111,7 +111,7 @@ Partial Class CsFixtureDatabase
         Me.sfPanelCategories.Controls.Add(Me.Label1)
         Me.sfPanelCategories.Dock = System.Windows.Forms.DockStyle.Top
         Me.sfPanelCategories.Enabled = False
-        Me.sfPanelCategories.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.sfPanelCategories.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelCategories.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelCategories.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelCategories.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -329,7 +329,7 @@ Partial Class CsFixtureDatabase
         'sfPanelFixtures
         '
         Me.sfPanelFixtures.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelFixtures.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelFixtures.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelFixtures.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelFixtures.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelFixtures.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -345,7 +345,7 @@ Partial Class CsFixtureDatabase
         Me.sfPanelFixtures.Controls.Add(Me.btnDeleteBaseFixture)
         Me.sfPanelFixtures.Dock = System.Windows.Forms.DockStyle.Fill
         Me.sfPanelFixtures.Enabled = False
-        Me.sfPanelFixtures.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.sfPanelFixtures.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelFixtures.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelFixtures.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelFixtures.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -449,7 +449,7 @@ Partial Class CsFixtureDatabase
         'sfPanelFixtureConfigurations
         '
         Me.sfPanelFixtureConfigurations.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelFixtureConfigurations.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelFixtureConfigurations.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelFixtureConfigurations.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelFixtureConfigurations.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelFixtureConfigurations.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -466,7 +466,7 @@ Partial Class CsFixtureDatabase
         Me.sfPanelFixtureConfigurations.Controls.Add(Me.btnDeleteFixture)
         Me.sfPanelFixtureConfigurations.Dock = System.Windows.Forms.DockStyle.Fill
         Me.sfPanelFixtureConfigurations.Enabled = False
-        Me.sfPanelFixtureConfigurations.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.sfPanelFixtureConfigurations.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelFixtureConfigurations.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelFixtureConfigurations.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelFixtureConfigurations.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -617,7 +617,7 @@ Partial Class CsFixtureDatabase
         'sfPanelLamps
         '
         Me.sfPanelLamps.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelLamps.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelLamps.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelLamps.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelLamps.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelLamps.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -632,7 +632,7 @@ Partial Class CsFixtureDatabase
         Me.sfPanelLamps.Controls.Add(Me.btnAddLamp)
         Me.sfPanelLamps.Controls.Add(Me.btnDeleteLamp)
         Me.sfPanelLamps.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.sfPanelLamps.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.sfPanelLamps.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelLamps.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelLamps.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelLamps.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -797,7 +797,7 @@ Partial Class CsFixtureDatabase
         'sfPanelSymbol
         '
         Me.sfPanelSymbol.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelSymbol.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelSymbol.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelSymbol.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelSymbol.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelSymbol.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -814,7 +814,7 @@ Partial Class CsFixtureDatabase
         Me.sfPanelSymbol.Controls.Add(Me.Label5)
         Me.sfPanelSymbol.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.sfPanelSymbol.Enabled = False
-        Me.sfPanelSymbol.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.sfPanelSymbol.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelSymbol.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelSymbol.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelSymbol.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -899,7 +899,7 @@ Partial Class CsFixtureDatabase
         'SfPanel2
         '
         Me.SfPanel2.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel2.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -916,7 +916,7 @@ Partial Class CsFixtureDatabase
         Me.SfPanel2.Controls.Add(Me.btnDeleteManufacturer)
         Me.SfPanel2.Controls.Add(Me.btnAddManufacturer)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

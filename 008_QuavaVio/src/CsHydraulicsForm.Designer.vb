@@ -65,7 +65,7 @@ Partial Class CsHydraulicsForm
         Me.SfPanel2.Collapsed = False
         Me.SfPanel2.Controls.Add(Me.cmbOperationType)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientLinear
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -119,7 +119,7 @@ Partial Class CsHydraulicsForm
         Me.sfPanelMultiple.Controls.Add(Me.lvRunsets)
         Me.sfPanelMultiple.Controls.Add(Me.Panel1)
         Me.sfPanelMultiple.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.sfPanelMultiple.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientLinear
+        Me.sfPanelMultiple.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelMultiple.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelMultiple.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelMultiple.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -229,7 +229,7 @@ Partial Class CsHydraulicsForm
         Me.sfPanelSingle.Controls.Add(Me.cmbZone)
         Me.sfPanelSingle.Controls.Add(Me.Label5)
         Me.sfPanelSingle.Dock = System.Windows.Forms.DockStyle.Top
-        Me.sfPanelSingle.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientLinear
+        Me.sfPanelSingle.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelSingle.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelSingle.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelSingle.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -308,7 +308,7 @@ Partial Class CsHydraulicsForm
         Me.SfPanel1.Controls.Add(Me.cmbTransparency)
         Me.SfPanel1.Controls.Add(Me.Label1)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientLinear
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -471,9 +471,9 @@ Public Class CsHydraulicsForm
         ' RcSettings is set here so the calculation uses the current units, fitting loss and
         ' connection distance.
         If csApp.Units = CsUnits.English Then
-            RcSettings.UnitType = RcUnitType.rcENGLISH
+            RcSettings.UnitType = RcUnitType.Feet
         Else
-            RcSettings.UnitType = RcUnitType.rcMETRIC
+            RcSettings.UnitType = RcUnitType.Meters
         End If
         RcSettings.FittingLossPercent = csApp.Settings.FittingLossPercent
         RcSettings.PipeConnectionDistance = GetPipeConnectionDistance()

@@ -8,7 +8,7 @@ Public Class CsImageArrayWindow
     ''' These values round-trip through csApp.Settings, so renumbering them changes what saved
     ''' settings mean.
     ''' </summary>
-    Private Enum OrientationEnum
+    Friend Enum OrientationEnum
         Horizonal = 0
         Vertical = 1
     End Enum
@@ -35,7 +35,7 @@ Public Class CsImageArrayWindow
         End Set
     End Property
 
-    Private Enum HorizontalAlignmentEnum
+    Friend Enum HorizontalAlignmentEnum
         Left = 0
         Center = 1
         Right = 2
@@ -64,7 +64,7 @@ Public Class CsImageArrayWindow
         End Set
     End Property
 
-    Private Enum VerticalAlignmentEnum
+    Friend Enum VerticalAlignmentEnum
         Top = 0
         Center = 1
         Bottom = 2

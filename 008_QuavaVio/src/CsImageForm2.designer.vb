@@ -166,7 +166,7 @@ Partial Class CsImageForm2
         'SfPanelPreview
         '
         Me.SfPanelPreview.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanelPreview.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanelPreview.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanelPreview.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanelPreview.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanelPreview.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -189,7 +189,7 @@ Partial Class CsImageForm2
         Me.SfPanelPreview.Controls.Add(Me.panelMenu)
         Me.SfPanelPreview.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SfPanelPreview.Font = New System.Drawing.Font("Segoe UI", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.SfPanelPreview.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanelPreview.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanelPreview.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanelPreview.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanelPreview.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -364,7 +364,7 @@ Partial Class CsImageForm2
         'sfPanelSettings
         '
         Me.sfPanelSettings.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelSettings.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelSettings.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelSettings.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelSettings.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelSettings.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -378,7 +378,7 @@ Partial Class CsImageForm2
         Me.sfPanelSettings.Controls.Add(Me.lblBackground)
         Me.sfPanelSettings.Controls.Add(Me.panelSettings)
         Me.sfPanelSettings.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.sfPanelSettings.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.sfPanelSettings.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelSettings.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelSettings.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelSettings.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -635,7 +635,7 @@ Partial Class CsImageForm2
         'sfPanelCrop
         '
         Me.sfPanelCrop.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelCrop.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelCrop.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelCrop.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelCrop.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelCrop.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -659,7 +659,7 @@ Partial Class CsImageForm2
         Me.sfPanelCrop.Controls.Add(Me.btnCropApply)
         Me.sfPanelCrop.Controls.Add(Me.btnCropCancel)
         Me.sfPanelCrop.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.sfPanelCrop.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.sfPanelCrop.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelCrop.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelCrop.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelCrop.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -811,7 +811,7 @@ Partial Class CsImageForm2
         'sfPanelResize
         '
         Me.sfPanelResize.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelResize.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelResize.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelResize.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelResize.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelResize.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -835,7 +835,7 @@ Partial Class CsImageForm2
         Me.sfPanelResize.Controls.Add(Me.Label8)
         Me.sfPanelResize.Controls.Add(Me.Label9)
         Me.sfPanelResize.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.sfPanelResize.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.sfPanelResize.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelResize.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.sfPanelResize.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.sfPanelResize.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -1,7 +1,6 @@
 Imports System.Windows
 Imports System.Windows.Forms
 Imports System.Windows.Media
-Imports WW
 
 ''' <summary>
 ''' This side panel lists transformer and zone results, marks disconnected wires, fixtures and nodes

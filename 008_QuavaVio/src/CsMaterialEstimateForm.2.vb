@@ -4,12 +4,6 @@ Partial Public Class CsMaterialEstimateForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Field initializers run before the body of New, so this viewer already exists before
-    ''' InitializeComponent creates the form's controls.
-    ''' </summary>
-    Private reportViewer As New ReportViewer()
-
-    ''' <summary>
     ''' Every WithEvents field stays Nothing until InitializeComponent returns, so no control may be
     ''' used before this call.
     ''' </summary>

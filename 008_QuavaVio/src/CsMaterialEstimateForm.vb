@@ -89,6 +89,6 @@ Partial Public Class CsMaterialEstimateForm
     ''' handler from the old object to the new one. Setting it to Nothing detaches them, so no
     ''' handler runs for a viewer that is no longer held here.
     ''' </summary>
-    Dim WithEvents reportViewer As GalnoVik.ReportViewer
+    Private WithEvents reportViewer As New GalnoVik.ReportViewer
 
 End Class

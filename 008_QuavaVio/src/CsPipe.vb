@@ -819,10 +819,10 @@ Public Class CsPipe
 
             Dim labelColor As System.Drawing.Color
             If ParentEntity.Selected = False Then
-                g.DrawLine(New System.Drawing.Pen(convColor(ParentEntity.Document.DocumentSettings.PipeLeaderColor), convFeetToUnits(ParentEntity.Document.DocumentSettings.PipeLeaderThickness)), pTemp.X, pTemp.Y, lblEndPoint.X, lblEndPoint.Y)
+                g.DrawLine(New System.Drawing.Pen(convColor(ParentEntity.Document.DocumentSettings.PipeLeaderColor), convFeetToUnits(ParentEntity.Document.DocumentSettings.PipeLeaderThickness)), CSng(pTemp.X), CSng(pTemp.Y), CSng(lblEndPoint.X), CSng(lblEndPoint.Y))
                 labelColor = convColor(ParentEntity.Document.DocumentSettings.PipeLabelColor)
             Else
-                g.DrawLine(New System.Drawing.Pen(convColor(selColorColor), convFeetToUnits(ParentEntity.Document.DocumentSettings.PipeLeaderThickness)), pTemp.X, pTemp.Y, lblEndPoint.X, lblEndPoint.Y)
+                g.DrawLine(New System.Drawing.Pen(convColor(selColorColor), convFeetToUnits(ParentEntity.Document.DocumentSettings.PipeLeaderThickness)), CSng(pTemp.X), CSng(pTemp.Y), CSng(lblEndPoint.X), CSng(lblEndPoint.Y))
                 labelColor = convColor(selColorColor)
             End If
             Dim Label_Alignment As CsTextAlignment

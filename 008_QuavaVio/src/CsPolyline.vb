@@ -448,7 +448,7 @@ Public Class CsPolyline
                 If Not DataObject Is Nothing Then
                     If DataObject.ObjectType = CsDataObjectType.CsDripTubing Then
                         Dim dt As CsDripTubing = DataObject
-                        If dt.Type <> CsDripTubingType.Line Then
+                        If dt.Type <> CsDripTubingType.SingleLine Then
                             If Path.FillContains(hitPoint, 0.001, Windows.Media.ToleranceType.Relative) Then
                                 Return True
                             End If

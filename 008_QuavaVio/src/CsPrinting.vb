@@ -227,7 +227,7 @@ Public Class CsPrintingGDIPlus
         ' BorderThickness is always read as millimetres, whatever PaperUnits is, and is turned
         ' into drawing units so the pen width survives PageScale.
         lineWidth = scaleOutput * convMmToInches(doc.ActiveSheet.Paper.BorderThickness)
-        e.Graphics.DrawRectangle(New System.Drawing.Pen(Drawing.Color.Black, lineWidth), doc.ActiveSheet.Offset.X, doc.ActiveSheet.Offset.Y, doc.ActiveSheet.Paper.BorderBounds.Width, doc.ActiveSheet.Paper.BorderBounds.Height)
+        e.Graphics.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black, lineWidth), CSng(doc.ActiveSheet.Offset.X), CSng(doc.ActiveSheet.Offset.Y), CSng(doc.ActiveSheet.Paper.BorderBounds.Width), CSng(doc.ActiveSheet.Paper.BorderBounds.Height))
 
     End Sub
 
@@ -282,7 +282,7 @@ Public Class CsPrintingGDIPlus
         printFlattenedGdi(e.Graphics)
 
         lineWidth = scaleOutput * convMmToInches(doc.ActiveSheet.Paper.BorderThickness)
-        e.Graphics.DrawRectangle(New System.Drawing.Pen(Drawing.Color.Black, lineWidth), doc.ActiveSheet.Offset.X, doc.ActiveSheet.Offset.Y, doc.ActiveSheet.Paper.BorderBounds.Width, -doc.ActiveSheet.Paper.BorderBounds.Height)
+        e.Graphics.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black, lineWidth), CSng(doc.ActiveSheet.Offset.X), CSng(doc.ActiveSheet.Offset.Y), CSng(doc.ActiveSheet.Paper.BorderBounds.Width), CSng(-doc.ActiveSheet.Paper.BorderBounds.Height))
 
     End Sub
 
@@ -360,7 +360,7 @@ Public Class CsPrintingGDIPlus
                 Dim draw_bmp As Bitmap
                 ' The PNG round trip turns the WPF bitmap into a System.Drawing bitmap that GDI+
                 ' can draw.
-                draw_bmp = CType(Drawing.Image.FromStream(stream), Bitmap)
+                draw_bmp = CType(System.Drawing.Image.FromStream(stream), Bitmap)
                 stream.Close()
 
                 Dim xD As Double = x
@@ -443,7 +443,7 @@ Public Class CsPrintingGDIPlus
         Dim text As String
         Dim font As Font
         ' Alpha 30 of 255 gives black at about 12% opacity.
-        Dim waterMarkColor As Drawing.Color = Drawing.Color.FromArgb(30, 0, 0, 0)
+        Dim waterMarkColor As System.Drawing.Color = System.Drawing.Color.FromArgb(30, 0, 0, 0)
         Dim textSize As SizeF
         Dim textOutlinePoint As PointF = New PointF
         Dim matrix As System.Drawing.Drawing2D.Matrix = New System.Drawing.Drawing2D.Matrix

@@ -1,4 +1,3 @@
-Imports WW.Cad.Model
 Imports QuavaVio.App.CsAddIn.DataObject
 
 Partial Public Class CsQuickSelect
@@ -271,13 +270,6 @@ Partial Public Class CsQuickSelect
 
                     Case CsDataObjectType.CsMiscLandscape
                         hasLandscape = True
-
-                    ' These data object types are recognized but never offered as a kind.
-                    Case CsDataObjectType.CsMiscPlumbing
-
-                    Case CsDataObjectType.CsController
-
-                    Case CsDataObjectType.CsFitting
 
                 End Select
 

@@ -159,9 +159,7 @@ Partial Public Class CsQuickSelect
                             End If
 
                         Case "Line Style"
-                            ' This compares references, so a separate line style object with the
-                            ' same settings does not match.
-                            If (ValueOperator = CsValueOperator.Equals And ent.LineStyle Is valueLineStyle) Or (ValueOperator = CsValueOperator.NotEquals And ent.LineStyle IsNot valueLineStyle) Then
+                            If (ValueOperator = CsValueOperator.Equals And ent.LineStyle = valueLineStyle) Or (ValueOperator = CsValueOperator.NotEquals And ent.LineStyle <> valueLineStyle) Then
                                 entSelect.Add(ent)
                             End If
 

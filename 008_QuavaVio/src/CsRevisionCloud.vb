@@ -400,7 +400,7 @@ Public Class CsRevisionCloud
                 If Me.DataObject IsNot Nothing Then
                     If Me.DataObject.ObjectType = CsDataObjectType.CsDripTubing Then
                         Dim tempDripTubing As CsDripTubing = Me.DataObject
-                        If tempDripTubing.Type <> CsDripTubing.CsDripTubingType.NoFlow Then
+                        If tempDripTubing.Type <> CsDripTubingType.Boundary Then
                             If Me.Path.FillContains(hitPoint, 0.001, System.Windows.Media.ToleranceType.Relative) Then
                                 Return True
                             End If

@@ -52,7 +52,7 @@ Partial Class CsRunsetEditor
         Me.SfPanel4.Collapsed = False
         Me.SfPanel4.Controls.Add(Me.lvZones)
         Me.SfPanel4.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.GradientVertical
+        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel4.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(170, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(CType(CType(90, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(200, Byte), Integer))
         Me.SfPanel4.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -1273,15 +1273,5 @@ Partial Public Class CsSettings
       End Set
    End Property
 
-   ''' <summary>
-   ''' There is no setter, so nothing here ever adds to changedProperties. Color is a structure, so
-   ''' the caller receives a copy. Changing its channels leaves pWireAutoColor untouched and records
-   ''' nothing.
-   ''' </summary>
-   Public ReadOnly Property WireAutoColor(ByVal index As Integer) As Color
-      Get
-         Return pWireAutoColor(index)
-      End Get
-   End Property
 
 End Class

@@ -149,7 +149,7 @@ Partial Public Class CsSettings
         'sleeving default pipe settings
         SleevingPipeCategory = LoadPreloadedSetting("SleevingPipeCategory", "")
         SleevingPipe = LoadPreloadedSetting("SleevingPipe", "")
-        SleevingFillType = LoadPreloadedSetting("SleevingFillType", CsFillType.ftHatch)
+        SleevingFillType = LoadPreloadedSetting("SleevingFillType", CsFillType.Hatch)
         ' Color.FromArgb takes alpha first, then R, G and B. The default alpha of 255 makes these
         ' sleeving colours fully opaque.
         SleevingFillSolidColor = Color.FromArgb(LoadPreloadedSetting("SleevingFillSolidColor-A", 255), LoadPreloadedSetting("SleevingFillSolidColor-R", 0), LoadPreloadedSetting("SleevingFillSolidColor-G", 0), LoadPreloadedSetting("SleevingFillSolidColor-B", 0))
@@ -174,7 +174,7 @@ Partial Public Class CsSettings
         PressureVariance = LoadPreloadedSetting("PressureVariance", 10)
 
         'pipe label type
-        PipeLabelLocationType = LoadPreloadedSetting("PipeLabelLocationType", CsPipeLabelLocationType.StartPoint)
+        PipeLabelLocationType = LoadPreloadedSetting("PipeLabelLocationType", CsPipeLabelLocationType.Transitions)
 
         'auto color defaults
         AutoColorPipe = LoadPreloadedSetting("AutoColorPipe", "True")
@@ -200,9 +200,9 @@ Partial Public Class CsSettings
         'landscape
         LastPlantCategory = LoadPreloadedSetting("LastPlantCategory", "")
         LastPlant = LoadPreloadedSetting("LastPlant", "")
-        PlantNameType = LoadPreloadedSetting("PlantNameType", CsPlantNameType.ptLatinName)
-        ReportPlantNameType = LoadPreloadedSetting("ReportPlantNameType", CsReportPlantNameType.rptLatinName)
-        QuantityLabelNameType = LoadPreloadedSetting("QuantityLabelNameType", CsQuantityLabelNameType.qltCommonName)
+        PlantNameType = LoadPreloadedSetting("PlantNameType", CsPlantNameType.Botanical)
+        ReportPlantNameType = LoadPreloadedSetting("ReportPlantNameType", CsReportPlantNameType.Botanical)
+        QuantityLabelNameType = LoadPreloadedSetting("QuantityLabelNameType", CsQuantityLabelNameType.Common)
         LastPlantPalette = LoadPreloadedSetting("LastPlantPalette", "")
         PlantSizeAddDeleteType = LoadPreloadedSetting("PlantSizeAddDeleteType", 0)
         PlantFilterType = LoadPreloadedSetting("PlantFilterType", 0)
@@ -220,7 +220,7 @@ Partial Public Class CsSettings
         LastTransformer = LoadPreloadedSetting("LastTransformer", "")
         LightingCalcSizeWire = LoadPreloadedSetting("LightingCalcSizeWire", True)
 
-        LightingLabelLocationType = LoadPreloadedSetting("LightingLabelLocationType", CsWireLabelLocationType.StartPoint)
+        LightingLabelLocationType = LoadPreloadedSetting("LightingLabelLocationType", CsWireLabelLocationType.Transitions)
         LightingCalcMaximumAllowableVoltageDrop = LoadPreloadedSetting("LightingCalcMaximumAllowableVoltageDrop", 1.68)
         WireConnectionDistance = LoadPreloadedSetting("WireConnectionDistance", 1)
         LightingMarkersVisible = LoadPreloadedSetting("LightingMarkersVisible", True)
@@ -270,10 +270,10 @@ Partial Public Class CsSettings
         FillHideEntityOutline = LoadPreloadedSetting("FillHideEntityOutline", False)
 
         'leader defaults
-        LeaderType = LoadPreloadedSetting("LeaderType", CsLeaderType.Curve)
+        LeaderType = LoadPreloadedSetting("LeaderType", CsLeaderType.Arrow)
         LeaderExtend = LoadPreloadedSetting("LeaderExtend", CsLeaderExtendType.ByObject)
         LeaderTextFont = LoadPreloadedSetting("LeaderTextFont", "Arial")
-        LeaderTextAlignment = LoadPreloadedSetting("LeaderTextAlignment", CsLeaderAlignment.eaLeft)
+        LeaderTextAlignment = LoadPreloadedSetting("LeaderTextAlignment", CsLeaderAlignment.Bottom)
         LeaderTextBold = LoadPreloadedSetting("LeaderTextBold", False)
         LeaderTextItalic = LoadPreloadedSetting("LeaderTextItalic", False)
         ' text defaults
@@ -289,7 +289,7 @@ Partial Public Class CsSettings
         LastDrawing3 = LoadPreloadedSetting("LastDrawing3", "")
         LastDrawing4 = LoadPreloadedSetting("LastDrawing4", "")
         'image defaults
-        ImageType = LoadPreloadedSetting("ImageType", CsImageType.itFitToSize)
+        ImageType = LoadPreloadedSetting("ImageType", CsImageType.Background)
         ' Rotation is the WPF imaging enum from System.Windows.Media.Imaging, which is why that
         ' namespace is imported.
         ImageRotation = LoadPreloadedSetting("ImageRotation", Rotation.Rotate0)
@@ -297,12 +297,12 @@ Partial Public Class CsSettings
         ImageFitSize = LoadPreloadedSetting("ImageFitSize", 10)
         ImageFitType = LoadPreloadedSetting("ImageFitType", 0)
         ImageEmbed = LoadPreloadedSetting("ImageEmbed", False)
-        ImagePreviewSize = LoadPreloadedSetting("ImagePreviewSize", ImageSize.Small)
-        ImageManagementPreviewSize = LoadPreloadedSetting("ImageManagementPreviewSize", ImageSize.Small)
+        ImagePreviewSize = LoadPreloadedSetting("ImagePreviewSize", CsThumbnailImage.CsThumbnailImageSize.Small)
+        ImageManagementPreviewSize = LoadPreloadedSetting("ImageManagementPreviewSize", CsThumbnailImage.CsThumbnailImageSize.Small)
         PdfExportDpi = LoadPreloadedSetting("PdfExportDpi", 4)
-        ImageArrayOrientation = LoadPreloadedSetting("ImageArrayOrientation", CPlacementType.Vertical)
-        ImageArrayHorizontalAlignment = LoadPreloadedSetting("ImageArrayHorizontalAlignment", ImageArrayHorizontalAlignmentType.Left)
-        ImageArrayVerticalAlignment = LoadPreloadedSetting("ImageArrayVerticalAlignment", ImageArrayVerticalAlignmentType.Bottom)
+        ImageArrayOrientation = LoadPreloadedSetting("ImageArrayOrientation", CsImageArrayWindow.OrientationEnum.Vertical)
+        ImageArrayHorizontalAlignment = LoadPreloadedSetting("ImageArrayHorizontalAlignment", CsImageArrayWindow.HorizontalAlignmentEnum.Left)
+        ImageArrayVerticalAlignment = LoadPreloadedSetting("ImageArrayVerticalAlignment", CsImageArrayWindow.VerticalAlignmentEnum.Bottom)
         ImageArraySpacing = LoadPreloadedSetting("ImageArraySpacing", 1)
         ImageArrayMaxSize = LoadPreloadedSetting("ImageArrayMaxSize", 10)
         ImageArrayMaxSizeSide = LoadPreloadedSetting("ImageArrayMaxSizeSide", ImageArrayMaxSizeSideType.Height)
@@ -319,7 +319,7 @@ Partial Public Class CsSettings
         LegendTextColor = Color.FromRgb(LoadPreloadedSetting("LegendTextColor-R", 0), LoadPreloadedSetting("LegendTextColor-G", 0), LoadPreloadedSetting("LegendTextColor-B", 0))
         LegendHeaderBackColor = Color.FromRgb(LoadPreloadedSetting("LegendHeaderBackColor-R", 200), LoadPreloadedSetting("LegendHeaderBackColor-G", 225), LoadPreloadedSetting("LegendHeaderBackColor-B", 225))
         LegendHeaderTextColor = Color.FromRgb(LoadPreloadedSetting("LegendTextColor-R", 0), LoadPreloadedSetting("LegendTextColor-G", 0), LoadPreloadedSetting("LegendTextColor-B", 0))
-        LegendGrid = LoadPreloadedSetting("LegendGrid", Dg3.Grid3.CsGrid3Borders.Box)
+        LegendGrid = LoadPreloadedSetting("LegendGrid", CsGridVisibility.GridOn)
         LegendGridColor = Color.FromRgb(LoadPreloadedSetting("LegendGridColor-R", 0), LoadPreloadedSetting("LegendGridColor-G", 0), LoadPreloadedSetting("LegendGridColor-B", 0))
         LegendShowQuantity = LoadPreloadedSetting("LegendShowQuantity", True)
         LegendShowPartNumber = LoadPreloadedSetting("LegendShowPartNumber", True)
@@ -330,7 +330,7 @@ Partial Public Class CsSettings
         TableTextColor = Color.FromRgb(LoadPreloadedSetting("TableTextColor-R", 0), LoadPreloadedSetting("TableTextColor-G", 0), LoadPreloadedSetting("TableTextColor-B", 0))
         TableHeaderBackColor = Color.FromRgb(LoadPreloadedSetting("TableHeaderBackColor-R", 200), LoadPreloadedSetting("TableHeaderBackColor-G", 225), LoadPreloadedSetting("TableHeaderBackColor-B", 225))
         TableHeaderTextColor = Color.FromRgb(LoadPreloadedSetting("TableHeaderTextColor-R", 0), LoadPreloadedSetting("TableHeaderTextColor-G", 0), LoadPreloadedSetting("TableHeaderTextColor-B", 0))
-        TableGrid = LoadPreloadedSetting("TableGrid", Dg3.Grid3.CsGrid3Borders.Box)
+        TableGrid = LoadPreloadedSetting("TableGrid", CsGridVisibility.GridOn)
         TableGridColor = Color.FromRgb(LoadPreloadedSetting("TableGridColor-R", 0), LoadPreloadedSetting("TableGridColor-G", 0), LoadPreloadedSetting("TableGridColor-B", 0))
         LastIrrigationAccessoryCategory = LoadPreloadedSetting("LastIrrigationAccessoryCategory", "")
         LastIrrigationAccessoryManufacturer = LoadPreloadedSetting("LastIrrigationAccessoryManufacturer", "")
@@ -473,7 +473,7 @@ Partial Public Class CsSettings
         LastEquipmentSubType = LoadPreloadedSetting("LastEquipmentSubType", "")
         LastEquipmentSubType2 = LoadPreloadedSetting("LastEquipmentSubType2", "0")
 
-        LastTitleBlockOrientation = LoadPreloadedSetting("LastTitleBlockOrientation", CsTitleBlockOrientation.Landscape)
+        LastTitleBlockOrientation = LoadPreloadedSetting("LastTitleBlockOrientation", CsPaperOrientation.Landscape)
 
         ShadowVisible = LoadPreloadedSetting("ShadowVisible", True)
         ShadowOffset = LoadPreloadedSetting("ShadowOffset", 1)
@@ -517,8 +517,8 @@ Partial Public Class CsSettings
         DimPresetLayerPlacement = LoadPreloadedSetting("DimPresetLayerPlacement", CsDimAddToLayer.CsLayerBase)
         DimPresetLayerName = LoadPreloadedSetting("DimPresetLayerName", "Dimensions")
         DimPresetLayerColor = Color.FromRgb(LoadPreloadedSetting("DimPresetLayerColor-R", 150), LoadPreloadedSetting("DimPresetLayerColor-G", 151), LoadPreloadedSetting("DimPresetLayerColor-B", 197))
-        DimTextAlignment = LoadPreloadedSetting("DimTextAlignment", CsLeaderAlignment.eaMid)
-        DimArrowType = LoadPreloadedSetting("DimArrowType", CsDimension.CsArrowType.Open90)
+        DimTextAlignment = LoadPreloadedSetting("DimTextAlignment", CsLeaderAlignment.Middle)
+        DimArrowType = LoadPreloadedSetting("DimArrowType", CsDimension.CsArrowType.ArrowOpen)
         DimFeetPrecision = LoadPreloadedSetting("DimFeetPrecision", 0)
         DimMeterPrecision = LoadPreloadedSetting("DimMeterPrecision", 2)
         DimFont = LoadPreloadedSetting("DimFont", "Arial")
@@ -529,7 +529,7 @@ Partial Public Class CsSettings
         DimExtensionSnapDistance = LoadPreloadedSetting("DimExtensionSnapDistance", 5)
 
         ' chamfer/fillet tool defaults
-        ChamferType = LoadPreloadedSetting("ChamferType", CsChamferType.Distance)
+        ChamferType = LoadPreloadedSetting("ChamferType", CsFilletChamfer.CsFilletChamferType.Chamfer)
         ChamferDistance = LoadPreloadedSetting("ChamferDistance", 1)
         FilletRadius = LoadPreloadedSetting("FilletRadius", 1)
 

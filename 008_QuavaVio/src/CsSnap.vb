@@ -2086,7 +2086,7 @@ Class CsSnap
         Dim ptDistance, rAngle As Double
         result.Point = ToPoint
 
-        If Anchor.Visible And Not csApp.PolarSnap = CsPolarSnap.None Then
+        If Anchor.Visible And Not csApp.PolarSnap = CsPolarSnap.Off Then
             Select Case csApp.PolarSnap
                 Case CsPolarSnap.Degree15
                     rAngle = CInt(ptAngle / 15) * 15

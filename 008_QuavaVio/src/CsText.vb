@@ -1135,17 +1135,17 @@ Partial Friend Class CsText
     ''' Prints through the same steps as the screen, in the same order: align in glyph space, flip
     ''' Y, rotate about the origin, then move to the insertion point.
     ''' </summary>
-    Public Overrides Sub PrintGDIPlus(ByRef g As Drawing.Graphics)
-        Dim acPath As New Drawing.Drawing2D.GraphicsPath
+    Public Overrides Sub PrintGDIPlus(ByRef g As System.Drawing.Graphics)
+        Dim acPath As New System.Drawing.Drawing2D.GraphicsPath
 
         Dim pen1 As Windows.Media.Pen
         Dim brush1 As Windows.Media.Brush
-        Dim pen As Drawing.Pen
-        Dim brush As Drawing.Brush
+        Dim pen As System.Drawing.Pen
+        Dim brush As System.Drawing.Brush
         Dim p0, p2 As New PointF
-        Dim textFont As Drawing.FontFamily
+        Dim textFont As System.Drawing.FontFamily
         Dim style As Integer
-        Dim trans As New Drawing.Drawing2D.Matrix
+        Dim trans As New System.Drawing.Drawing2D.Matrix
         Dim rect, rect2 As New RectangleF
 
 
@@ -1172,7 +1172,7 @@ Partial Friend Class CsText
         'Create font
         Try
             ' A font family that GDI+ cannot create leaves this text out of the print.
-            textFont = New Drawing.FontFamily(Font)
+            textFont = New System.Drawing.FontFamily(Font)
         Catch ex As Exception
             Exit Sub
         End Try
@@ -1183,7 +1183,7 @@ Partial Friend Class CsText
 
         ' GenericTypographic leaves out the GDI+ padding, so GetBounds hugs the glyphs much as the
         ' screen geometry does.
-        acPath.AddString(Text, textFont, style, CSng(TextSize) * ts_factor, New PointF(0, 0), Drawing.StringFormat.GenericTypographic)
+        acPath.AddString(Text, textFont, style, CSng(TextSize) * ts_factor, New PointF(0, 0), System.Drawing.StringFormat.GenericTypographic)
 
 
         'Get Bounds
@@ -1232,13 +1232,13 @@ Partial Friend Class CsText
 
         ' The rotation about the origin must come before the final move so the text turns about
         ' its insertion point.
-        trans = New Drawing.Drawing2D.Matrix
+        trans = New System.Drawing.Drawing2D.Matrix
         trans.RotateAt(Rotation, New PointF(0, 0))
         acPath.Transform(trans)
 
 
         'Recenter
-        trans = New Drawing.Drawing2D.Matrix
+        trans = New System.Drawing.Drawing2D.Matrix
         trans.Translate(p0.X, -p0.Y)
         acPath.Transform(trans)
 
@@ -1248,22 +1248,22 @@ Partial Friend Class CsText
         pen = convPen(pen1)
 
         Dim b As Windows.Media.SolidColorBrush = pen1.Brush
-        g.FillPath(New Drawing.SolidBrush(Drawing.Color.FromArgb(b.Color.A, b.Color.R, b.Color.G, b.Color.B)), acPath)
+        g.FillPath(New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(b.Color.A, b.Color.R, b.Color.G, b.Color.B)), acPath)
 
     End Sub
 
-    Public Sub PrintGDIPlus_BACKUP(ByRef g As Drawing.Graphics)
+    Public Sub PrintGDIPlus_BACKUP(ByRef g As System.Drawing.Graphics)
         Dim textBounds As Rect
 
-        Dim acPath As New Drawing.Drawing2D.GraphicsPath
+        Dim acPath As New System.Drawing.Drawing2D.GraphicsPath
         Dim pen1 As Media.Pen
         Dim brush1 As Media.Brush
-        Dim pen As Drawing.Pen
-        Dim brush As Drawing.Brush
+        Dim pen As System.Drawing.Pen
+        Dim brush As System.Drawing.Brush
         Dim p As New PointF
-        Dim textFont As Drawing.FontFamily
+        Dim textFont As System.Drawing.FontFamily
         Dim style As Integer
-        Dim trans As New Drawing.Drawing2D.Matrix
+        Dim trans As New System.Drawing.Drawing2D.Matrix
         Dim rect, rect2 As New RectangleF
 
 
@@ -1283,8 +1283,8 @@ Partial Friend Class CsText
 
         textBounds = Bounds
         p = New PointF(0, 0)
-        textFont = New Drawing.FontFamily(Font)
-        trans = New Drawing.Drawing2D.Matrix()
+        textFont = New System.Drawing.FontFamily(Font)
+        trans = New System.Drawing.Drawing2D.Matrix()
         rect = New RectangleF(0, 0, 0, 0)
 
 
@@ -1296,7 +1296,7 @@ Partial Friend Class CsText
         p.Y = -p.Y
 
         'Create string
-        acPath.AddString(Text, textFont, style, TextSize, New PointF(0, 0), Drawing.StringFormat.GenericDefault)
+        acPath.AddString(Text, textFont, style, TextSize, New PointF(0, 0), System.Drawing.StringFormat.GenericDefault)
 
         'Get Bounds
         rect = acPath.GetBounds
@@ -1338,8 +1338,8 @@ Partial Friend Class CsText
         trans.Scale(1, -1)
 
 
-        acPath = New Drawing.Drawing2D.GraphicsPath
-        acPath.AddString(Text, textFont, style, TextSize, New PointF(0, 0), Drawing.StringFormat.GenericDefault)
+        acPath = New System.Drawing.Drawing2D.GraphicsPath
+        acPath.AddString(Text, textFont, style, TextSize, New PointF(0, 0), System.Drawing.StringFormat.GenericDefault)
         acPath.Transform(trans)
 
         setEntityBrushAndPen(Me, brush1, pen1, CsUpdateType.Redraw)
@@ -1347,7 +1347,7 @@ Partial Friend Class CsText
         pen = convPen(pen1)
 
         Dim b As Windows.Media.SolidColorBrush = pen1.Brush
-        g.FillPath(New Drawing.SolidBrush(Drawing.Color.FromArgb(b.Color.A, b.Color.R, b.Color.G, b.Color.B)), acPath)
+        g.FillPath(New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(b.Color.A, b.Color.R, b.Color.G, b.Color.B)), acPath)
 
 
     End Sub

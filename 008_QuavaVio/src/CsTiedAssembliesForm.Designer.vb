@@ -110,7 +110,7 @@ Partial Class CsTiedAssembliesForm
         'SfPanel2
         '
         Me.SfPanel2.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel2.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel2.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel2.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -123,7 +123,7 @@ Partial Class CsTiedAssembliesForm
         Me.SfPanel2.Collapsed = False
         Me.SfPanel2.Controls.Add(Me.lvAssignment)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -196,7 +196,7 @@ Partial Class CsTiedAssembliesForm
         'SfPanel1
         '
         Me.SfPanel1.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel1.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel1.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel1.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -209,7 +209,7 @@ Partial Class CsTiedAssembliesForm
         Me.SfPanel1.Collapsed = False
         Me.SfPanel1.Controls.Add(Me.lvTiedAssemblies)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Left
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -258,7 +258,7 @@ Partial Class CsTiedAssembliesForm
         'SfPanel3
         '
         Me.SfPanel3.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel3.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel3.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel3.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -272,7 +272,7 @@ Partial Class CsTiedAssembliesForm
         Me.SfPanel3.Controls.Add(Me.lvTiedAssemblySupplies)
         Me.SfPanel3.Controls.Add(Me.Panel3)
         Me.SfPanel3.Dock = System.Windows.Forms.DockStyle.Right
-        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel3.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel3.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel3.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -431,7 +431,7 @@ Partial Class CsTiedAssembliesForm
         'SfPanel5
         '
         Me.SfPanel5.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel5.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel5.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel5.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel5.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel5.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -444,7 +444,7 @@ Partial Class CsTiedAssembliesForm
         Me.SfPanel5.Collapsed = False
         Me.SfPanel5.Controls.Add(Me.lvSupplies)
         Me.SfPanel5.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel5.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel5.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel5.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel5.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel5.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -502,7 +502,7 @@ Partial Class CsTiedAssembliesForm
         'SfPanel4
         '
         Me.SfPanel4.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel4.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel4.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel4.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel4.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel4.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -524,7 +524,7 @@ Partial Class CsTiedAssembliesForm
         Me.SfPanel4.Controls.Add(Me.txtListPrice)
         Me.SfPanel4.Controls.Add(Me.Label60)
         Me.SfPanel4.Dock = System.Windows.Forms.DockStyle.Right
-        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Gradient
+        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel4.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel4.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel4.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -1,5 +1,4 @@
 Imports WW.Cad.Drawing
-Imports WW
 
 Public Class CsTotalFlowForm
     ''' <summary>

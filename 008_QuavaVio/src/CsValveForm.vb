@@ -195,7 +195,7 @@ Public Class CsValveForm
                     sym.Color.Color = valve.Color
                     ' The irrigation symbol scale is read from the Imperial setting and converted
                     ' from feet to drawing units.
-                    sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsUnits.Imperial))
+                    sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsValve))
                     csApp.ActiveDocument.ClearCurrentEntity()
                     ' The flag is raised only while CurrEntity and Mode are set, then lowered.
                     ' Keep both assignments between the two lines.

@@ -40,18 +40,12 @@ Partial Public Class CsApplication
 
 #Region "Variables - Toolbars"
 
-    Friend WithEvents tbMain As ToolBar
-    Friend WithEvents tbBtnNew As Button
-    Friend WithEvents tbBtnOpen As Button
     Friend WithEvents imgOpen As Image
     Friend WithEvents tbBtnSave As Button
-    Friend WithEvents tbBtnCopy As Button
     Friend WithEvents tbBtnCut As Button
     Friend WithEvents tbBtnPaste As Button
     Friend WithEvents tbBtnPasteContinuous As Button
     Friend WithEvents tbBtnPrint As Button
-    Friend WithEvents tbBtnUndo As Button
-    Friend WithEvents tbBtnRedo As Button
     Friend WithEvents tbBtnZoomPaper As Button
     Friend WithEvents tbBtnZoomExtents As Button
     Friend WithEvents tbBtnPageSetup As Button
@@ -60,8 +54,6 @@ Partial Public Class CsApplication
     Friend WithEvents tbBtnTitleBlock As Button
     Friend WithEvents tbBtnFill As Button
     Friend WithEvents tbBtnProperties As Button
-    Friend WithEvents tbProperties As ToolBar
-    Friend WithEvents canvasActiveLayer As Canvas
     Friend WithEvents menuProperties As Menu
     Friend WithEvents menuActiveColor As MenuItem
     Friend WithEvents menuActiveColorInherited As MenuItem

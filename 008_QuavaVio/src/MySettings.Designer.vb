@@ -1,3 +1,5 @@
+Namespace My
+
 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "17.1.0.0"), _
  Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
 Partial Friend NotInheritable Class MySettings
@@ -71,3 +73,15 @@ Partial Friend NotInheritable Class MySettings
         End Set
     End Property
 End Class
+
+    ''' <summary>My.Settings: the user settings above, saved with My.Settings.Save.</summary>
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module MySettingsProperty
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>
+        Friend ReadOnly Property Settings() As Global.QuavaVio.My.MySettings
+            Get
+                Return Global.QuavaVio.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

@@ -53,7 +53,6 @@ Partial Public Class CsApplication
     ''' Every Handles clause that names one of these fields depends on that name, so renaming a
     ''' field means updating each of those clauses too.
     ''' </summary>
-    Friend WithEvents menuIrrigation As MenuItem
     Friend WithEvents menuIrrigationSprinklers As MenuItem
     Friend WithEvents menuIrrigationWaterSources As MenuItem
     Friend WithEvents menuIrrigationBackflow As MenuItem
@@ -77,7 +76,6 @@ Partial Public Class CsApplication
     ''' Friend access makes these items reachable from anywhere in the assembly, not only from this
     ''' window.
     ''' </summary>
-    Friend WithEvents menuLandscape As MenuItem
     Friend WithEvents menuLandscapePlants As MenuItem
     Friend WithEvents menuLandscapeAreaVolumeCalcs As MenuItem
 #End Region

@@ -637,7 +637,7 @@ Public Class CsDripTubing
 
     End Function
 
-    Public Overrides Sub PrintGDIPlus(ByRef g As Drawing.Graphics)
+    Public Overrides Sub PrintGDIPlus(ByRef g As System.Drawing.Graphics)
 
     End Sub
 

@@ -104,7 +104,7 @@ Partial Class CsPipeSizing
         'SfPanel1
         '
         Me.SfPanel1.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel1.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel1.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel1.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel1.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -118,7 +118,7 @@ Partial Class CsPipeSizing
         Me.SfPanel1.Controls.Add(Me.lvZones)
         Me.SfPanel1.Controls.Add(Me.btnCheckZones)
         Me.SfPanel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel1.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel1.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel1.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel1.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -222,7 +222,7 @@ Partial Class CsPipeSizing
         'sfPanelMultiple
         '
         Me.sfPanelMultiple.BackColor = System.Drawing.SystemColors.Control
-        Me.sfPanelMultiple.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.sfPanelMultiple.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.sfPanelMultiple.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.sfPanelMultiple.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.sfPanelMultiple.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -236,7 +236,7 @@ Partial Class CsPipeSizing
         Me.sfPanelMultiple.Controls.Add(Me.lvRunsets)
         Me.sfPanelMultiple.Controls.Add(Me.Panel1)
         Me.sfPanelMultiple.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.sfPanelMultiple.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.sfPanelMultiple.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.sfPanelMultiple.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.sfPanelMultiple.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.sfPanelMultiple.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -333,7 +333,7 @@ Partial Class CsPipeSizing
         'SfPanel2
         '
         Me.SfPanel2.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel2.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel2.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel2.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel2.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -346,7 +346,7 @@ Partial Class CsPipeSizing
         Me.SfPanel2.Collapsed = False
         Me.SfPanel2.Controls.Add(Me.cmbOperationType)
         Me.SfPanel2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel2.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel2.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel2.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel2.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -429,7 +429,7 @@ Partial Class CsPipeSizing
         'SfPanel3
         '
         Me.SfPanel3.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel3.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel3.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel3.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel3.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -443,7 +443,7 @@ Partial Class CsPipeSizing
         Me.SfPanel3.Controls.Add(Me.lvPipe)
         Me.SfPanel3.Controls.Add(Me.Panel11)
         Me.SfPanel3.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel3.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel3.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel3.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel3.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control
@@ -524,7 +524,7 @@ Partial Class CsPipeSizing
         'SfPanel4
         '
         Me.SfPanel4.BackColor = System.Drawing.SystemColors.Control
-        Me.SfPanel4.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.Solid
+        Me.SfPanel4.BodyBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.SolidColor
         Me.SfPanel4.BodyBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel4.BodyBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel4.BodyBackgroundSolidColor = System.Drawing.Color.FromArgb(0, 255, 255, 255)
@@ -546,7 +546,7 @@ Partial Class CsPipeSizing
         Me.SfPanel4.Controls.Add(Me.Label7)
         Me.SfPanel4.Controls.Add(Me.Label6)
         Me.SfPanel4.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradient
+        Me.SfPanel4.HeaderBackgroundBrushType = SF_Panel.SFPanel.BackgroundBrushType.LinearGradiant
         Me.SfPanel4.HeaderBackgroundGradientEndColor = System.Drawing.Color.FromArgb(60, 120, 170)
         Me.SfPanel4.HeaderBackgroundGradientStartColor = System.Drawing.Color.FromArgb(90, 150, 200)
         Me.SfPanel4.HeaderBackgroundSolidColor = System.Drawing.SystemColors.Control

@@ -731,9 +731,9 @@ Public Class CsPipeSizing
         ' RcSettings values are shared, so units and connection distance are set again before each
         ' sizing run.
         If csApp.Units = CsUnits.English Then
-            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.English
+            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.Feet
         Else
-            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.Metric
+            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.Meters
         End If
 
         RainCAD.RcSettings.PipeConnectionDistance = GetPipeConnectionDistance()
@@ -831,9 +831,9 @@ Public Class CsPipeSizing
         Equipment = GetIrrigation(doc)
 
         If csApp.Units = CsUnits.English Then
-            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.English
+            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.Feet
         Else
-            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.Metric
+            RainCAD.RcSettings.UnitType = RainCAD.RcUnitType.Meters
         End If
 
         RainCAD.RcSettings.PipeConnectionDistance = GetPipeConnectionDistance()

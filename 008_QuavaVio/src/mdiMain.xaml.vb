@@ -18,7 +18,6 @@ Imports WW.WPF
 
 Partial Public Class CsApplication
     Inherits Window
-    Implements System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
 
 
     ''' <summary>
@@ -54,8 +53,6 @@ Partial Public Class CsApplication
     Friend WithEvents statusAutoSaveDrawing As System.Windows.Controls.Primitives.StatusBar
     Friend WithEvents btnAutoSaveDrawingYes As System.Windows.Controls.Button
     Friend WithEvents btnAutoSaveDrawingNo As System.Windows.Controls.Button
-    Friend WithEvents statusInfo As System.Windows.Controls.Primitives.StatusBar
-    Friend WithEvents txtStatusInfo As System.Windows.Controls.TextBlock
     Friend WithEvents imgSessionStartStop As System.Windows.Controls.Image
     Friend WithEvents txtSessionTime As System.Windows.Controls.TextBlock
     Friend WithEvents txtAutoSaveDrawingLabel As System.Windows.Controls.TextBlock
@@ -63,7 +60,6 @@ Partial Public Class CsApplication
     Friend WithEvents imgSubscription As System.Windows.Controls.Image
     Friend WithEvents txtSubscriptionLabel As System.Windows.Controls.TextBlock
     Friend WithEvents txtSubscriptionTimeLeft As System.Windows.Controls.TextBlock
-    Friend WithEvents statusMain As System.Windows.Controls.Primitives.StatusBar
     ''' <summary>
     ''' These six readouts are Labels, not TextBlocks, so they are updated through Content rather
     ''' than Text.

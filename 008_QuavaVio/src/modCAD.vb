@@ -357,10 +357,10 @@ Module modCAD
                                 dpPointZone = -1
                             End Try
                             Select Case dt.Type
-                                Case CsDripTubingType.DripPolygon
+                                Case CsDripTubingType.Boundary
                                     ' Drip polygons are drawn unfilled.
                                     eBrush = Nothing
-                                Case CsDripTubingType.DripLine, CsDripTubingType.Polyline 'Enhancement E252  Modified to add polyline
+                                Case CsDripTubingType.Area 'Enhancement E252  Modified to add polyline
                                     If entity.Selected Then
                                         ' Tubing fills keep the configured TubingFillAlpha and
                                         ' take only the RGB of the selection, layer or entity
@@ -385,7 +385,7 @@ Module modCAD
                             End Select
                         Else
                             If entity.Selected Then
-                                eBrush = entity.Fill(selColorColor)
+                                eBrush = entity.Fill.FillBrush(selColorColor)
                             Else
                                 eBrush = entity.Fill.FillBrush
                             End If
@@ -393,11 +393,11 @@ Module modCAD
                     Else
 
                         If entity.Selected Then
-                            eBrush = entity.Fill(selColorColor)
+                            eBrush = entity.Fill.FillBrush(selColorColor)
                         Else
                             If entity.Fill.Type = CsFillType.Inherited Then
                                 ' With no data object, an inherited fill is built from white.
-                                eBrush = entity.Fill(System.Windows.Media.Colors.White)
+                                eBrush = entity.Fill.FillBrush(System.Windows.Media.Colors.White)
                             Else
                                 eBrush = entity.Fill.FillBrush
                             End If
@@ -481,7 +481,7 @@ Module modCAD
                 If symbolReference.Document.ShowFills Then
 
                     If symbolReference.Selected Then
-                        eBrush = entity.Fill(selColorColor)
+                        eBrush = entity.Fill.FillBrush(selColorColor)
                     Else
                         If symbolReference.DataObject IsNot Nothing Then
                             Select Case symbolReference.DataObject.ObjectType
@@ -493,16 +493,16 @@ Module modCAD
                                         eBrush = symbolReference.Fill.FillBrush
                                     Else
                                         If symbolReference.Color.Inherited Then
-                                            eBrush = entity.Fill(eLayer.Color)
+                                            eBrush = entity.Fill.FillBrush(eLayer.Color)
                                         Else
-                                            eBrush = entity.Fill(symbolReference.Color.Color)
+                                            eBrush = entity.Fill.FillBrush(symbolReference.Color.Color)
                                         End If
                                     End If
                                 Case Else
                                     If symbolReference.Color.Inherited Then
-                                        eBrush = entity.Fill(eLayer.Color)
+                                        eBrush = entity.Fill.FillBrush(eLayer.Color)
                                     Else
-                                        eBrush = entity.Fill(symbolReference.Color.Color)
+                                        eBrush = entity.Fill.FillBrush(symbolReference.Color.Color)
                                     End If
                             End Select
                             If symbolReference.DataObject IsNot Nothing Then
@@ -530,7 +530,7 @@ Module modCAD
                             If symbolReference.IsLegendPlant Then
                                 eBrush = entity.Fill.FillBrush
                             ElseIf symbolReference.isLegendEntity Then
-                                eBrush = entity.Fill(symbolReference.Color.Color)
+                                eBrush = entity.Fill.FillBrush(symbolReference.Color.Color)
                             Else
                                 If entity.Fill.Type = CsFillType.Inherited Then
                                     eBrush = symbolReference.Fill.FillBrush

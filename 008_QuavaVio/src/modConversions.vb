@@ -80,7 +80,7 @@ Module modConversions
                 End If
                 ' In English units doc is always read here, so it must not be Nothing. In metric
                 ' units it is read only for dimension text.
-                If doc.DocumentSettings.FeetDisplayFormat = CsFeetDisplayFormat.Architectural Then
+                If doc.DocumentSettings.FeetDisplayFormat = CsFeetFormat.ArchitectualFormat Then
                     'showing architectual text
                     Dim dTotalFeet As Double = Math.Abs(units)
                     Dim inches As Double
@@ -191,7 +191,7 @@ Module modConversions
         If csApp.Units = CsUnits.English Then
             convFlow = flow
         Else
-            If csApp.Settings.FlowDisplayUnits = CsFlowUnits.LitersPerMinute Then
+            If csApp.Settings.FlowDisplayUnits = CsFlowDisplayUnits.Liters_Minute Then
                 convFlow = flow * 3.7854
             Else
                 convFlow = flow * 0.2271245
@@ -202,7 +202,7 @@ Module modConversions
         If csApp.Units = CsUnits.English Then
             convFlowToGpm = flow
         Else
-            If csApp.Settings.FlowDisplayUnits = CsFlowUnits.LitersPerMinute Then
+            If csApp.Settings.FlowDisplayUnits = CsFlowDisplayUnits.Liters_Minute Then
                 convFlowToGpm = flow / 3.7854
             Else
                 convFlowToGpm = flow * 4.40287

@@ -74,6 +74,11 @@ Module modDatabaseFunctions
    ''' missing.
    ''' </summary>
    Friend Function CheckDatabase() As Boolean
+      ' Databases not made yet are built from the SQL scripts the program ships in its data folder.
+      For Each name As String In {"Irrigation", "Landscape", "Lighting", "Drainage", "Misc"}
+         buildDatabaseFromScript(DatabaseLocation, "IXRORIO " & name)
+      Next
+      buildDatabaseFromScript(My.Application.Info.DirectoryPath, "IXRORIO Settings")
       Dim missingDatabases As Collection = getMissingDatabases(DatabaseLocation)
       If missingDatabases.Count = 0 Then
          Return True
@@ -85,6 +90,22 @@ Module modDatabaseFunctions
       End If
       Return False
    End Function
+
+   ''' <summary>
+   ''' Builds folder\name.mdb when it does not exist and the program ships data\name.sql: the file
+   ''' is created empty and the script's statements run through the connection. A folder that does
+   ''' not exist is left to the location dialog.
+   ''' </summary>
+   Private Sub buildDatabaseFromScript(ByVal folder As String, ByVal name As String)
+      Dim dbPath As String = folder & "\" & name & ".mdb"
+      Dim scriptPath As String = My.Application.Info.DirectoryPath & "\data\" & name & ".sql"
+      If File.Exists(dbPath) Or Not File.Exists(scriptPath) Or Not Directory.Exists(folder) Then Exit Sub
+      File.Create(dbPath).Close()
+      Dim conn As New ADODB.Connection
+      conn.Open("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & dbPath & ";Persist Security Info=False;")
+      conn.Execute(File.ReadAllText(scriptPath))
+      conn.Close()
+   End Sub
 
    ''' <summary>
    ''' Returns the full paths of the missing files; an empty collection means all five exist.

@@ -176,7 +176,7 @@ Module modIrrigationFunctions
                 Next
                 ' Non-flexible tubing is closed by repeating the first vertex. For example, points
                 ' A, B, C are sent as A, B, C, A.
-                If Not tubing.Type = CsDripTubingType.Flexible Then
+                If Not tubing.Type = CsDripTubingType.SingleLine Then
                     rcTubing.Points.Add(New RcPoint(tubing.Points(0).x, tubing.Points(0).y, tubing.Elevation))
                 End If
             Case Else

@@ -79,13 +79,13 @@ Module modMain
     Public pipeConnectionDistance As Double = 0.5
     Friend selDistance As Double = 7
     Friend selColor As Brush = Brushes.Magenta
-    Friend selColorColor As Color = Colors.Magenta
+    Friend selColorColor As Media.Color = Media.Colors.Magenta
     Friend gripSize As Double = 3
     Friend selGripStrokeThickness As Double = 1
     Friend selGripStrokeColor As Brush = Brushes.Blue
     Friend selGripFillColor As Brush = Nothing
     Friend selArrowStrokeColor As Brush = Brushes.Blue
-    Friend selArrowFillColor As Brush = New SolidColorBrush(Color.FromArgb(150, 0, 255, 0))
+    Friend selArrowFillColor As Brush = New SolidColorBrush(Media.Color.FromArgb(150, 0, 255, 0))
     Friend selBoundsColor As Brush = Brushes.LightGreen
     Friend selWindowColor As Brush = Brushes.Green
     Friend selWindowMinSize As Integer = 5
@@ -96,7 +96,7 @@ Module modMain
     Friend polarSnapLineThickness As Double = 1
     Friend baseRenderScale As Double = 0.1
     Friend curveTolerance As Double = 0.3
-    Friend rubberbandColor As Color = Color.FromArgb(150, 0, 255, 0) 'opacity color - transparent green
+    Friend rubberbandColor As Media.Color = Media.Color.FromArgb(150, 0, 255, 0) 'opacity color - transparent green
     Friend rubberBandThickness As Double = 1
     Friend documentIndex As Integer = 1
     Friend entityNumber As Integer = 0

@@ -1,0 +1,2 @@
+' The test project reaches the dialogs' controls and module flags, which are Friend.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("QuavaVio.Tests")>
