@@ -9,10 +9,6 @@ Partial Public Class CsApplication
     '-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     Friend movementIncrement As Integer
 
-    Friend WithEvents lblActiveColorColor As System.Windows.Controls.Label
-    Friend WithEvents txtActiveColorText As System.Windows.Controls.TextBlock
-
-
     ' UPDATES STATUS BAR MENU ITEMS
     '-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     Friend Sub updateActiveColorControl()

@@ -38,10 +38,6 @@ Partial Public Class CsApplication
     Friend Subscription As CsSubscription
     Public Documents As CsDocuments
 
-    Friend WithEvents menuDrawRepeatLastCommand As System.Windows.Controls.MenuItem
-    Friend WithEvents menuDrawRepeatLastCommandSeparator As System.Windows.Controls.Separator
-
-
     ''' <summary>
     ''' Moves the older folder layout into data. Returns False only when a render, fills or images
     ''' step fails, after a message; the hatch and cursor steps never change the result. Each step

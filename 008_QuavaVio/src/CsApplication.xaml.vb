@@ -48,14 +48,7 @@ Partial Public Class CsApplication
     'File Menu
     Friend WithEvents menuFileNewDrawing As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileTemplate As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileClose As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileSave As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileSaveAs As System.Windows.Controls.MenuItem
     Friend WithEvents menuDrawingBackupExplorer As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileImport As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFileExport As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFilePageSetup As System.Windows.Controls.MenuItem
-    Friend WithEvents menuFilePrint As System.Windows.Controls.MenuItem
     ''' <summary>
     ''' There are exactly four fixed slots for recently opened drawings, so a longer list has no
     ''' item to show its fifth and later entries.
@@ -63,13 +56,6 @@ Partial Public Class CsApplication
 
 
     'Edit Menu
-    Friend WithEvents menuEditUndo As System.Windows.Controls.MenuItem
-    Friend WithEvents menuEditRedo As System.Windows.Controls.MenuItem
-    Friend WithEvents menuEditCut As System.Windows.Controls.MenuItem
-    Friend WithEvents menuEditCopy As System.Windows.Controls.MenuItem
-    Friend WithEvents menuEditPaste As System.Windows.Controls.MenuItem
-    Friend WithEvents menuEditPasteContinuous As System.Windows.Controls.MenuItem
-    Friend WithEvents menuEditDelete As System.Windows.Controls.MenuItem
 
     'View Menu
 

@@ -436,7 +436,10 @@ Partial Module modDocumentSaveAndLoad
                 Dim imageType As CsImageType = CType(br.ReadInt32, CsImageType)
                 Dim imageFile As String = br.ReadString
                 If br.ReadBoolean Then
-                    ent = New CsImage(parent, imageType, True)
+                    Dim img As New CsImage(parent, imageType, True)
+                    img.ImageEmbedded = True
+                    img.FileName = imageFile
+                    ent = img
                 Else
                     ent = New CsImage(parent, imageType, imageFile)
                 End If

@@ -10,8 +10,11 @@ Imports System.Windows.Media
 Partial Public Class CsDocument
 
     Private snap As CsSnap
-    Private sprinklerLayout As CsSprinklerLayout
-    Private vanPlacement As CsVanPlacement
+    ''' <summary>The sprinkler dialog sets the sprinkler a row (SprinklerLayout) or a variable arc head (VanPlacement) places.</summary>
+    Public SprinklerLayout As CsSprinklerLayout
+    Public VanPlacement As CsVanPlacement
+    ''' <summary>Each polyline finished in Polyline mode becomes a pipe: a copy of this one.</summary>
+    Public PipeToDraw As CsPipe
     Private pipeHop As CsPipeHop
     Private boundary As CsBoundary
     Private measure As New CsMeasure
@@ -31,7 +34,6 @@ Partial Public Class CsDocument
     Private refDistance As Double
     Private appliedRotation As Double
     Private appliedScale As Double = 1
-    Private placeTemplate As CsSymbolReference
     Private pickedDoorWindow As CsDoorWindow
     Private pickedLine As CsPolyline
     Private clipEdge As Integer = -1
@@ -90,6 +92,17 @@ Partial Public Class CsDocument
 
     ''' <summary>Leaves the command in progress: previews, picks and half-drawn entities go.</summary>
     Private Sub endCommand()
+        ' A move, rotation or scaling left half way is taken back.
+        If clicks > 0 Then
+            Select Case pMode
+                Case CsMode.Move : Selection.MoveGripPoint(basePoint, 0, False)
+                Case CsMode.Rotate : If appliedRotation <> 0 Then Selection.Rotate(-appliedRotation)
+                Case CsMode.Scale : If appliedScale <> 1 Then Selection.Scale(1 / appliedScale)
+            End Select
+            If pMode = CsMode.Move Or pMode = CsMode.Rotate Or pMode = CsMode.Scale Then selectionEditRefresh()
+        End If
+        ' A paper dragged and not put down goes back.
+        If pMode = CsMode.MovePaper AndAlso Sheets.Count > 0 AndAlso ActiveSheet.Offset <> basePoint Then ActiveSheet.Offset = basePoint
         clicks = 0
         pickEntity = Nothing
         pickedLine = Nothing
@@ -113,35 +126,18 @@ Partial Public Class CsDocument
         offsetTool.NewEntity = Nothing
         If pMode = CsMode.ClippingRegionEdit And Sheets.Count > 0 Then ActiveSheet.EraseClippingRegion()
         If Not CancelCurrEntityClear Then ClearCurrentEntity()
-        If placeTemplate IsNot Nothing Then
-            Try
-                placeTemplate.Delete(True)
-            Catch ex As Exception
-            End Try
-            placeTemplate = Nothing
-        End If
         If csApp IsNot Nothing AndAlso csApp.CommandLineUtility IsNot Nothing Then csApp.CommandLineUtility.Visible = False
     End Sub
 
     Private Sub startCommand()
+        ' What a dialog handed to one command does not carry over to another.
+        If pMode <> CsMode.Polyline Then PipeToDraw = Nothing
+        If pMode <> CsMode.Polyline And pMode <> CsMode.Selection And pMode <> CsMode.Boundary Then DrainageAreaToDraw = Nothing
         Select Case pMode
             Case CsMode.Move, CsMode.Rotate, CsMode.Scale, CsMode.Mirror
                 If Selection.Count = 0 Then
                     pMode = CsMode.Selection
                     If csApp IsNot Nothing Then csApp.SetStatus("Select the entities first.")
-                End If
-            Case CsMode.SprinklerLayout, CsMode.VanPlacement
-                ' The sprinkler dialog hands over a symbol holding the sprinkler, as the other
-                ' equipment dialogs do; each head placed is a copy of it.
-                placeTemplate = TryCast(pCurrEntity, CsSymbolReference)
-                pCurrEntity = Nothing
-                If placeTemplate Is Nothing OrElse placeTemplate.DataObject Is Nothing OrElse placeTemplate.DataObject.ObjectType <> CsDataObjectType.CsSprinkler Then
-                    placeTemplate = Nothing
-                    pMode = CsMode.Selection
-                Else
-                    placeTemplate.Delete(True)
-                    sprinklerLayout.Sprinkler = placeTemplate.DataObject
-                    vanPlacement.Sprinkler = placeTemplate.DataObject
                 End If
             Case CsMode.Paste
                 pasteClipboard()
@@ -288,6 +284,7 @@ Partial Public Class CsDocument
     ''' </summary>
     Private Function getSnapPoint(ByVal p As Point) As Point
         If pMode = CsMode.Selection OrElse csApp Is Nothing Then Return p
+        snap.Clear()
         snap.SetNearestEntity(p, False)
         Dim es As CsEntitySnapResult = snap.CalculateEntitySnapPoint(p, True)
         If es.SnapType <> CsEntitySnapType.None Then
@@ -566,7 +563,7 @@ Partial Public Class CsDocument
                     sprinklerLayout.EndPoint = p
                     Dim placed As New List(Of CsEntity)
                     For Each lp As CsLayoutPoint In sprinklerLayout.LayoutPoints
-                        placed.Add(placeSprinkler(lp.Point, lp.Angle, Nothing))
+                        placed.Add(placeSprinkler(sprinklerLayout.Sprinkler, lp.Point, lp.Angle, Nothing))
                     Next
                     addUndoAdd(placed.ToArray)
                     sprinklerLayout.Clear()
@@ -587,7 +584,7 @@ Partial Public Class CsDocument
                     Dim startAngle As Double = getAngle(vanPlacement.InsertionPoint, vanPlacement.StartPoint)
                     Dim sweep As Double = getAngle(vanPlacement.InsertionPoint, p) - startAngle
                     If sweep <= 0 Then sweep += 360
-                    addUndoAdd(placeSprinkler(vanPlacement.InsertionPoint, startAngle, CStr(Math.Round(sweep))))
+                    addUndoAdd(placeSprinkler(vanPlacement.Sprinkler, vanPlacement.InsertionPoint, startAngle + sweep / 2, CStr(Math.Round(sweep))))
                     vanPlacement.Clear()
                     Anchor.Visible = False
                 End If
@@ -922,7 +919,12 @@ Partial Public Class CsDocument
         addUndoAdd(ent)
         addEquipmentToZoning(ent)
         Anchor.Visible = False
-        If pMode = CsMode.Polyline And DrainageAreaToDraw IsNot Nothing Then
+        If pMode = CsMode.Polyline And PipeToDraw IsNot Nothing Then
+            Dim pipe As CsPipe = PipeToDraw.Clone
+            ent.DataObject = pipe
+            pipe.ParentEntity = ent
+            ent.Update(CsUpdateType.Redraw)
+        ElseIf pMode = CsMode.Polyline And DrainageAreaToDraw IsNot Nothing Then
             assignDrainageArea(ent)
             Mode = CsMode.Selection
         ElseIf pMode = CsMode.QuantityLabelLeader Then
@@ -960,12 +962,19 @@ Partial Public Class CsDocument
         End Select
     End Sub
 
-    ''' <summary>One head of the sprinkler being laid out, at the point and angle.</summary>
-    Private Function placeSprinkler(ByVal p As Point, ByVal angle As Double, ByVal arcPattern As String) As CsEntity
-        Dim sym As CsSymbolReference = placeTemplate.Clone(Me)
-        cloneDataObject(placeTemplate, sym)
-        Dim spr As CsSprinkler = sym.DataObject
+    ''' <summary>
+    ''' One head of the sprinkler being laid out: its symbol holding a copy of the sprinkler, at
+    ''' the point and angle (and arc, for a variable arc head).
+    ''' </summary>
+    Private Function placeSprinkler(ByVal sprinkler As CsSprinkler, ByVal p As Point, ByVal angle As Double, ByVal arcPattern As String) As CsEntity
+        Dim spr As CsSprinkler = sprinkler.Clone
         If arcPattern IsNot Nothing Then spr.ArcPattern = arcPattern
+        Dim sym As New CsSymbolReference(Me, csApp.Path & "\Symbols\Sprinklers\" & spr.Symbol & DrawingExtension, False)
+        sym.DataObject = spr
+        spr.SymbolReference = sym
+        sym.Color.Inherited = False
+        sym.Color.Color = spr.Color
+        sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsSprinkler))
         sym.InsertionPoint = p
         sym.Rotation = angle
         sym.Update(CsUpdateType.Redraw)
@@ -983,6 +992,9 @@ Partial Public Class CsDocument
     End Sub
 
     Private Sub endSelectionEdit()
+        clicks = 0
+        appliedRotation = 0
+        appliedScale = 1
         selectionEditRefresh()
         Mode = CsMode.Selection
     End Sub
@@ -1126,6 +1138,7 @@ Partial Public Class CsDocument
         If MoverPaperType = CsMovePaperType.Sheet Then
             ActiveSheet.Offset = p
             offset = New Point(p.X - basePoint.X, p.Y - basePoint.Y)
+            basePoint = p
         Else
             offset = New Point(ActiveSheet.Offset.X - p.X, ActiveSheet.Offset.Y - p.Y)
             For Each ent As CsEntity In Entities
@@ -1162,6 +1175,8 @@ Partial Public Class CsDocument
 
     Public Sub processKeyDown(ByVal e As KeyEventArgs)
         noteActivity()
+        ' Enter and Escape typed in the command line belong to it.
+        If csApp IsNot Nothing AndAlso csApp.CommandLineUtility IsNot Nothing AndAlso CBool(csApp.CommandLineUtility.IsEditing) Then Exit Sub
         Select Case e.Key
             Case Key.Escape
                 If pMode = CsMode.Selection Then
@@ -1170,13 +1185,18 @@ Partial Public Class CsDocument
                         Selection.GripEntity = Nothing
                     End If
                     Selection.Clear()
+                    DrainageAreaToDraw = Nothing
                 Else
+                    ' What was drawn so far is kept.
+                    If isMultiPointMode() Then finishCommand()
                     Mode = CsMode.Selection
                 End If
                 e.Handled = True
             Case Key.Enter
-                finishCommand()
-                e.Handled = True
+                If pMode <> CsMode.Selection Then
+                    finishCommand()
+                    e.Handled = True
+                End If
             Case Key.Delete
                 If pMode = CsMode.Selection AndAlso Selection.Count > 0 Then
                     Selection.Delete()

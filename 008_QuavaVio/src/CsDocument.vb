@@ -199,7 +199,7 @@ Partial Public Class CsDocument
                 pActiveSheetNumber = Math.Max(0, Math.Min(value, Sheets.Count - 1))
                 Exit Property
             End If
-            ClearCurrentEntity()
+            If pMode <> CsMode.Selection Then Mode = CsMode.Selection
             Selection.Clear()
             pActiveSheetNumber = value
             ActiveSheet.EraseClippingRegion()

@@ -181,7 +181,6 @@ Public Class CsLegend
 
         Dim spr As CsSprinkler
         Dim ws As CsWaterSource
-        Dim flow As CsFlow
         Dim b As CsBackflow
         Dim v As CsValve
         Dim fil As CsFilter

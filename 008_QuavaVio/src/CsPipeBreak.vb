@@ -7,7 +7,7 @@ Imports System.Windows
 ''' </summary>
 Public Class CsPipeBreak
 
-    Private doc As CsDocument
+    Private doc As CsDocument = csApp.ActiveDocument
     Private allSymbols As Collection
     Private allPipe As Collection
     Private allTubing As Collection
@@ -29,8 +29,7 @@ Public Class CsPipeBreak
 
         ' Returns one CsEvalError for each loose end of a pipe of the given type, and one for each
         ' required symbol that no pipe end reaches. An empty result means everything checked is
-        ' connected. doc must already hold the document to check, since this function does not set
-        ' it.
+        ' connected.
         evaluateNetwork = New Collection
         surfaceConections = New Collection
         pipeConnections = New Collection

@@ -143,9 +143,9 @@ Public Class CsSprinkler
         Key = rs.Fields("Key").Value
         Description = rs.Fields("Description").Value
         Type = rs.Fields("Type").Value
-        ArcPattern = rs.Fields("ArcPattern").Value
-        Symbol = rs.Fields("Symbol").Value
-        Color = convStringToMediaColor(rs.Fields("Color").Value)
+        ArcPattern = rs.Fields("ArcPattern").Value & ""
+        Symbol = rs.Fields("Symbol").Value & ""
+        Color = convStringToMediaColor(rs.Fields("Color").Value & "")
         PartNumber = rs.Fields("PartNumber").Value & ""
         ListPrice = rs.Fields("ListPrice").Value
         DiscountRate = rs.Fields("DiscountRate").Value
@@ -284,9 +284,9 @@ Public Class CsSprinkler
 
     ''' <summary>
     ''' Sets the rings of the precipitation profile for the current performance. The average rate
-    ''' is flow * 96.3 / covered ft² (in/hr). A catalogue profile is stretched to the throw and its
-    ''' rates scaled so their area-weighted mean equals that average; without one the whole
-    ''' coverage gets the average.
+    ''' is flow * 96.3 / covered ft² (in/hr). A catalogue profile is stretched to the farthest
+    ''' covered point and its rates scaled so their area-weighted mean equals that average; without
+    ''' one the whole coverage gets the average.
     ''' </summary>
     Public Sub SetDistribution()
         pRings.Clear()
@@ -297,7 +297,9 @@ Public Class CsSprinkler
         If area <= 0 Then Exit Sub
         If SymbolReference.Document.Units <> CsUnits.English Then area = convSquareMetersToSquareFeet(area)
         Dim average As Double = CurrentPerformance.Flow * 96.3 / area
-        Dim reach As Double = convFeetToUnits(Math.Max(CurrentPerformance.Radius, CurrentPerformance.Radius2))
+        ' The farthest covered point: the throw of an arc, the far corner of a strip.
+        Dim c As Point = SymbolReference.InsertionPoint
+        Dim reach As Double = OutlinePoints(cover).Max(Function(pc) pc.Max(Function(p) getDistance(p, c)))
 
         If pDistribution.Count = 0 Then
             pRings.Add(New CsSprinklerDistribution With {.Distance = reach, .PrecipRate = average})
@@ -531,7 +533,7 @@ Public Class CsSprinkler
     ''' Nozzle body, performance and profile are copied into new objects. SymbolReference is not
     ''' set, so the copy draws nothing until one is assigned.
     ''' </summary>
-    Friend Function Clone() As CsSprinkler
+    Public Function Clone() As CsSprinkler
         Dim s As New CsSprinkler
         s.Key = Key
         s.Description = Description

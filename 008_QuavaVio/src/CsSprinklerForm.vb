@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Picks a sprinkler from the Sprinklers catalogue (by manufacturer and category), its operating
 ''' pressure and nozzle body, and starts placing it: one head (Symbol mode), a row of heads
-''' (SprinklerLayout mode) or a variable arc head (VanPlacement mode).
+''' (SprinklerLayout mode) or a variable arc head (VanPlacement mode). The document places copies
+''' of the sprinkler handed over.
 ''' </summary>
 Public Class CsSprinklerForm
 
@@ -195,7 +196,7 @@ Public Class CsSprinklerForm
                     spr.SymbolReference = sym
                     sym.Color.Inherited = False
                     sym.Color.Color = spr.Color
-                    sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsUnits.English))
+                    sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsSprinkler))
                     doc.ClearCurrentEntity()
                     doc.CancelCurrEntityClear = True
                     doc.CurrEntity = sym

@@ -87,11 +87,11 @@ Public Class CsSubscriptionApiResponse
                         For Each dataElement As System.Xml.XmlElement In element.ChildNodes
                             Select Case dataElement.Name.ToUpper
                                 Case "SERVERUTC"
-                                    ' Parsed with usCulture instead of the current culture. On
+                                    ' Parsed with the en-US culture instead of the current culture. On
                                     ' failure the method returns at once, so elements after this
                                     ' one are not read.
                                     Try
-                                        response.ServerUtc = Date.Parse(dataElement.InnerText, usCulture)
+                                        response.ServerUtc = Date.Parse(dataElement.InnerText, Globalization.CultureInfo.GetCultureInfo("en-US"))
                                     Catch ex As Exception
                                         response.Status = CsResponseStatusEnum.ResponseError
                                         response.ErrorType = CsSubscriptionErrorTypeEnum.ResponseFormat
@@ -100,7 +100,7 @@ Public Class CsSubscriptionApiResponse
                                     End Try
                                 Case "SUBSCRIPTIONEXPIRATIONDATE"
                                     Try
-                                        response.SubscriptionExpirationDate = Date.Parse(dataElement.InnerText, usCulture)
+                                        response.SubscriptionExpirationDate = Date.Parse(dataElement.InnerText, Globalization.CultureInfo.GetCultureInfo("en-US"))
                                     Catch ex As Exception
                                         response.Status = CsResponseStatusEnum.ResponseError
                                         response.ErrorType = CsSubscriptionErrorTypeEnum.ResponseFormat

@@ -11,7 +11,7 @@ Partial Public Class CsApplication
 
 			Dim updateValue = ""
 			Try
-				updateValue = Await hc.GetStringAsync("https://updates.example/updates/ixrorio" & CStr(currentVersion.Major) & "/current_version.aspx")
+				updateValue = Await hc.GetStringAsync(My.Settings.ServerAddress & "updates/ixrorio" & CStr(currentVersion.Major) & "/current_version.aspx")
 			Catch ex As Exception
 				If userInitiated Then
 					Dim networkErrorWindow As New CsNetworkErrorWindow

@@ -557,13 +557,13 @@ Public Class CsSubscriptionWindow
 
     Private Sub btnAccountLogin_Click(sender As Object, e As RoutedEventArgs)
 
-        Process.Start("https://www.brightline.example/ixrorio/account_login.aspx?qs=1 ")
+        Process.Start(My.Settings.ServerAddress & "ixrorio/account_login.aspx?qs=1")
 
     End Sub
 
     Private Sub btnCreateAccount_Click(sender As Object, e As RoutedEventArgs)
 
-        Process.Start("https://www.brightline.example/ixrorio/account_create.aspx")
+        Process.Start(My.Settings.ServerAddress & "ixrorio/account_create.aspx")
 
     End Sub
 

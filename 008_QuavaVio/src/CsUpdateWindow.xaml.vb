@@ -101,7 +101,7 @@ Public Class CsUpdateWindow
     Private Async Sub downloadUpdate()
 
         ' Get the download URL
-        Dim downloadURL As String = "https://www.pridator.example/updates/IXRORIO" & CStr(UpdateVersion.Major) & "/IXRORIOPatch_" & UpdateVersion.ToString().Replace(".", "_") & ".zip"
+        Dim downloadURL As String = My.Settings.ServerAddress & "updates/IXRORIO" & CStr(UpdateVersion.Major) & "/IXRORIOPatch_" & UpdateVersion.ToString().Replace(".", "_") & ".zip"
 
         ' Set download path and file name
         downloadFolder = csApp.Path & "\patch"

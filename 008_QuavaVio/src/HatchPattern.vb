@@ -140,8 +140,6 @@ Public Class CsHatchPattern
 
         Dim graphic As System.Drawing.Graphics
 
-        Dim fv1 As CsFloatV2
-        Dim fv2 As CsFloatV2
 
         bmp = New System.Drawing.Bitmap(size, size, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
 

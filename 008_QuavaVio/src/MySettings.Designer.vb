@@ -72,6 +72,15 @@ Partial Friend NotInheritable Class MySettings
             Me("SubscriptionData") = value
         End Set
     End Property
+
+    <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:5810/")> _
+    Public ReadOnly Property ServerAddress() As String
+        Get
+            Return CType(Me("ServerAddress"), String)
+        End Get
+    End Property
 End Class
 
     ''' <summary>My.Settings: the user settings above, saved with My.Settings.Save.</summary>

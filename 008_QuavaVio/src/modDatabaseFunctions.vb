@@ -110,7 +110,7 @@ Module modDatabaseFunctions
    ''' <summary>
    ''' Returns the full paths of the missing files; an empty collection means all five exist.
    ''' </summary>
-   Private Function getMissingDatabases(path) As Collection
+   Friend Function getMissingDatabases(path) As Collection
       Dim missingList As New Collection
       If Not IO.File.Exists(path & "\IXRORIO Irrigation.mdb") Then missingList.Add(path & "\IXRORIO Irrigation.mdb")
       If Not IO.File.Exists(path & "\IXRORIO Landscape.mdb") Then missingList.Add(path & "\IXRORIO Landscape.mdb")

@@ -1,0 +1,319 @@
+''' <summary>
+''' The plant database dialog: lists and shows plants and their sizes, writes each edit of the
+''' species data straight back to the landscape database, and starts the placement of plant areas.
+''' </summary>
+Partial Public Class CsPlantsForm
+
+    Public Sub New()
+        InitializeComponent()
+        ' The unit labels beside the lengths follow the drawing units.
+        For Each lbl As Label In New Label() {Label5, Label6, Label7, Label8, Label10}
+            lbl.Text = getUnitLabel(False)
+        Next
+        Label11.Text = getInCmLabel(False)
+    End Sub
+
+    ''' <summary>Fills the category list; the last category used is reselected, else the first.</summary>
+    Private Sub loadCategories()
+        Dim rs As ADODB.Recordset = OpenQuery(lConn, "SELECT [Key], Name FROM PlantCategories ORDER BY Name ASC")
+        cmbCategory.Items.Clear()
+        While Not rs.EOF
+            addComboItem(cmbCategory, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
+            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastPlantCategory Then cmbCategory.SelectedIndex = cmbCategory.Items.Count - 1
+            rs.MoveNext()
+        End While
+        rs.Close()
+        ' When the saved category is gone (deleted), the first one takes its place and its plants
+        ' are listed.
+        If cmbCategory.Items.Count > 0 And cmbCategory.SelectedIndex < 0 Then
+            cmbCategory.SelectedIndex = 0
+            csApp.Settings.LastPlantCategory = cmbCategory.SelectedItem.Value
+            loadPlants()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lists the plants of the chosen category under the name the settings show (common or
+    ''' botanical); the filter index 1 lists checked (visible) plants only. Each node's Tag is the
+    ''' plant key and its check box the Visible flag. The last plant used is selected, which loads it.
+    ''' </summary>
+    Private Sub loadPlants()
+        Dim nameField As String = If(csApp.Settings.PlantNameType = CsPlantNameType.Common, "CommonName", "BotanicalName")
+        Dim lastNode As TreeNode = Nothing
+        Dim keepCancel As Boolean = cancelEvents
+        tvMain.Nodes.Clear()
+        currPlant = Nothing
+        enableForm(False)
+        If cmbCategory.SelectedIndex < 0 Then Exit Sub
+        Dim sql As String = "SELECT [Key], " & nameField & ", Visible FROM Plants WHERE PlantCategoryKey = ?"
+        If cmbFilterType.SelectedIndex = 1 Then sql &= " AND Visible = TRUE"
+        Dim rs As ADODB.Recordset = OpenQuery(lConn, sql & " ORDER BY " & nameField & " ASC", cmbCategory.SelectedItem.Value)
+        cancelEvents = True
+        While Not rs.EOF
+            Dim node As TreeNode = tvMain.Nodes.Add(CStr(rs.Fields(nameField).Value))
+            node.Tag = CStr(rs.Fields("Key").Value)
+            node.Checked = CBool(rs.Fields("Visible").Value)
+            If CStr(node.Tag) = csApp.Settings.LastPlant Then lastNode = node
+            rs.MoveNext()
+        End While
+        rs.Close()
+        cancelEvents = keepCancel
+        If lastNode IsNot Nothing Then
+            tvMain.SelectedNode = lastNode
+            lastNode.EnsureVisible()
+        End If
+    End Sub
+
+    ''' <summary>Shows currPlant: names, species data, notes, image and its sizes.</summary>
+    Private Sub setPlant()
+        cancelEvents = True
+        enableForm(True)
+        sfPanelName.TitleText = If(csApp.Settings.PlantNameType = CsPlantNameType.Common, currPlant.CommonName, currPlant.BotanicalName)
+        txtBotanicalName.Text = currPlant.BotanicalName
+        txtCommonName.Text = currPlant.CommonName
+        txtLabelText.Text = currPlant.Abbreviation
+
+        setFlags(lbClimateZone, currPlant.ClimateZone)
+        setFlags(lbPlantType, currPlant.PlantType)
+        setFlags(lbSoilPreference, currPlant.SoilPreference)
+        setFlags(lbFlowerColor, currPlant.FlowerColor)
+        setFlags(lbFoliageColor, currPlant.FoliageColor)
+        setFlags(lbFallColor, currPlant.FallColor)
+        setFlags(lbFloweringSeason, currPlant.FlowerSeason)
+        cmbExposure.SelectedIndex = currPlant.Exposure
+        cmbWaterRequirement.SelectedIndex = currPlant.WaterRequirement
+        cmbFireResistance.SelectedIndex = currPlant.FireResistance
+        cmbFragrance.SelectedIndex = currPlant.Fragrance
+        cmbGrowthRate.SelectedIndex = currPlant.GrowthRate
+        txtMaxHeight.Text = Math.Round(convFeetToUnits(currPlant.MatureHeight), 2)
+        txtMaxDiameter.Text = Math.Round(convFeetToUnits(currPlant.MatureDiameter), 2)
+        txtFlowerSize.Text = Math.Round(convInchesToInCm(currPlant.FlowerSize), 2)
+        txtLifeSpan.Text = currPlant.LifeSpan
+        txtGeneralNotes.Text = currPlant.GeneralNotes
+        showImage(currPlant.ImagePath)
+
+        cmbPlantSizes.Items.Clear()
+        For Each ps As CsPlantSize In currPlant.PlantSizes
+            addComboItem(cmbPlantSizes, ps.Name, ps.Key)
+            If currPlant.CurrentPlantSize IsNot Nothing AndAlso ps.Key = currPlant.CurrentPlantSize.Key Then cmbPlantSizes.SelectedIndex = cmbPlantSizes.Items.Count - 1
+        Next
+        cancelEvents = False
+        If currPlant.CurrentPlantSize Is Nothing Then enablePlantSize(False, True) Else setPlantSize()
+    End Sub
+
+    ''' <summary>Shows the current plant size: symbol or area, colour, radius, spacing and fill.</summary>
+    Private Sub setPlantSize()
+        Dim ps As CsPlantSize = currPlant.CurrentPlantSize
+        cancelEvents = True
+        enablePlantSize(True)
+        cmbSymbolType.SelectedIndex = ps.SymbolType
+        cmbSymbolExterior.Symbol = ps.SymbolExterior
+        cmbSymbolInterior.Symbol = ps.SymbolInterior
+        lblColor.BackColor = convColor(ps.Color)
+        txtRadius.Text = Math.Round(convFeetToUnits(ps.Radius), 2)
+        txtSpacing.Text = Math.Round(convFeetToUnits(ps.Spacing), 2)
+        txtSpacingArea.Text = txtSpacing.Text
+        cmbAreaType.SelectedIndex = ps.AreaType
+        fillBuilder.Fill = ps.Fill.Clone()
+        cancelEvents = False
+    End Sub
+
+    ''' <summary>Each character of a flag string ("0"/"1") is the check of the list item at that place.</summary>
+    Private Shared Sub setFlags(ByVal lb As CheckedListBox, ByVal flags As String)
+        For i As Integer = 0 To lb.Items.Count - 1
+            lb.SetItemChecked(i, i < flags.Length AndAlso flags(i) = "1"c)
+        Next
+    End Sub
+
+    ''' <summary>The flag string with the item's place set from the new check state.</summary>
+    Private Shared Function changeFlag(ByVal flags As String, ByVal lb As CheckedListBox, ByVal e As ItemCheckEventArgs) As String
+        Dim chars() As Char = flags.PadRight(lb.Items.Count, "0"c).ToCharArray()
+        chars(e.Index) = If(e.NewValue = CheckState.Checked, "1"c, "0"c)
+        Return New String(chars)
+    End Function
+
+    Private Sub showImage(ByVal path As String)
+        txtImagePath.Text = path
+        picImage.Image = Nothing
+        If path <> "" AndAlso IO.File.Exists(path) Then
+            Using img As Image = Image.FromFile(path)
+                picImage.Image = New Bitmap(img)
+            End Using
+        End If
+    End Sub
+
+    Private Function editing() As Boolean
+        Return Not cancelEvents AndAlso currPlant IsNot Nothing
+    End Function
+
+#Region "Species data"
+
+    ''' <summary>ItemCheck comes before the check changes, so the flag is taken from e.NewValue.</summary>
+    Private Sub lbFlags_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles lbClimateZone.ItemCheck, lbPlantType.ItemCheck, lbSoilPreference.ItemCheck,
+            lbFlowerColor.ItemCheck, lbFoliageColor.ItemCheck, lbFallColor.ItemCheck, lbFloweringSeason.ItemCheck
+        If Not editing() Then Exit Sub
+        Dim lb As CheckedListBox = sender
+        If lb Is lbClimateZone Then
+            currPlant.ClimateZone = changeFlag(currPlant.ClimateZone, lb, e)
+        ElseIf lb Is lbPlantType Then
+            currPlant.PlantType = changeFlag(currPlant.PlantType, lb, e)
+        ElseIf lb Is lbSoilPreference Then
+            currPlant.SoilPreference = changeFlag(currPlant.SoilPreference, lb, e)
+        ElseIf lb Is lbFlowerColor Then
+            currPlant.FlowerColor = changeFlag(currPlant.FlowerColor, lb, e)
+        ElseIf lb Is lbFoliageColor Then
+            currPlant.FoliageColor = changeFlag(currPlant.FoliageColor, lb, e)
+        ElseIf lb Is lbFallColor Then
+            currPlant.FallColor = changeFlag(currPlant.FallColor, lb, e)
+        Else
+            currPlant.FlowerSeason = changeFlag(currPlant.FlowerSeason, lb, e)
+        End If
+        currPlant.SaveRecord()
+    End Sub
+
+    Private Sub cmbSpecies_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbExposure.SelectedIndexChanged, cmbWaterRequirement.SelectedIndexChanged,
+            cmbFireResistance.SelectedIndexChanged, cmbFragrance.SelectedIndexChanged, cmbGrowthRate.SelectedIndexChanged
+        If Not editing() Then Exit Sub
+        Dim value As Integer = CType(sender, ComboBox).SelectedIndex
+        If sender Is cmbExposure Then
+            currPlant.Exposure = value
+        ElseIf sender Is cmbWaterRequirement Then
+            currPlant.WaterRequirement = value
+        ElseIf sender Is cmbFireResistance Then
+            currPlant.FireResistance = value
+        ElseIf sender Is cmbFragrance Then
+            currPlant.Fragrance = value
+        Else
+            currPlant.GrowthRate = value
+        End If
+        currPlant.SaveRecord()
+    End Sub
+
+    ''' <summary>Heights and diameters are shown in drawing units and kept in feet.</summary>
+    Private Sub txtMaxHeight_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxHeight.Validating
+        If Not editing() Then Exit Sub
+        If validateNumTextBox(txtMaxHeight) Then
+            currPlant.MatureHeight = convUnitsToFeet(CDbl(txtMaxHeight.Text))
+            currPlant.SaveRecord()
+        Else
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub txtMaxDiameter_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxDiameter.Validating
+        If Not editing() Then Exit Sub
+        If validateNumTextBox(txtMaxDiameter) Then
+            currPlant.MatureDiameter = convUnitsToFeet(CDbl(txtMaxDiameter.Text))
+            currPlant.SaveRecord()
+        Else
+            e.Cancel = True
+        End If
+    End Sub
+
+    ''' <summary>The flower size is shown in inches or centimetres and kept in inches.</summary>
+    Private Sub txtFlowerSize_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtFlowerSize.Validating
+        If Not editing() Then Exit Sub
+        If validateNumTextBox(txtFlowerSize) Then
+            currPlant.FlowerSize = convInCmToInches(CDbl(txtFlowerSize.Text))
+            currPlant.SaveRecord()
+        Else
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub txtLifeSpan_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtLifeSpan.Validating
+        If Not editing() Then Exit Sub
+        If validateNumTextBox(txtLifeSpan) Then
+            currPlant.LifeSpan = CDbl(txtLifeSpan.Text)
+            currPlant.SaveRecord()
+        Else
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub txtGeneralNotes_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtGeneralNotes.Validating
+        If Not editing() Then Exit Sub
+        currPlant.GeneralNotes = txtGeneralNotes.Text
+        currPlant.SaveRecord()
+    End Sub
+
+    Private Sub btnBrowse_Click(sender As Object, e As EventArgs) Handles btnBrowse.Click
+        If currPlant Is Nothing Then Exit Sub
+        Using ofd As New OpenFileDialog
+            ofd.Filter = "Images (*.jpg;*.jpeg;*.png;*.bmp;*.gif)|*.jpg;*.jpeg;*.png;*.bmp;*.gif"
+            If txtImagePath.Text <> "" Then ofd.InitialDirectory = IO.Path.GetDirectoryName(txtImagePath.Text)
+            If ofd.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            currPlant.ImagePath = ofd.FileName
+        End Using
+        currPlant.SaveRecord()
+        showImage(currPlant.ImagePath)
+    End Sub
+
+    Private Sub btnImageDelete_Click(sender As Object, e As EventArgs) Handles btnImageDelete.Click
+        If currPlant Is Nothing Then Exit Sub
+        currPlant.ImagePath = ""
+        currPlant.SaveRecord()
+        showImage("")
+    End Sub
+
+#End Region
+
+#Region "Fill and area placement"
+
+    ''' <summary>The fill built is the fill of the current plant size.</summary>
+    Private Sub fillBuilder_FillChanged() Handles fillBuilder.FillChanged
+        If Not editing() OrElse currPlant.CurrentPlantSize Is Nothing Then Exit Sub
+        currPlant.CurrentPlantSize.Fill = fillBuilder.Fill.Clone()
+        currPlant.CurrentPlantSize.SaveRecord()
+    End Sub
+
+    ''' <summary>Apply puts the fill on the plant areas selected in the drawing (one undo step).</summary>
+    Private Sub fillBuilder_ApplyFill() Handles fillBuilder.ApplyFill
+        Dim doc As CsDocument = csApp.ActiveDocument
+        If doc IsNot Nothing AndAlso doc.Selection.Count > 0 Then doc.Selection.ApplyFill(fillBuilder.Fill)
+    End Sub
+
+    Private Sub cmbAddMode_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbAddMode.SelectedIndexChanged
+        If Not cancelEvents Then csApp.Settings.PlantAreaAddMode = cmbAddMode.SelectedIndex
+    End Sub
+
+    ''' <summary>
+    ''' Places the current plant size as an area: drawn as a new outline (add mode 0), or given to
+    ''' the selected outlines (add mode 1). Each area carries its own copy of the plant and fill.
+    ''' </summary>
+    Private Sub btnOkArea_Click(sender As Object, e As EventArgs) Handles btnOkArea.Click
+        Dim doc As CsDocument = csApp.ActiveDocument
+        If doc Is Nothing Then
+            MsgBox("There is no active document for placement.")
+        ElseIf currPlant Is Nothing OrElse currPlant.CurrentPlantSize Is Nothing Then
+            MsgBox("You must select a plant size for placement.")
+        Else
+            csApp.Settings.LastPlant = currPlant.Key
+            If cmbAddMode.SelectedIndex = 1 Then
+                For Each ent As CsEntity In doc.Selection.Items
+                    makePlantArea(ent)
+                    ent.Update(CsUpdateType.Redraw)
+                Next
+            Else
+                Dim pline As New CsPolyline(doc)
+                makePlantArea(pline)
+                doc.ClearCurrentEntity()
+                doc.CancelCurrEntityClear = True
+                doc.CurrEntity = pline
+                doc.Mode = CsMode.Polyline
+                doc.CancelCurrEntityClear = False
+            End If
+            Me.Close()
+        End If
+    End Sub
+
+    Private Sub makePlantArea(ByVal ent As CsEntity)
+        Dim plant As CsPlant = currPlant.Clone()
+        plant.ParentEntity = ent
+        ent.DataObject = plant
+        ent.Fill = currPlant.CurrentPlantSize.Fill.Clone()
+    End Sub
+
+#End Region
+
+End Class
