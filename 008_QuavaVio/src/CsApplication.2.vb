@@ -216,21 +216,21 @@ Partial Public Class CsApplication
         SetCanvasBackground()
     End Sub
 
-    Private Sub canvasActiveDocument_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub canvasActiveDocument_DragEnter(sender As Object, e As DragEventArgs) Handles canvasActiveDocument.DragEnter
         If e.Data.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
             Dim files$() = DirectCast(e.Data.GetData(System.Windows.Forms.DataFormats.FileDrop), String())
             Dim cnt = files.Length
         End If
     End Sub
 
-    Private Sub canvasActiveDocument_DragOver(sender As Object, e As DragEventArgs)
+    Private Sub canvasActiveDocument_DragOver(sender As Object, e As DragEventArgs) Handles canvasActiveDocument.DragOver
         If e.Data.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
             Dim files$() = DirectCast(e.Data.GetData(System.Windows.Forms.DataFormats.FileDrop), String())
             Dim cnt = files.Length
         End If
     End Sub
 
-    Private Sub canvasActiveDocument_Drop(sender As Object, e As DragEventArgs)
+    Private Sub canvasActiveDocument_Drop(sender As Object, e As DragEventArgs) Handles canvasActiveDocument.Drop
         If e.Data.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
             Dim files$() = DirectCast(e.Data.GetData(System.Windows.Forms.DataFormats.FileDrop), String())
             Dim file$

@@ -487,7 +487,7 @@ Partial Public Class CsApplication
         ' File commands that act on a document do nothing when no document is active.
         If Not (ActiveDocument Is Nothing) Then CloseActiveDocument()
     End Sub
-    Private Sub menuFileSave_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub menuFileSave_Click(sender As Object, e As RoutedEventArgs) Handles tbBtnSave.Click
         If ActiveDocument Is Nothing = False Then ActiveDocument.SaveDocument(CsSaveType.Save)
     End Sub
     Private Sub menuFileSaveAs_Click(sender As Object, e As RoutedEventArgs)
@@ -506,10 +506,10 @@ Partial Public Class CsApplication
     Private Sub menuFileExport_Click(sender As Object, e As RoutedEventArgs)
         If ActiveDocument Is Nothing = False Then ActiveDocument.Export()
     End Sub
-    Private Sub menuFilePageSetup_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
+    Private Sub menuFilePageSetup_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles tbBtnPageSetup.Click
         showPageSetup(CsPageSetupForm.CsPageSetupType.CurrentDrawingEdit)
     End Sub
-    Private Sub menuFilePrint_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub menuFilePrint_Click(sender As Object, e As RoutedEventArgs) Handles tbBtnPrint.Click
         If ActiveDocument Is Nothing = False Then ActiveDocument.Print()
     End Sub
     Private Sub menuFileLastDrawing1_Click(sender As Object, e As RoutedEventArgs)

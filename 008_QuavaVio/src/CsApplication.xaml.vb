@@ -48,7 +48,6 @@ Partial Public Class CsApplication
     'File Menu
     Friend WithEvents menuFileNewDrawing As System.Windows.Controls.MenuItem
     Friend WithEvents menuFileTemplate As System.Windows.Controls.MenuItem
-    Friend WithEvents menuDrawingBackupExplorer As System.Windows.Controls.MenuItem
     ''' <summary>
     ''' There are exactly four fixed slots for recently opened drawings, so a longer list has no
     ''' item to show its fifth and later entries.

@@ -179,9 +179,8 @@ Partial Public Class CsDocument
         frm.Dispose()
     End Sub
 
-    ''' <summary>Writes the drawing to a DWG or DXF file. Trial mode refuses it, as saving.</summary>
+    ''' <summary>Writes the drawing to a DWG or DXF file.</summary>
     Public Sub Export()
-        If Not checkTrialMode("export") Then Exit Sub
         Dim sfd As New System.Windows.Forms.SaveFileDialog
         sfd.Filter = "AutoCAD Drawing (*.dwg)|*.dwg|AutoCAD DXF (*.dxf)|*.dxf"
         sfd.FileName = Name & ".dwg"

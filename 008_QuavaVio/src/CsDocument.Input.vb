@@ -935,19 +935,11 @@ Partial Public Class CsDocument
             If TypeOf nextEnt Is CsSymbolReference Then
                 DirectCast(nextEnt, CsSymbolReference).InsertionPointSet = False
                 DirectCast(nextEnt, CsSymbolReference).IsRotating = False
-                If ent.DataObject IsNot Nothing Then cloneDataObject(ent, nextEnt)
             End If
             pCurrEntity = nextEnt
         ElseIf pMode = CsMode.Image Then
             Mode = CsMode.Selection
         End If
-    End Sub
-
-    ''' <summary>Gives the next symbol its own copy of the placed symbol's data.</summary>
-    Private Shared Sub cloneDataObject(ByVal src As CsEntity, ByVal dest As CsEntity)
-        Dim d As Object = CObj(src.DataObject).Clone()
-        dest.DataObject = d
-        d.SymbolReference = dest
     End Sub
 
     ''' <summary>Irrigation equipment placed is known to the zoning dialog's cache.</summary>

@@ -427,7 +427,8 @@ Partial Public Class CsDocument
         Dim interval As Integer = GetAutoSaveSeconds()
         If interval > 0 AndAlso AutoSaveTime >= interval Then
             AutoSaveTime = 0
-            autoSave()
+            ' A changed drawing with no file yet is not written unasked: the status bar asks to save it.
+            If Path = "" AndAlso Not isSymbolSource AndAlso IsModified Then csApp.statusAutoSaveDrawing.Visibility = Visibility.Visible Else autoSave()
         End If
     End Sub
 
