@@ -1,0 +1,40 @@
+Imports System.IO
+Imports System.Reflection
+Imports QuavaVio
+
+''' <summary>
+''' Start-up's database step (CheckDatabase): each missing .mdb is built from the program's
+''' data\*.sql through the ADODB stand-in, then none of the five product databases is missing.
+''' CheckDatabase itself can't run here (its DatabaseLocation reads modMain.csApp, a WPF window),
+''' so its two steps run as it calls them, on a fresh folder (test.runsettings sets MONO_IOMAP=all).
+''' </summary>
+Public Class DatabaseStartTests
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "qv-" & Guid.NewGuid.ToString("N"))
+
+    Private Sub build(name As String)
+        GetType(modDatabaseFunctions).GetMethod("buildDatabaseFromScript", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {folder, name})
+    End Sub
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+    End Sub
+
+    <Fact>
+    Public Sub ShippedScripts_BuildTheSixDatabases()
+        Assert.Equal(5, modDatabaseFunctions.getMissingDatabases(folder).Count)
+        For Each name As String In {"Irrigation", "Landscape", "Lighting", "Drainage", "Misc", "Settings"}
+            build("IXRORIO " & name)
+            Assert.True(New FileInfo(Path.Combine(folder, "IXRORIO " & name & ".mdb")).Length > 0, name)
+        Next
+        Assert.Equal(0, modDatabaseFunctions.getMissingDatabases(folder).Count)
+    End Sub
+
+    <Fact>
+    Public Sub ExistingDatabase_IsLeftAsItIs()
+        Dim file As String = Path.Combine(folder, "IXRORIO Misc.mdb")
+        IO.File.WriteAllText(file, "user data")
+        build("IXRORIO Misc")
+        Assert.Equal("user data", IO.File.ReadAllText(file))
+    End Sub
+
+End Class
