@@ -13,8 +13,8 @@ Partial Public Class CsDocument
     ''' <summary>The sprinkler dialog sets the sprinkler a row (SprinklerLayout) or a variable arc head (VanPlacement) places.</summary>
     Public SprinklerLayout As CsSprinklerLayout
     Public VanPlacement As CsVanPlacement
-    ''' <summary>Each polyline finished in Polyline mode becomes a pipe: a copy of this one.</summary>
-    Public PipeToDraw As CsPipe
+    ''' <summary>Each polyline finished in Polyline mode gets a copy of this pipe, drip tubing, wire, drainage pipe or linear drain.</summary>
+    Public PipeToDraw As CsDataObject
     Private pipeHop As CsPipeHop
     Private boundary As CsBoundary
     Private measure As New CsMeasure
@@ -920,9 +920,10 @@ Partial Public Class CsDocument
         addEquipmentToZoning(ent)
         Anchor.Visible = False
         If pMode = CsMode.Polyline And PipeToDraw IsNot Nothing Then
-            Dim pipe As CsPipe = PipeToDraw.Clone
+            Dim pipe As Object = cloneToDraw()
             ent.DataObject = pipe
             pipe.ParentEntity = ent
+            addEquipmentToZoning(ent)
             ent.Update(CsUpdateType.Redraw)
         ElseIf pMode = CsMode.Polyline And DrainageAreaToDraw IsNot Nothing Then
             assignDrainageArea(ent)
@@ -941,6 +942,13 @@ Partial Public Class CsDocument
             Mode = CsMode.Selection
         End If
     End Sub
+
+    ''' <summary>A copy of PipeToDraw. Pipe and drip tubing clone through Friend methods, which a late-bound call cannot reach.</summary>
+    Private Function cloneToDraw() As Object
+        If TypeOf PipeToDraw Is CsPipe Then Return DirectCast(PipeToDraw, CsPipe).Clone
+        If TypeOf PipeToDraw Is CsDripTubing Then Return DirectCast(PipeToDraw, CsDripTubing).Clone
+        Return CObj(PipeToDraw).Clone
+    End Function
 
     ''' <summary>Irrigation equipment placed is known to the zoning dialog's cache.</summary>
     Private Shared Sub addEquipmentToZoning(ByVal ent As CsEntity)
