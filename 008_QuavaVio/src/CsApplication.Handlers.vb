@@ -26,10 +26,10 @@ Partial Public Class CsApplication
     End Sub
 
     ''' <summary>
-    ''' Hands the document a prepared entity to place in the mode, the way the equipment dialogs
-    ''' hand over a symbol.
+    ''' Hands the document a prepared entity to place in the mode (the dialogs hand over their symbol,
+    ''' text or area line this way). The flag keeps the entity while Mode is set, then is lowered.
     ''' </summary>
-    Private Sub placeEntity(ByVal ent As CsEntity, ByVal mode As CsMode)
+    Friend Sub placeEntity(ByVal ent As CsEntity, ByVal mode As CsMode)
         ActiveDocument.CancelCurrEntityClear = True
         ActiveDocument.CurrEntity = ent
         ActiveDocument.Mode = mode
@@ -88,7 +88,7 @@ Partial Public Class CsApplication
     ''' thickness for new entities; otherwise it is put on every selected entity as one undo step.
     ''' Nothing (no value) leaves that property as it is.
     ''' </summary>
-    Private Sub applyActiveProperties(ByVal newColor As CsColor, ByVal newLineStyle As CsLineStyle?, ByVal newThickness As CsLineThickness)
+    Friend Sub applyActiveProperties(ByVal newColor As CsColor, ByVal newLineStyle As CsLineStyle?, ByVal newThickness As CsLineThickness)
         Dim doc As CsDocument = ActiveDocument
         If doc Is Nothing Then Exit Sub
         If doc.Selection.Count = 0 Then

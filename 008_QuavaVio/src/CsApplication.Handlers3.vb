@@ -34,18 +34,22 @@ Partial Public Class CsApplication
         openEquipmentForm(CsDataObjectType.CsAccessory, CsAccessoryType.Drainage)
     End Sub
 
-    ''' <summary>
-    ''' OpenForm restores an open form of the same type instead of showing a new one; as one form
-    ''' type serves every kind, an open one of another kind is closed first.
-    ''' </summary>
     Private Sub openEquipmentForm(ByVal objectType As CsDataObjectType, Optional ByVal accessoryType As CsAccessoryType = CsAccessoryType.Irrigation)
         If ActiveDocument Is Nothing Then Exit Sub
-        For Each open As CsEquipmentForm In System.Windows.Forms.Application.OpenForms.OfType(Of CsEquipmentForm).ToList
-            If open.ObjectType <> objectType Or open.AccessoryType <> accessoryType Then open.Close()
-        Next
         Dim f As New CsEquipmentForm
         f.ObjectType = objectType
         f.AccessoryType = accessoryType
+        openFormOfKind(f, Function(open) open.ObjectType = objectType And open.AccessoryType = accessoryType)
+    End Sub
+
+    ''' <summary>
+    ''' OpenForm restores an open form of the same type instead of showing a new one; where one form
+    ''' type serves several kinds, an open one of another kind is closed first.
+    ''' </summary>
+    Private Sub openFormOfKind(Of T As System.Windows.Forms.Form)(ByVal f As T, ByVal sameKind As Func(Of T, Boolean))
+        For Each open As T In System.Windows.Forms.Application.OpenForms.OfType(Of T).ToList
+            If Not sameKind(open) Then open.Close()
+        Next
         OpenForm(f)
     End Sub
 

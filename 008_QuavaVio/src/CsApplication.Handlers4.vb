@@ -20,12 +20,11 @@ Partial Public Class CsApplication
         wireForm.cmbWireType.SelectedIndex = If(sender Is menuIrrigationWire OrElse sender Is tbIrrigationWire, 0, 1)
     End Sub
 
-    Private Sub menuDrainagePipe_Click(sender As Object, e As RoutedEventArgs) Handles menuDrainagePipe.Click, tbDrainPipe.Click, tbBtnAddDrainPipe.Click
-        If ActiveDocument IsNot Nothing Then OpenForm(New CsDrainagePipeForm)
-    End Sub
-
-    Private Sub menuDrainageLinearDrains_Click(sender As Object, e As RoutedEventArgs) Handles menuDrainageLinearDrains.Click, tbDrainLinearDrains.Click
-        If ActiveDocument IsNot Nothing Then OpenForm(New CsLinearDrainForm)
+    ''' <summary>One dialog serves drainage pipe and linear drains; the command sets which.</summary>
+    Private Sub menuDrainagePipe_Click(sender As Object, e As RoutedEventArgs) Handles menuDrainagePipe.Click, tbDrainPipe.Click, tbBtnAddDrainPipe.Click, menuDrainageLinearDrains.Click, tbDrainLinearDrains.Click
+        If ActiveDocument Is Nothing Then Exit Sub
+        Dim linear As Boolean = sender Is menuDrainageLinearDrains OrElse sender Is tbDrainLinearDrains
+        openFormOfKind(New CsDrainagePipeForm With {.LinearDrain = linear}, Function(open) open.LinearDrain = linear)
     End Sub
 
     Private Sub menuLandscapeAreaVolumeCalcs_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapeAreaVolumeCalcs.Click, tbLandscapeAreaVolumeCalcs.Click

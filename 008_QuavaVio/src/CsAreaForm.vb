@@ -24,26 +24,14 @@ Public Class CsAreaForm
 
     Private Sub loadCategories()
         Dim rs As ADODB.Recordset = OpenQuery(lConn, "SELECT Key, Name FROM FillMaterialCategories ORDER BY Name ASC")
-        Do Until rs.EOF
-            addComboItem(cmbCategories, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastFillMaterialCategory Then cmbCategories.SelectedIndex = cmbCategories.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbCategories.Items.Count > 0 And cmbCategories.SelectedIndex < 0 Then cmbCategories.SelectedIndex = 0
+        fillComboFromRecords(cmbCategories, rs, "Name", csApp.Settings.LastFillMaterialCategory)
     End Sub
 
     Private Sub loadMaterials()
         cmbMaterial.Items.Clear()
         If cmbCategories.SelectedIndex < 0 Then Exit Sub
         Dim rs As ADODB.Recordset = OpenQuery(lConn, "SELECT Key, Description FROM FillMaterials WHERE CategoryKey = ? ORDER BY Description ASC", cmbCategories.SelectedItem.Value)
-        Do Until rs.EOF
-            addComboItem(cmbMaterial, rs.Fields("Description").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastFillMaterial Then cmbMaterial.SelectedIndex = cmbMaterial.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbMaterial.Items.Count > 0 And cmbMaterial.SelectedIndex < 0 Then cmbMaterial.SelectedIndex = 0
+        fillComboFromRecords(cmbMaterial, rs, "Description", csApp.Settings.LastFillMaterial)
     End Sub
 
     Private Sub cmbCategories_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbCategories.SelectedIndexChanged

@@ -352,7 +352,7 @@ Public Class CsDistribution
                             Select Case ent.DataObject.ObjectType
                                 Case CsDataObjectType.CsDripTubing
                                     t = ent.DataObject
-                                    ' Unzoned tubing, or tubing with type None, is kept aside and
+                                    ' Unzoned tubing, or single-line tubing, is kept aside and
                                     ' later attached to any boundary it connects to.
                                     If t.Type <> CsDripTubingType.SingleLine And t.ZoneId > 0 Then
                                         Try

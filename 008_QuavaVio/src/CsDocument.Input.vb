@@ -354,11 +354,7 @@ Partial Public Class CsDocument
             u.EndUndo()
         End If
         Selection.GripEntity = Nothing
-        For Each ent As CsEntity In Selection.Items
-            ent.Update(If(Selection.Count = 1, CsUpdateType.SelectionWithGrips, CsUpdateType.SelectionWithNoGrips))
-        Next
-        Selection.Update()
-        Selection.UpdateSelectionDependencies()
+        selectionEditRefresh()
     End Sub
 
     Private Sub assignDrainageArea(ByVal ent As CsEntity)
@@ -421,10 +417,7 @@ Partial Public Class CsDocument
                 snap.DeletePoint(p)
             Case CsMode.Move
                 If clicks = 0 Then
-                    basePoint = p
-                    Selection.HandlePoint = p
-                    Anchor.Point = p
-                    clicks = 1
+                    pickBasePoint(p)
                 Else
                     Selection.MoveGripPoint(p, 0, False)
                     Dim u As New CsUndoMove(Me)
@@ -435,10 +428,7 @@ Partial Public Class CsDocument
                 End If
             Case CsMode.Rotate
                 If clicks = 0 Then
-                    basePoint = p
-                    Selection.HandlePoint = p
-                    Anchor.Point = p
-                    clicks = 1
+                    pickBasePoint(p)
                 Else
                     trackPoint(p)
                     Dim u As New CsUndoRotate(Me)
@@ -449,10 +439,7 @@ Partial Public Class CsDocument
                 End If
             Case CsMode.Scale
                 If clicks = 0 Then
-                    basePoint = p
-                    Selection.HandlePoint = p
-                    Anchor.Point = p
-                    clicks = 1
+                    pickBasePoint(p)
                 ElseIf clicks = 1 Then
                     refDistance = getDistance(basePoint, p)
                     If refDistance > 0 Then clicks = 2
@@ -501,33 +488,11 @@ Partial Public Class CsDocument
                 Anchor.Point = p
                 arc.Update(CsUpdateType.Redraw)
             Case CsMode.Ellipse
-                Dim el As CsEllipse = TryCast(pCurrEntity, CsEllipse)
-                If el Is Nothing Then
-                    el = New CsEllipse(Me)
-                    pCurrEntity = el
-                End If
-                If Not el.StartPointSet Then
-                    el.StartPoint = p : el.EndPoint = p
-                    Anchor.Point = p
-                    el.Update(CsUpdateType.Redraw)
-                Else
-                    el.EndPoint = p
-                    placeCurrent()
-                End If
+                Dim el As CsEllipse = If(TryCast(pCurrEntity, CsEllipse), New CsEllipse(Me))
+                pickCorner(el, el.StartPointSet, p)
             Case CsMode.Rectangle
-                Dim rc As CsRectangle = TryCast(pCurrEntity, CsRectangle)
-                If rc Is Nothing Then
-                    rc = New CsRectangle(Me)
-                    pCurrEntity = rc
-                End If
-                If Not rc.StartPointSet Then
-                    rc.StartPoint = p : rc.EndPoint = p
-                    Anchor.Point = p
-                    rc.Update(CsUpdateType.Redraw)
-                Else
-                    rc.EndPoint = p
-                    placeCurrent()
-                End If
+                Dim rc As CsRectangle = If(TryCast(pCurrEntity, CsRectangle), New CsRectangle(Me))
+                pickCorner(rc, rc.StartPointSet, p)
             Case CsMode.Text, CsMode.Image
                 If pCurrEntity Is Nothing Then Exit Sub
                 setInsertionPoint(pCurrEntity, p)
@@ -761,18 +726,10 @@ Partial Public Class CsDocument
                 End If
             Case CsMode.Ellipse
                 Dim el As CsEllipse = TryCast(pCurrEntity, CsEllipse)
-                If el IsNot Nothing AndAlso el.StartPointSet Then
-                    el.EndPoint = p
-                    el.Update(CsUpdateType.Redraw)
-                    showCommandLine(el.StartPoint, p)
-                End If
+                If el IsNot Nothing AndAlso el.StartPointSet Then trackCorner(el, p)
             Case CsMode.Rectangle
                 Dim rc As CsRectangle = TryCast(pCurrEntity, CsRectangle)
-                If rc IsNot Nothing AndAlso rc.StartPointSet Then
-                    rc.EndPoint = p
-                    rc.Update(CsUpdateType.Redraw)
-                    showCommandLine(rc.StartPoint, p)
-                End If
+                If rc IsNot Nothing AndAlso rc.StartPointSet Then trackCorner(rc, p)
             Case CsMode.Text, CsMode.Image
                 If pCurrEntity IsNot Nothing Then setInsertionPoint(pCurrEntity, p)
             Case CsMode.Symbol
@@ -833,6 +790,40 @@ Partial Public Class CsDocument
                     ActiveSheet.DrawClippingRegion()
                 End If
         End Select
+    End Sub
+
+    ''' <summary>First pick of move, rotate and scale: the base point, taken by the selection handle and the anchor.</summary>
+    Private Sub pickBasePoint(ByVal p As Point)
+        basePoint = p
+        Selection.HandlePoint = p
+        Anchor.Point = p
+        clicks = 1
+    End Sub
+
+    ''' <summary>
+    ''' Ellipse and rectangle take two corners: the first pick starts the shape, the pointer moves
+    ''' its end, the second pick places it. Both hold Public StartPoint and EndPoint, set late bound.
+    ''' </summary>
+    Private Sub pickCorner(ByVal shape As CsEntity, ByVal startSet As Boolean, ByVal p As Point)
+        Dim corners As Object = shape
+        pCurrEntity = shape
+        If startSet Then
+            corners.EndPoint = p
+            placeCurrent()
+        Else
+            ' Start before end: the ellipse's EndPoint setter snaps from the start point.
+            corners.StartPoint = p
+            corners.EndPoint = p
+            Anchor.Point = p
+            shape.Update(CsUpdateType.Redraw)
+        End If
+    End Sub
+
+    Private Sub trackCorner(ByVal shape As CsEntity, ByVal p As Point)
+        Dim corners As Object = shape
+        corners.EndPoint = p
+        shape.Update(CsUpdateType.Redraw)
+        showCommandLine(corners.StartPoint, p)
     End Sub
 
     Private Function isMultiPointMode() As Boolean

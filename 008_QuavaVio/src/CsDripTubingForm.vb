@@ -23,26 +23,14 @@ Public Class CsDripTubingForm
     ''' <summary>The tubing categories; the last one chosen is kept as LastTubingManufacturer.</summary>
     Private Sub loadCategories()
         Dim rs As ADODB.Recordset = OpenQuery(iConn, "SELECT Key, Name FROM TubingCategories ORDER BY Name ASC")
-        Do Until rs.EOF
-            addComboItem(cmbCategories, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastTubingManufacturer Then cmbCategories.SelectedIndex = cmbCategories.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbCategories.Items.Count > 0 And cmbCategories.SelectedIndex < 0 Then cmbCategories.SelectedIndex = 0
+        fillComboFromRecords(cmbCategories, rs, "Name", csApp.Settings.LastTubingManufacturer)
     End Sub
 
     Private Sub loadTubing()
         cmbTubing.Items.Clear()
         If cmbCategories.SelectedIndex < 0 Then Exit Sub
         Dim rs As ADODB.Recordset = OpenQuery(iConn, "SELECT Key, Description FROM Tubing WHERE TubingCategoryKey = ? ORDER BY Description ASC", cmbCategories.SelectedItem.Value)
-        Do Until rs.EOF
-            addComboItem(cmbTubing, rs.Fields("Description").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastTubing Then cmbTubing.SelectedIndex = cmbTubing.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbTubing.Items.Count > 0 And cmbTubing.SelectedIndex < 0 Then cmbTubing.SelectedIndex = 0
+        fillComboFromRecords(cmbTubing, rs, "Description", csApp.Settings.LastTubing)
     End Sub
 
     Private Sub cmbCategories_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbCategories.SelectedIndexChanged

@@ -126,14 +126,7 @@ Public Class CsEquipmentForm
             manufacturerTable = acc.ManufacturerTableName
         End If
         rs.Open("SELECT Key, Name FROM " & manufacturerTable & " ORDER BY Name ASC", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
-        While Not rs.EOF
-            addComboItem(cmbManufacturers, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = lastSetting("Manufacturer") Then cmbManufacturers.SelectedIndex = cmbManufacturers.Items.Count - 1
-            rs.MoveNext()
-        End While
-        rs.Close()
-        ' An unknown saved manufacturer selects the first; an empty table selects nothing.
-        If cmbManufacturers.Items.Count > 0 And cmbManufacturers.SelectedIndex < 0 Then cmbManufacturers.SelectedIndex = 0
+        fillComboFromRecords(cmbManufacturers, rs, "Name", lastSetting("Manufacturer"))
     End Sub
 
     Private Sub loadItems()
@@ -267,11 +260,7 @@ Public Class CsEquipmentForm
                 sym.Color.Color = newObj.Color
                 sym.Scale = convFeetToUnits(symbolScale())
                 csApp.ActiveDocument.ClearCurrentEntity()
-                ' The flag is raised only while CurrEntity and Mode are set.
-                csApp.ActiveDocument.CancelCurrEntityClear = True
-                csApp.ActiveDocument.CurrEntity = sym
-                csApp.ActiveDocument.Mode = CsMode.Symbol
-                csApp.ActiveDocument.CancelCurrEntityClear = False
+                csApp.placeEntity(sym, CsMode.Symbol)
             End If
             Me.Close()
         End If

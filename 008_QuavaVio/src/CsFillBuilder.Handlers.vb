@@ -146,12 +146,19 @@ Partial Public Class CsFillBuilder
         Return WColor.FromArgb(CByte(percent * 255 / 100), c.R, c.G, c.B)
     End Function
 
-    ''' <summary>Asks for a colour, keeping the alpha of the current one; Nothing on cancel.</summary>
-    Private Shared Function pickColor(ByVal current As WColor) As WColor?
-        Dim result = GetColorFromDialog(current)
-        If result Is Nothing OrElse result.GetType().Name <> "Color" Then Return Nothing
+    ''' <summary>
+    ''' Asks for a new colour in place of color, keeping its alpha, and shows it on the labels;
+    ''' False on cancel.
+    ''' </summary>
+    Private Shared Function pickColor(ByRef color As WColor, ParamArray labels() As Label) As Boolean
+        Dim result = GetColorFromDialog(color)
+        If result Is Nothing OrElse result.GetType().Name <> "Color" Then Return False
         Dim c As WColor = result
-        Return WColor.FromArgb(current.A, c.R, c.G, c.B)
+        color = WColor.FromArgb(color.A, c.R, c.G, c.B)
+        For Each lbl As Label In labels
+            lbl.BackColor = opaque(color)
+        Next
+        Return True
     End Function
 
     Private Shared Function imageThumbnail(ByVal img As System.Windows.Media.Imaging.BitmapSource) As System.Drawing.Bitmap
@@ -176,50 +183,23 @@ Partial Public Class CsFillBuilder
     End Sub
 
     Private Sub lblSolidColor_Click(sender As Object, e As EventArgs) Handles lblSolidColor.Click
-        Dim c = pickColor(pFill.SolidColor)
-        If c.HasValue Then
-            pFill.SolidColor = c.Value
-            lblSolidColor.BackColor = opaque(c.Value)
-            fillChangedByUser()
-        End If
+        If pickColor(pFill.SolidColor, lblSolidColor) Then fillChangedByUser()
     End Sub
 
     Private Sub lblGradiantColor1_Click(sender As Object, e As EventArgs) Handles lblLinearGradiantColor1.Click, lblRadialGradiantColor1.Click
-        Dim c = pickColor(pFill.GradiantColor1)
-        If c.HasValue Then
-            pFill.GradiantColor1 = c.Value
-            lblLinearGradiantColor1.BackColor = opaque(c.Value)
-            lblRadialGradiantColor1.BackColor = opaque(c.Value)
-            fillChangedByUser()
-        End If
+        If pickColor(pFill.GradiantColor1, lblLinearGradiantColor1, lblRadialGradiantColor1) Then fillChangedByUser()
     End Sub
 
     Private Sub lblGradiantColor2_Click(sender As Object, e As EventArgs) Handles lblLinearGradiantColor2.Click, lblRadialGradiantColor2.Click
-        Dim c = pickColor(pFill.GradiantColor2)
-        If c.HasValue Then
-            pFill.GradiantColor2 = c.Value
-            lblLinearGradiantColor2.BackColor = opaque(c.Value)
-            lblRadialGradiantColor2.BackColor = opaque(c.Value)
-            fillChangedByUser()
-        End If
+        If pickColor(pFill.GradiantColor2, lblLinearGradiantColor2, lblRadialGradiantColor2) Then fillChangedByUser()
     End Sub
 
     Private Sub lblHatchColor_Click(sender As Object, e As EventArgs) Handles lblHatchColor.Click
-        Dim c = pickColor(pFill.HatchColor)
-        If c.HasValue Then
-            pFill.HatchColor = c.Value
-            lblHatchColor.BackColor = opaque(c.Value)
-            fillChangedByUser()
-        End If
+        If pickColor(pFill.HatchColor, lblHatchColor) Then fillChangedByUser()
     End Sub
 
     Private Sub lblHatchBackgroundColor_Click(sender As Object, e As EventArgs) Handles lblHatchBackgroundColor.Click
-        Dim c = pickColor(pFill.HatchBackgroundColor)
-        If c.HasValue Then
-            pFill.HatchBackgroundColor = c.Value
-            lblHatchBackgroundColor.BackColor = opaque(c.Value)
-            fillChangedByUser()
-        End If
+        If pickColor(pFill.HatchBackgroundColor, lblHatchBackgroundColor) Then fillChangedByUser()
     End Sub
 
     ''' <summary>The opacity sliders set the alpha of their colour (0 to 100 percent).</summary>
@@ -266,31 +246,21 @@ Partial Public Class CsFillBuilder
         fillChangedByUser()
     End Sub
 
-    Private Sub txtScale_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtScale.Validating
-        If validateNumTextBox(txtScale, , True) Then
-            pFill.HatchScale = CDbl(txtScale.Text)
-            fillChangedByUser()
-        Else
+    ''' <summary>The hatch and image scales must be above zero; the image angle may be any number.</summary>
+    Private Sub txtScaleOrImageAngle_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtScale.Validating, txtImageAngle.Validating, txtImageScale.Validating
+        Dim txt As TextBox = sender
+        If Not validateNumTextBox(txt, , txt IsNot txtImageAngle) Then
             e.Cancel = True
+            Exit Sub
         End If
-    End Sub
-
-    Private Sub txtImageAngle_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtImageAngle.Validating
-        If validateNumTextBox(txtImageAngle) Then
-            pFill.ImageAngle = CDbl(txtImageAngle.Text)
-            fillChangedByUser()
+        If txt Is txtScale Then
+            pFill.HatchScale = CDbl(txt.Text)
+        ElseIf txt Is txtImageAngle Then
+            pFill.ImageAngle = CDbl(txt.Text)
         Else
-            e.Cancel = True
+            pFill.ImageScale = CDbl(txt.Text)
         End If
-    End Sub
-
-    Private Sub txtImageScale_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtImageScale.Validating
-        If validateNumTextBox(txtImageScale, , True) Then
-            pFill.ImageScale = CDbl(txtImageScale.Text)
-            fillChangedByUser()
-        Else
-            e.Cancel = True
-        End If
+        fillChangedByUser()
     End Sub
 
     Private Sub txtRenderAngle_TextChanged(sender As Object, e As EventArgs) Handles txtRenderAngle.TextChanged

@@ -33,13 +33,7 @@ Partial Public Class CsFixtureDatabase
     Private Sub fillCombo(ByVal cmb As ComboBox, ByVal table As String, ByVal lastKey As String)
         Dim rs As ADODB.Recordset = OpenQuery(liConn, "SELECT [Key], Name FROM " & table & " ORDER BY Name ASC")
         cmb.Items.Clear()
-        While Not rs.EOF
-            addComboItem(cmb, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = lastKey Then cmb.SelectedIndex = cmb.Items.Count - 1
-            rs.MoveNext()
-        End While
-        rs.Close()
-        If cmb.Items.Count > 0 And cmb.SelectedIndex < 0 Then cmb.SelectedIndex = 0
+        fillComboFromRecords(cmb, rs, "Name", lastKey)
     End Sub
 
     ''' <summary>The bases of the chosen manufacturer and category; each row's Tag is its key.</summary>

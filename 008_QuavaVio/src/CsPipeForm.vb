@@ -22,13 +22,7 @@ Public Class CsPipeForm
 
     Private Sub loadCategories()
         Dim rs As ADODB.Recordset = OpenQuery(iConn, "SELECT Key, Name FROM PipeCategories ORDER BY Name ASC")
-        Do Until rs.EOF
-            addComboItem(cmbCategories, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastPipeCategory Then cmbCategories.SelectedIndex = cmbCategories.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbCategories.Items.Count > 0 And cmbCategories.SelectedIndex < 0 Then cmbCategories.SelectedIndex = 0
+        fillComboFromRecords(cmbCategories, rs, "Name", csApp.Settings.LastPipeCategory)
     End Sub
 
     ''' <summary>
@@ -38,13 +32,7 @@ Public Class CsPipeForm
         cmbPipe.Items.Clear()
         If cmbCategories.SelectedIndex < 0 Then Exit Sub
         Dim rs As ADODB.Recordset = OpenQuery(iConn, "SELECT Key, Description FROM Pipe WHERE PipeCategoryKey = ? ORDER BY InsideDiameter ASC", cmbCategories.SelectedItem.Value)
-        Do Until rs.EOF
-            addComboItem(cmbPipe, rs.Fields("Description").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastPipe Then cmbPipe.SelectedIndex = cmbPipe.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbPipe.Items.Count > 0 And cmbPipe.SelectedIndex < 0 Then cmbPipe.SelectedIndex = 0
+        fillComboFromRecords(cmbPipe, rs, "Description", csApp.Settings.LastPipe)
     End Sub
 
     Private Sub cmbCategories_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbCategories.SelectedIndexChanged

@@ -189,46 +189,29 @@ Partial Public Class CsPlantsForm
         currPlant.SaveRecord()
     End Sub
 
-    ''' <summary>Heights and diameters are shown in drawing units and kept in feet.</summary>
-    Private Sub txtMaxHeight_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxHeight.Validating
+    ''' <summary>
+    ''' Heights and diameters are shown in drawing units and kept in feet; the flower size is shown
+    ''' in inches or centimetres and kept in inches.
+    ''' </summary>
+    Private Sub txtSpecies_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxHeight.Validating, txtMaxDiameter.Validating,
+            txtFlowerSize.Validating, txtLifeSpan.Validating
         If Not editing() Then Exit Sub
-        If validateNumTextBox(txtMaxHeight) Then
-            currPlant.MatureHeight = convUnitsToFeet(CDbl(txtMaxHeight.Text))
-            currPlant.SaveRecord()
-        Else
+        Dim txt As TextBox = sender
+        If Not validateNumTextBox(txt) Then
             e.Cancel = True
+            Exit Sub
         End If
-    End Sub
-
-    Private Sub txtMaxDiameter_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtMaxDiameter.Validating
-        If Not editing() Then Exit Sub
-        If validateNumTextBox(txtMaxDiameter) Then
-            currPlant.MatureDiameter = convUnitsToFeet(CDbl(txtMaxDiameter.Text))
-            currPlant.SaveRecord()
+        Dim value As Double = CDbl(txt.Text)
+        If txt Is txtMaxHeight Then
+            currPlant.MatureHeight = convUnitsToFeet(value)
+        ElseIf txt Is txtMaxDiameter Then
+            currPlant.MatureDiameter = convUnitsToFeet(value)
+        ElseIf txt Is txtFlowerSize Then
+            currPlant.FlowerSize = convInCmToInches(value)
         Else
-            e.Cancel = True
+            currPlant.LifeSpan = value
         End If
-    End Sub
-
-    ''' <summary>The flower size is shown in inches or centimetres and kept in inches.</summary>
-    Private Sub txtFlowerSize_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtFlowerSize.Validating
-        If Not editing() Then Exit Sub
-        If validateNumTextBox(txtFlowerSize) Then
-            currPlant.FlowerSize = convInCmToInches(CDbl(txtFlowerSize.Text))
-            currPlant.SaveRecord()
-        Else
-            e.Cancel = True
-        End If
-    End Sub
-
-    Private Sub txtLifeSpan_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtLifeSpan.Validating
-        If Not editing() Then Exit Sub
-        If validateNumTextBox(txtLifeSpan) Then
-            currPlant.LifeSpan = CDbl(txtLifeSpan.Text)
-            currPlant.SaveRecord()
-        Else
-            e.Cancel = True
-        End If
+        currPlant.SaveRecord()
     End Sub
 
     Private Sub txtGeneralNotes_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtGeneralNotes.Validating
@@ -298,10 +281,7 @@ Partial Public Class CsPlantsForm
                 Dim pline As New CsPolyline(doc)
                 makePlantArea(pline)
                 doc.ClearCurrentEntity()
-                doc.CancelCurrEntityClear = True
-                doc.CurrEntity = pline
-                doc.Mode = CsMode.Polyline
-                doc.CancelCurrEntityClear = False
+                csApp.placeEntity(pline, CsMode.Polyline)
             End If
             Me.Close()
         End If

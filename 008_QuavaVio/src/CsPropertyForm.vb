@@ -58,23 +58,8 @@ Public Class CsPropertyForm
         thickness.Inherited = chkThicknessInherited.Checked
         thickness.Thickness = CDbl(txtThickness.Text)
         Dim style As CsLineStyle = [Enum].Parse(GetType(CsLineStyle), cmbLineStyle.Text)
-
-        ' The undo record keeps each entity's old values and swaps them back.
-        Dim u As New CsUndoProperties(doc)
-        For Each ent As CsEntity In doc.Selection.Items
-            Dim rec As New CsUndoEntityProperties
-            rec.Entity = ent
-            rec.Color = ent.Color.Clone
-            rec.LineStyle = ent.LineStyle
-            rec.LineThickness = ent.LineThickness.Clone
-            u.EntityProperties.Add(rec)
-            ent.Color = pColor.Clone
-            ent.LineStyle = style
-            ent.LineThickness = thickness.Clone
-            ent.Update(CsUpdateType.Redraw)
-        Next
-        u.EndUndo()
-        csApp.updateActivePropertiesControls()
+        ' The same step as the main window's colour, style and thickness controls: one undo record.
+        csApp.applyActiveProperties(pColor, style, thickness)
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click

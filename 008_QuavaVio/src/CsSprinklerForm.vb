@@ -29,13 +29,7 @@ Public Class CsSprinklerForm
 
     Private Sub loadManufacturers()
         Dim rs As ADODB.Recordset = OpenQuery(iConn, "SELECT Key, Name FROM SprinklerManufacturers ORDER BY Name ASC")
-        Do Until rs.EOF
-            addComboItem(cmbManufacturers, rs.Fields("Name").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastSprinklerManufacturer Then cmbManufacturers.SelectedIndex = cmbManufacturers.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbManufacturers.Items.Count > 0 And cmbManufacturers.SelectedIndex < 0 Then cmbManufacturers.SelectedIndex = 0
+        fillComboFromRecords(cmbManufacturers, rs, "Name", csApp.Settings.LastSprinklerManufacturer)
     End Sub
 
     ''' <summary>
@@ -152,7 +146,7 @@ Public Class CsSprinklerForm
     ''' </summary>
     Private Sub lvMain_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles lvMain.ItemCheck
         If Not cancelEvents Then
-            ExecuteQuery(iConn, "UPDATE Sprinklers SET Visible = " & If(e.NewValue = CheckState.Checked, "TRUE", "FALSE") & " WHERE Key = ?", CStr(lvMain.Items(e.Index).Tag))
+            ExecuteQuery(iConn, "UPDATE Sprinklers SET Visible = ? WHERE Key = ?", e.NewValue = CheckState.Checked, CStr(lvMain.Items(e.Index).Tag))
         End If
     End Sub
 
@@ -198,10 +192,7 @@ Public Class CsSprinklerForm
                     sym.Color.Color = spr.Color
                     sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsSprinkler))
                     doc.ClearCurrentEntity()
-                    doc.CancelCurrEntityClear = True
-                    doc.CurrEntity = sym
-                    doc.Mode = CsMode.Symbol
-                    doc.CancelCurrEntityClear = False
+                    csApp.placeEntity(sym, CsMode.Symbol)
                 End If
             Case 1
                 doc.SprinklerLayout.Sprinkler = spr

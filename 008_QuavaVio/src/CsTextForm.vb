@@ -96,10 +96,7 @@ Public Class CsTextForm
             setText(t)
             t.Update(CsUpdateType.Redraw)
             doc.ClearCurrentEntity()
-            doc.CancelCurrEntityClear = True
-            doc.CurrEntity = t
-            doc.Mode = CsMode.Text
-            doc.CancelCurrEntityClear = False
+            csApp.placeEntity(t, CsMode.Text)
         End If
         Close()
     End Sub

@@ -193,7 +193,7 @@ Public Class CsValveForm
                     valve.SymbolReference = sym
                     sym.Color.Inherited = False
                     sym.Color.Color = valve.Color
-                    ' The irrigation symbol scale is read from the Imperial setting and converted
+                    ' The valve's irrigation symbol scale is read from the settings and converted
                     ' from feet to drawing units.
                     sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsValve))
                     csApp.ActiveDocument.ClearCurrentEntity()

@@ -105,10 +105,7 @@ Public Class CsWaterSourceForm
             sym.Color.Color = ws.Color
             sym.Scale = convFeetToUnits(csApp.Settings.SymbolScaleIrrigation(CsDataObjectType.CsWaterSource))
             doc.ClearCurrentEntity()
-            doc.CancelCurrEntityClear = True
-            doc.CurrEntity = sym
-            doc.Mode = CsMode.Symbol
-            doc.CancelCurrEntityClear = False
+            csApp.placeEntity(sym, CsMode.Symbol)
         End If
         Me.Close()
     End Sub

@@ -23,13 +23,7 @@ Public Class CsWireForm
     Private Sub loadWire()
         cmbWire.Items.Clear()
         Dim rs As ADODB.Recordset = OpenQuery(If(cmbWireType.SelectedIndex = 1, liConn, iConn), "SELECT Key, Description FROM Wire ORDER BY Description ASC")
-        Do Until rs.EOF
-            addComboItem(cmbWire, rs.Fields("Description").Value, CStr(rs.Fields("Key").Value))
-            If CStr(rs.Fields("Key").Value) = csApp.Settings.LastWire Then cmbWire.SelectedIndex = cmbWire.Items.Count - 1
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        If cmbWire.Items.Count > 0 And cmbWire.SelectedIndex < 0 Then cmbWire.SelectedIndex = 0
+        fillComboFromRecords(cmbWire, rs, "Description", csApp.Settings.LastWire)
     End Sub
 
     Private Sub cmbWireType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbWireType.SelectedIndexChanged

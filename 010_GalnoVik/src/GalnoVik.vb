@@ -96,8 +96,7 @@ Public Class ReportSettings
     ''' </summary>
     Public ReadOnly Property HasTotalField() As Boolean
         Get
-            ' Fields must be assigned before this is read, or the loop throws. When no Total
-            ' column is found, the getter ends without a Return and so yields False.
+            ' When no Total column is found, the getter ends without a Return and so yields False.
             For Each RF As ReportField In Fields
                 If RF.Type = ReportFieldType.Total Then Return True
             Next
