@@ -80,6 +80,7 @@ Partial Public Class CsDocument
                 Path = ""
                 Name = IO.Path.GetFileNameWithoutExtension(fileName)
         End Select
+        skipBrokenImageReferences = False
         OpenProgress()
         Try
             LoadDocument = LoadDocumentWorker(Me, fileName, loadType)

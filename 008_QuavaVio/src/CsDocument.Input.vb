@@ -158,7 +158,7 @@ Partial Public Class CsDocument
         Select Case pMode
             Case CsMode.Selection
                 cur = csApp.Cursors.Selection
-                If DrainageAreaToDraw IsNot Nothing Then prompt = "Pick the entity for the drainage area." Else prompt = Selection.Count & " entities selected"
+                If DrainageAreaToDraw IsNot Nothing Then prompt = "Pick the polyline for the drainage area." Else prompt = Selection.Count & " entities selected"
             Case CsMode.AddPoint : cur = csApp.Cursors.AddPoint : prompt = "Pick where to add a point on a selected entity."
             Case CsMode.DeletePoint : cur = csApp.Cursors.DelPoint : prompt = "Pick the point to delete from a selected entity."
             Case CsMode.Move : prompt = "Pick the base point, then the new location."
@@ -318,7 +318,7 @@ Partial Public Class CsDocument
         ElseIf Not hit Then
             windowing = True
             windowStart = p
-        ElseIf DrainageAreaToDraw IsNot Nothing AndAlso Selection.Count > 0 Then
+        ElseIf DrainageAreaToDraw IsNot Nothing AndAlso Selection.Count > 0 AndAlso TypeOf Selection.Items(Selection.Count - 1) Is CsPolyline Then
             assignDrainageArea(Selection.Items(Selection.Count - 1))
         End If
         setModeControls()

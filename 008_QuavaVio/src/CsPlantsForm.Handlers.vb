@@ -11,6 +11,9 @@ Partial Public Class CsPlantsForm
             lbl.Text = getUnitLabel(False)
         Next
         Label11.Text = getInCmLabel(False)
+        ' The category and size lists hold ComboItems and show their Text.
+        cmbCategory.DisplayMember = "Text"
+        cmbPlantSizes.DisplayMember = "Text"
     End Sub
 
     ''' <summary>Fills the category list; the last category used is reselected, else the first.</summary>
@@ -246,8 +249,7 @@ Partial Public Class CsPlantsForm
     ''' <summary>The fill built is the fill of the current plant size.</summary>
     Private Sub fillBuilder_FillChanged() Handles fillBuilder.FillChanged
         If Not editing() OrElse currPlant.CurrentPlantSize Is Nothing Then Exit Sub
-        currPlant.CurrentPlantSize.Fill = fillBuilder.Fill.Clone()
-        currPlant.CurrentPlantSize.SaveRecord()
+        saveSize(Sub(ps) ps.Fill = fillBuilder.Fill.Clone(), True)
     End Sub
 
     ''' <summary>Apply puts the fill on the plant areas selected in the drawing (one undo step).</summary>
@@ -262,7 +264,7 @@ Partial Public Class CsPlantsForm
 
     ''' <summary>
     ''' Places the current plant size as an area: drawn as a new outline (add mode 0), or given to
-    ''' the selected outlines (add mode 1). Each area carries its own copy of the plant and fill.
+    ''' the selected polylines (add mode 1). Each area carries its own copy of the plant and fill.
     ''' </summary>
     Private Sub btnOkArea_Click(sender As Object, e As EventArgs) Handles btnOkArea.Click
         Dim doc As CsDocument = csApp.ActiveDocument
@@ -273,7 +275,9 @@ Partial Public Class CsPlantsForm
         Else
             csApp.Settings.LastPlant = currPlant.Key
             If cmbAddMode.SelectedIndex = 1 Then
+                ' Only a polyline reads a plant area back from the drawing file.
                 For Each ent As CsEntity In doc.Selection.Items
+                    If Not TypeOf ent Is CsPolyline Then Continue For
                     makePlantArea(ent)
                     ent.Update(CsUpdateType.Redraw)
                 Next
@@ -293,6 +297,223 @@ Partial Public Class CsPlantsForm
         ent.DataObject = plant
         ent.Fill = currPlant.CurrentPlantSize.Fill.Clone()
     End Sub
+
+#End Region
+
+#Region "Names and sizes"
+
+    ''' <summary>
+    ''' The names go to the plant record; the one the list shows (common or botanical) also renames
+    ''' the plant's node and the panel title. An emptied name gets its previous value back.
+    ''' </summary>
+    Private Sub txtNames_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtBotanicalName.Validating, txtCommonName.Validating, txtLabelText.Validating
+        If Not editing() Then Exit Sub
+        If sender Is txtBotanicalName Then
+            If txtBotanicalName.Text = "" Then txtBotanicalName.Text = currPlant.BotanicalName
+            currPlant.BotanicalName = txtBotanicalName.Text
+        ElseIf sender Is txtCommonName Then
+            If txtCommonName.Text = "" Then txtCommonName.Text = currPlant.CommonName
+            currPlant.CommonName = txtCommonName.Text
+        Else
+            currPlant.Abbreviation = txtLabelText.Text
+        End If
+        currPlant.SaveRecord()
+        sfPanelName.TitleText = If(csApp.Settings.PlantNameType = CsPlantNameType.Common, currPlant.CommonName, currPlant.BotanicalName)
+        If tvMain.SelectedNode IsNot Nothing Then tvMain.SelectedNode.Text = sfPanelName.TitleText
+    End Sub
+
+    ''' <summary>
+    ''' Writes an edit into the current size and saves it. Symbol edits (allSizes) go to every size
+    ''' of the plant when "Apply to Size" is checked; name, radius and spacing stay the size's own.
+    ''' </summary>
+    Private Sub saveSize(ByVal change As Action(Of CsPlantSize), Optional ByVal allSizes As Boolean = False)
+        Dim cur As CsPlantSize = currPlant.CurrentPlantSize
+        change(cur)
+        cur.SaveRecord()
+        If allSizes AndAlso chkApplySize.Checked Then
+            For Each ps As CsPlantSize In currPlant.PlantSizes
+                If ps.Key <> cur.Key Then
+                    change(ps)
+                    ps.SaveRecord()
+                End If
+            Next
+        End If
+    End Sub
+
+    Private Function editingSize() As Boolean
+        Return editing() AndAlso currPlant.CurrentPlantSize IsNot Nothing
+    End Function
+
+    Private Sub cmbPlantSizes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbPlantSizes.SelectedIndexChanged
+        If Not editing() OrElse cmbPlantSizes.SelectedIndex < 0 Then Exit Sub
+        currPlant.CurrentPlantSize = currPlant.PlantSizes(CStr(cmbPlantSizes.SelectedItem.Value))
+        saveLastPlantSize()
+        setPlantSize()
+    End Sub
+
+    ''' <summary>The size shown is the one the plant opens with next time.</summary>
+    Private Sub saveLastPlantSize()
+        currPlant.LastPlantSize = If(currPlant.CurrentPlantSize Is Nothing, "", currPlant.CurrentPlantSize.Key)
+        ExecuteQuery(lConn, "UPDATE Plants SET LastPlantSize = ? WHERE [Key] = ?", currPlant.LastPlantSize, currPlant.Key)
+    End Sub
+
+    ''' <summary>
+    ''' A new size starts as a copy of the current one (symbol, colour, fill) without its prices;
+    ''' the first size of a plant starts as a green symbol of 1 ft radius and spacing.
+    ''' </summary>
+    Private Sub btnAddSize_Click(sender As Object, e As EventArgs) Handles btnAddSize.Click
+        If currPlant Is Nothing Then Exit Sub
+        Me.TopMost = False
+        Dim newName As String = InputBox("New Size Name: ", "New Plant Size", "New Size")
+        Me.TopMost = True
+        If newName = "" Then Exit Sub
+        Dim ps As CsPlantSize
+        If currPlant.CurrentPlantSize IsNot Nothing Then
+            ps = currPlant.CurrentPlantSize.Clone()
+            ps.ListPrice = 0 : ps.DiscountRate = 0 : ps.LaborRate = 0
+            ps.PartNumber = "" : ps.EquipmentCode = "" : ps.SupplierCode = "" : ps.TiedAssembly = ""
+        Else
+            ps = New CsPlantSize With {.SymbolExterior = "", .SymbolInterior = "", .Color = System.Windows.Media.Colors.Green, .Radius = 1, .Spacing = 1}
+        End If
+        ps.Key = "PSZ" & generateRandomString(12)
+        ps.PlantKey = currPlant.Key
+        ps.Name = newName
+        ps.SaveRecord()
+        currPlant.PlantSizes.Add(ps)
+        currPlant.CurrentPlantSize = ps
+        saveLastPlantSize()
+        setPlant()
+    End Sub
+
+    Private Sub btnDeleteSize_Click(sender As Object, e As EventArgs) Handles btnDeleteSize.Click
+        If currPlant Is Nothing OrElse currPlant.CurrentPlantSize Is Nothing Then Exit Sub
+        Me.TopMost = False
+        Dim answer As MsgBoxResult = MsgBox("Are you sure you want to delete this plant size?", vbYesNo)
+        Me.TopMost = True
+        If answer <> vbYes Then Exit Sub
+        Dim key As String = currPlant.CurrentPlantSize.Key
+        ExecuteQuery(lConn, "DELETE FROM PlantSizeData WHERE [Key] = ?", key)
+        If currPlant.PlantSizes.Contains(key) Then currPlant.PlantSizes.Remove(key)
+        currPlant.CurrentPlantSize = If(currPlant.PlantSizes.Count > 0, currPlant.PlantSizes(0), Nothing)
+        saveLastPlantSize()
+        setPlant()
+    End Sub
+
+    Private Sub btnRenameSize_Click(sender As Object, e As EventArgs) Handles btnRenameSize.Click
+        If currPlant Is Nothing OrElse currPlant.CurrentPlantSize Is Nothing Then Exit Sub
+        Me.TopMost = False
+        Dim newName As String = InputBox("Enter Size Name: ", "Edit Plant Size Name", currPlant.CurrentPlantSize.Name)
+        Me.TopMost = True
+        If newName = "" Then Exit Sub
+        saveSize(Sub(ps) ps.Name = newName)
+        setPlant()
+    End Sub
+
+    Private Sub cmbSizeTypes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbSymbolType.SelectedIndexChanged, cmbAreaType.SelectedIndexChanged
+        If Not editingSize() Then Exit Sub
+        If sender Is cmbSymbolType Then
+            saveSize(Sub(ps) ps.SymbolType = cmbSymbolType.SelectedIndex, True)
+        Else
+            saveSize(Sub(ps) ps.AreaType = cmbAreaType.SelectedIndex, True)
+        End If
+    End Sub
+
+    Private Sub cmbSymbolExterior_SymbolChanged() Handles cmbSymbolExterior.SymbolChanged
+        If editingSize() Then saveSize(Sub(ps) ps.SymbolExterior = cmbSymbolExterior.Symbol, True)
+    End Sub
+
+    Private Sub cmbSymbolInterior_SymbolChanged() Handles cmbSymbolInterior.SymbolChanged
+        If editingSize() Then saveSize(Sub(ps) ps.SymbolInterior = cmbSymbolInterior.Symbol, True)
+    End Sub
+
+    Private Sub lblColor_Click(sender As Object, e As EventArgs) Handles lblColor.Click
+        If Not editingSize() Then Exit Sub
+        Dim c As System.Nullable(Of System.Windows.Media.Color) = GetColorFromDialog2(currPlant.CurrentPlantSize.Color)
+        If Not c.HasValue Then Exit Sub
+        lblColor.BackColor = convColor(c.Value)
+        saveSize(Sub(ps) ps.Color = c.Value, True)
+    End Sub
+
+    ''' <summary>
+    ''' The radius (drawn symbol) and the spacing (plants per area) are shown in drawing units and
+    ''' kept in feet; the spacing shows in both the symbol and the area panel.
+    ''' </summary>
+    Private Sub txtSizeLengths_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtRadius.Validating, txtSpacing.Validating, txtSpacingArea.Validating
+        If Not editingSize() Then Exit Sub
+        Dim txt As TextBox = sender
+        If Not validateNumTextBox(txt, False, txt Is txtRadius) Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        Dim feet As Double = convUnitsToFeet(CDbl(txt.Text))
+        If txt Is txtRadius Then
+            saveSize(Sub(ps) ps.Radius = feet)
+        Else
+            txtSpacing.Text = txt.Text
+            txtSpacingArea.Text = txt.Text
+            saveSize(Sub(ps) ps.Spacing = feet)
+        End If
+    End Sub
+
+#End Region
+
+#Region "Plant placement"
+
+    ''' <summary>
+    ''' Place Plant: a size of type Area is placed as an area; a symbol size is put on the pointer
+    ''' as a plant symbol (exterior and interior) scaled to the radius, in the size's colour and
+    ''' fill, carrying its own copy of the plant.
+    ''' </summary>
+    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
+        Dim doc As CsDocument = csApp.ActiveDocument
+        If doc Is Nothing Then
+            MsgBox("There is no active document for placement.")
+        ElseIf currPlant Is Nothing OrElse currPlant.CurrentPlantSize Is Nothing Then
+            MsgBox("You must select a plant size for placement.")
+        ElseIf currPlant.CurrentPlantSize.SymbolType = CsPlantSymbolType.Area Then
+            btnOkArea_Click(sender, e)
+        Else
+            Dim ps As CsPlantSize = currPlant.CurrentPlantSize
+            csApp.Settings.LastPlant = currPlant.Key
+            doc.ClearCurrentEntity()
+            Dim sym As New CsSymbolReference(doc, plantSymbolName(doc, ps), False)
+            ' A symbol file that gives no entities places nothing; the form still closes.
+            If sym.Entities.Count > 0 Then
+                Dim plant As CsPlant = currPlant.Clone()
+                sym.Fill = ps.Fill.Clone()
+                sym.DataObject = plant
+                plant.ParentEntity = sym
+                sym.Color.Inherited = False
+                sym.Color.Color = ps.Color
+                sym.Scale = convFeetToUnits(ps.Radius)
+                csApp.placeEntity(sym, CsMode.Symbol)
+            End If
+            Me.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The symbol definition of a size: its exterior symbol file, or, with an interior symbol, one
+    ''' definition holding the exterior's entities first (the plant outline) and then the
+    ''' interior's, made once per drawing.
+    ''' </summary>
+    Private Function plantSymbolName(ByVal doc As CsDocument, ByVal ps As CsPlantSize) As String
+        Dim exterior As String = cmbSymbolExterior.SymbolPath & "\" & ps.SymbolExterior & ".ixrorio"
+        If ps.SymbolInterior = "" Then Return exterior
+        Dim name As String = exterior & "|" & ps.SymbolInterior
+        If Not doc.Symbols.Contains(name) Then
+            Dim combined As New CsSymbol(doc)
+            combined.Name = name
+            doc.Symbols.Add(combined)
+            For Each path As String In {exterior, cmbSymbolInterior.SymbolPath & "\" & ps.SymbolInterior & ".ixrorio"}
+                Dim part As CsSymbol = If(doc.Symbols.Contains(path), doc.Symbols(path), New CsSymbol(doc, path))
+                For Each ent As CsEntity In part.Entities
+                    addEntityToEntitiesCollection(ent.Clone(combined), combined.Entities)
+                Next
+            Next
+        End If
+        Return name
+    End Function
 
 #End Region
 
