@@ -248,7 +248,7 @@ Partial Public Class CsApplication
         startMode(CsMode.BreakLine, CsLastRepeatableMode.BreakLine)
     End Sub
 
-    Private Sub tbBtnJoin_Click(sender As Object, e As RoutedEventArgs) Handles menuEditCombineLines.Click, tbBtnCombine.Click
+    Private Sub tbBtnJoin_Click(sender As Object, e As RoutedEventArgs) Handles menuEditCombineLines.Click
         startMode(CsMode.Combine, CsLastRepeatableMode.Combine)
     End Sub
 
@@ -279,7 +279,7 @@ Partial Public Class CsApplication
     End Sub
 
     ''' <summary>The array dialog makes rectangular and polar arrays.</summary>
-    Private Sub tbBtnAddRectangularArray_Click(sender As Object, e As RoutedEventArgs) Handles menuEditArray.Click, tbBtnArray.Click
+    Private Sub tbBtnAddRectangularArray_Click(sender As Object, e As RoutedEventArgs) Handles menuEditArray.Click
         If ActiveDocument IsNot Nothing Then showKeptForm(ArrayForm)
     End Sub
 
@@ -355,15 +355,15 @@ Partial Public Class CsApplication
         startMode(CsMode.RevisionCloud, CsLastRepeatableMode.RevisionCloud)
     End Sub
 
-    Private Sub tbBtnEditSplines_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawCurve.Click, tbBtnCurve.Click
+    Private Sub tbBtnEditSplines_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawCurve.Click
         startMode(CsMode.Curve, CsLastRepeatableMode.Curve)
     End Sub
 
-    Private Sub tbBtnArc_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawArcCenterStartEnd.Click, tbBtnArcCenter.Click
+    Private Sub tbBtnArc_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawArcCenterStartEnd.Click
         startArc(CsArcType.CenterPoint)
     End Sub
 
-    Private Sub tbBtnPolyarc_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawArcThrough3Points.Click, tbBtnArcThrough.Click
+    Private Sub tbBtnPolyarc_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawArcThrough3Points.Click
         startArc(CsArcType.ThroughPoint)
     End Sub
 
@@ -392,7 +392,7 @@ Partial Public Class CsApplication
     End Sub
 
     ''' <summary>The text dialog hands the new text to the drawing in Text mode.</summary>
-    Private Sub tbBtnAddText_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawText.Click, tbBtnText.Click
+    Private Sub tbBtnAddText_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawText.Click
         If ActiveDocument Is Nothing Then Exit Sub
         showKeptForm(TextForm)
         LastRepeatableMode = CsLastRepeatableMode.Text
@@ -404,7 +404,7 @@ Partial Public Class CsApplication
         LastRepeatableMode = CsLastRepeatableMode.DoorsWindows
     End Sub
 
-    Private Sub tbBtnAddImage_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawInsertImage.Click, tbBtnImage.Click
+    Private Sub tbBtnAddImage_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawInsertImage.Click
         Dim doc As CsDocument = ActiveDocument
         If doc Is Nothing Then Exit Sub
         Dim ofd As New System.Windows.Forms.OpenFileDialog
@@ -439,7 +439,7 @@ Partial Public Class CsApplication
         If ActiveDocument IsNot Nothing Then ActiveDocument.Anchor.Visible = Not ActiveDocument.Anchor.Visible
     End Sub
 
-    Private Sub tbBtnAddDimension_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawDimQuick.Click, tbBtnDimQuick.Click
+    Private Sub tbBtnAddDimension_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawDimQuick.Click
         startDimension(CsDimension.CsDimensionType.Quick)
     End Sub
 

@@ -9,7 +9,7 @@ Partial Public Class CsApplication
 
 #Region " Irrigation "
 
-    Private Sub tbBtnAddSprinkler_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationSprinklers.Click, tbIrrigationSpinklers.Click
+    Private Sub tbBtnAddSprinkler_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationSprinklers.Click
         If ActiveDocument IsNot Nothing Then showKeptForm(SprinklerForm)
     End Sub
 
@@ -25,7 +25,7 @@ Partial Public Class CsApplication
         If ActiveDocument IsNot Nothing Then OpenForm(New CsValveForm)
     End Sub
 
-    Private Sub tbBtnAddLateral_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationPipe.Click, tbIrrigationPipe.Click
+    Private Sub tbBtnAddLateral_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationPipe.Click
         If ActiveDocument IsNot Nothing Then showKeptForm(PipeForm)
     End Sub
 
@@ -49,7 +49,7 @@ Partial Public Class CsApplication
         If ActiveDocument IsNot Nothing Then OpenForm(New CsTotalFlowForm)
     End Sub
 
-    Private Sub tbBtnAddIrrigationControllerZone_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationZoning.Click, tbIrrigationZoning.Click
+    Private Sub tbBtnAddIrrigationControllerZone_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationZoning.Click
         If ActiveDocument IsNot Nothing Then showKeptForm(ZoningForm)
     End Sub
 
@@ -94,7 +94,7 @@ Partial Public Class CsApplication
 #Region " Landscape "
 
     ''' <summary>The plants dialog places plants one by one or over an area (sod).</summary>
-    Private Sub tbBtnAddCrop_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapePlants.Click, tbLandscapePlants.Click
+    Private Sub tbBtnAddCrop_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapePlants.Click
         If ActiveDocument IsNot Nothing Then showKeptForm(PlantForm)
     End Sub
 
@@ -102,7 +102,7 @@ Partial Public Class CsApplication
         tbBtnAddCrop_Click(sender, e)
     End Sub
 
-    Private Sub tbBtnJoinCrop_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapeCombinePlants.Click, tbLandscapeCombinePlants.Click
+    Private Sub tbBtnJoinCrop_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapeCombinePlants.Click
         CsPlantFX.CombinePlants()
     End Sub
 
@@ -110,7 +110,7 @@ Partial Public Class CsApplication
         tbBtnJoin_Click(sender, e)
     End Sub
 
-    Private Sub tbBtnExpandCodes_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapeQuantityLabel.Click, tbLandscapeQuantityLabel.Click
+    Private Sub tbBtnExpandCodes_Click(sender As Object, e As RoutedEventArgs) Handles menuLandscapeQuantityLabel.Click
         If ActiveDocument IsNot Nothing Then showKeptForm(QuantityLabelForm)
     End Sub
 
@@ -122,7 +122,7 @@ Partial Public Class CsApplication
 
 #Region " Lighting and drainage "
 
-    Private Sub tbBtnAddLightFixture_Click(sender As Object, e As RoutedEventArgs) Handles menuLightingFixtures.Click, tbLightFixtures.Click
+    Private Sub tbBtnAddLightFixture_Click(sender As Object, e As RoutedEventArgs) Handles menuLightingFixtures.Click
         If ActiveDocument IsNot Nothing Then OpenForm(New CsFixtureDatabase)
     End Sub
 

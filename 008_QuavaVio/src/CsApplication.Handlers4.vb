@@ -14,14 +14,14 @@ Partial Public Class CsApplication
         If ActiveDocument IsNot Nothing Then OpenForm(New CsDripTubingForm)
     End Sub
 
-    Private Sub menuWire_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationWire.Click, tbIrrigationWire.Click, menuLightingWireCable.Click, tbLightWireCable.Click, tbBtnAddLightWire.Click
+    Private Sub menuWire_Click(sender As Object, e As RoutedEventArgs) Handles menuIrrigationWire.Click, tbIrrigationWire.Click, menuLightingWireCable.Click, tbLightWireCable.Click
         If ActiveDocument Is Nothing Then Exit Sub
         showKeptForm(wireForm)
         wireForm.cmbWireType.SelectedIndex = If(sender Is menuIrrigationWire OrElse sender Is tbIrrigationWire, 0, 1)
     End Sub
 
     ''' <summary>One dialog serves drainage pipe and linear drains; the command sets which.</summary>
-    Private Sub menuDrainagePipe_Click(sender As Object, e As RoutedEventArgs) Handles menuDrainagePipe.Click, tbDrainPipe.Click, tbBtnAddDrainPipe.Click, menuDrainageLinearDrains.Click, tbDrainLinearDrains.Click
+    Private Sub menuDrainagePipe_Click(sender As Object, e As RoutedEventArgs) Handles menuDrainagePipe.Click, tbDrainPipe.Click, menuDrainageLinearDrains.Click, tbDrainLinearDrains.Click
         If ActiveDocument Is Nothing Then Exit Sub
         Dim linear As Boolean = sender Is menuDrainageLinearDrains OrElse sender Is tbDrainLinearDrains
         openFormOfKind(New CsDrainagePipeForm With {.LinearDrain = linear}, Function(open) open.LinearDrain = linear)
