@@ -177,8 +177,13 @@ Partial Public Class CsApplication
         If ActiveDocument IsNot Nothing Then OpenForm(New CsDrawingTimeEditor)
     End Sub
 
-    Private Sub menuToolsLanguageSettings_Click(sender As Object, e As RoutedEventArgs) Handles menuToolsLanguageSettings.Click
-        OpenForm(New CsOptions)
+    Private Sub menuToolsOptions_Click(sender As Object, e As RoutedEventArgs) Handles menuToolsGeneral.Click, menuToolsIrrigation.Click,
+        menuToolsLandscape.Click, menuToolsLighting.Click, menuToolsDrainage.Click, menuToolsLayerLinearLengths.Click, menuToolsDimensions.Click,
+        menuToolsLanguageSettings.Click
+        ' The Options submenu lists its items in the order of CsOptions' pages.
+        Dim frm As New CsOptions
+        frm.TabControl1.SelectedIndex = menuToolsOptions.Items.IndexOf(sender)
+        OpenForm(frm)
     End Sub
 
 #End Region

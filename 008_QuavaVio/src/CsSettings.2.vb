@@ -9,6 +9,7 @@ Partial Public Class CsSettings
    ''' changed and adds its key again. No setter validates, so Nothing, empty strings, negative
    ''' numbers and NaN are stored and recorded as given.
    ''' </summary>
+   <ComponentModel.Category("General")>
    Public Property PrintHatchResolution As CsPrintHatchResolution
       Get
          Return _PrintHatchResolution
@@ -23,6 +24,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property PrintPreProcessing As Boolean
       Get
          Return _PrintPreProcessing
@@ -33,6 +35,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property GridMajorLineColor As Color
       Get
          ' Color here is System.Windows.Media.Color, a structure, so the getter returns a copy.
@@ -52,6 +55,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property GridMinorLineColor As Color
       Get
          Return _GridMinorLineColor
@@ -68,6 +72,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property PrintGridLines As Boolean
       Get
          Return _PrintGridLines
@@ -78,6 +83,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property PrintGridLinesMinumumDistance As Double
       Get
          Return _PrintGridLinesMinumumDistance
@@ -89,6 +95,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property PrintGridLinesMinumumDistanceUnits As Integer
       Get
          Return _PrintGridLinesMinumumDistanceUnits
@@ -101,6 +108,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property EmbedImages As Boolean
       Get
          Return _EmbedImages
@@ -111,6 +119,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property SessionAutoTimeout As Integer
       Get
          Return _SessionAutoTimeout
@@ -142,6 +151,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("General")>
    Public Property HideImageSizeWarning As Boolean
       Get
          Return _HideImageSizeWarning
@@ -383,6 +393,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property SprinklerArcColor As Color
       Get
          Return _SprinklerArcColor
@@ -399,6 +410,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property SprinklerArcLineStyle As CsLineStyle
       Get
          Return _SprinklerArcLineStyle
@@ -409,6 +421,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property SprinklerLayoutArcFillColor As Color
       Get
          Return _SprinklerLayoutArcFillColor
@@ -423,6 +436,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property TubingFillAlpha As Integer
       Get
          Return _TubingFillAlpha
@@ -435,6 +449,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property TubingBoundaryColor As Color
       Get
          Return _TubingBoundaryColor
@@ -489,6 +504,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property ZoneTextColor As Color
       Get
          Return _ZoneTextColor
@@ -503,6 +519,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property ZoneSprinklerTextColor As Color
       Get
          Return _ZoneSprinklerTextColor
@@ -517,6 +534,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property ZoneColorOpacity As Integer
       Get
          Return _ZoneColorOpacity
@@ -528,6 +546,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property PipeLabelColor As Color
       Get
          Return _PipeLabelColor
@@ -542,6 +561,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property PipeLeaderColor As Color
       Get
          Return _PipeLeaderColor
@@ -556,6 +576,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property ValveNotationSymbol As String
       Get
          Return _ValveNotationSymbol
@@ -566,6 +587,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property MainlineLineStyle As CsLineStyle
       Get
          Return _MainlineLineStyle
@@ -576,6 +598,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property FittingLossPercent As Double
       Get
          Return _FittingLossPercent
@@ -587,6 +610,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property PipeConnectionDistance As Integer
       Get
          Return _PipeConnectionDistance
@@ -599,6 +623,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property FlowDisplayUnits As Integer
       Get
          Return _FlowDisplayUnits
@@ -609,6 +634,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property ShowFlowLossOnSelect As Boolean
       Get
          Return _ShowFlowLossOnSelect
@@ -666,6 +692,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property MultipleSprinklerOffset As Double
       Get
          Return _MultipleSprinklerOffset
@@ -676,6 +703,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property UseMultipleSprinklerOffset As Boolean
       Get
          Return _UseMultipleSprinklerOffset
@@ -688,6 +716,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property HydraulicsTransparency As Integer
       Get
          Return _HydraulicsTransparency
@@ -699,6 +728,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property HydraulicsFlowArrowSize As Double
       Get
          Return _HydraulicsFlowArrowSize
@@ -710,6 +740,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property ShowWireLabel As Boolean
       Get
          Return _ShowWireLabel
@@ -902,6 +933,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property LateralVelocity As Double
       Get
          Return _LateralVelocity
@@ -913,6 +945,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property MainVelocity As Double
       Get
          Return _MainVelocity
@@ -923,6 +956,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property PressureVariance As Double
       Get
          Return _PressureVariance
@@ -934,6 +968,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property PipeLabelLocationType As CsPipeLabelLocationType
       Get
          Return _PipeLabelLocationType
@@ -944,6 +979,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property AutoColorPipe As Boolean
       Get
          Return _AutoColorPipe
@@ -1019,6 +1055,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Landscape")>
    Public Property PlantNameType As CsPlantNameType
       Get
          Return _PlantNameType
@@ -1039,6 +1076,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Landscape")>
    Public Property QuantityLabelNameType As CsQuantityLabelNameType
       Get
          Return _QuantityLabelNameType
@@ -1059,6 +1097,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Landscape")>
    Public Property PlantSizeAddDeleteType As Integer
       Get
          Return _PlantSizeAddDeleteType
@@ -1189,6 +1228,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Lighting")>
    Public Property LightingCalcSizeWire As Boolean
       Get
          Return _LightingCalcSizeWire
@@ -1199,6 +1239,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Lighting")>
    Public Property LightingCalcMaximumAllowableVoltageDrop As Double
       Get
          Return _LightingCalcMaximumAllowableVoltageDrop
@@ -1210,6 +1251,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Lighting")>
    Public Property LightingLabelLocationType As CsWireLabelLocationType
       Get
          Return _LightingLabelLocationType
@@ -1220,6 +1262,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property WireConnectionDistance As Double
       Get
          Return _WireConnectionDistance
@@ -1231,6 +1274,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Lighting")>
    Public Property LightingMarkersVisible As Boolean
       Get
          Return _LightingMarkersVisible
@@ -1241,6 +1285,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Lighting")>
    Public Property LightingMarkerSize As Integer
       Get
          Return _LightingMarkerSize
@@ -1252,6 +1297,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Lighting")>
    Public Property ShowLightingWireLabel As Boolean
       Get
          Return _ShowLightingWireLabel
@@ -1262,6 +1308,7 @@ Partial Public Class CsSettings
       End Set
    End Property
 
+   <ComponentModel.Category("Irrigation")>
    Public Property AutoColorWire As Boolean
       Get
          Return _AutoColorWire

@@ -138,6 +138,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Drainage")>
     Public Property DrainagePipeLineStyle As CsLineStyle
         Get
             Return _DrainagePipeLineStyle
@@ -633,6 +634,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("General")>
     Public Property PdfExportDpi As Integer
         Get
             Return _PdfExportDpi

@@ -1244,6 +1244,7 @@ Partial Public Class CsSettings
     ''' <summary>
     ''' Any Integer is stored, with no check against a set of placements.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimPresetLayerPlacement As Integer
         Set(value As Integer)
             Me._DimPresetLayerPlacement = value
@@ -1259,6 +1260,7 @@ Partial Public Class CsSettings
     ''' The layer name is stored as given, including Nothing or an empty string. Nothing here
     ''' checks it against DimPresetLayerPlacement.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimPresetLayerName As String
         Set(value As String)
             Me._DimPresetLayerName = value
@@ -1275,6 +1277,7 @@ Partial Public Class CsSettings
     ''' "DimPresetLayerColor-G" and "DimPresetLayerColor-B". Only a full assignment records
     ''' anything, because Color is a structure.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimPresetLayerColor As System.Windows.Media.Color
 
         Set(value As System.Windows.Media.Color)
@@ -1294,6 +1297,7 @@ Partial Public Class CsSettings
     ''' numbers that are not defined members of CsLeaderAlignment. Nothing here checks for that,
     ''' and the value is stored and recorded as given.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimTextAlignment As CsLeaderAlignment
         Set(value As CsLeaderAlignment)
             Me._DimTextAlignment = value
@@ -1309,6 +1313,7 @@ Partial Public Class CsSettings
     ''' As with DimTextAlignment, an undefined CsDimension.CsArrowType value is stored and
     ''' recorded without a check.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimArrowType As CsDimension.CsArrowType
         Set(value As CsDimension.CsArrowType)
             Me._DimArrowType = value
@@ -1323,6 +1328,7 @@ Partial Public Class CsSettings
     ''' <summary>
     ''' The precision is not range-checked, so a negative value is stored and recorded as given.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimFeetPrecision As Integer
         Set(value As Integer)
             Me._DimFeetPrecision = value
@@ -1338,6 +1344,7 @@ Partial Public Class CsSettings
     ''' Meter precision is kept apart from DimFeetPrecision. Setting one never changes or
     ''' records the other.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimMeterPrecision As Integer
         Set(value As Integer)
             Me._DimMeterPrecision = value
@@ -1352,6 +1359,7 @@ Partial Public Class CsSettings
     ''' <summary>
     ''' Nothing and the empty string are stored as given. No check is made that the font exists.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimFont As String
         Set(value As String)
             Me._DimFont = value
@@ -1366,6 +1374,7 @@ Partial Public Class CsSettings
     ''' <summary>
     ''' Bold and italic are recorded under separate names, so setting both adds two entries.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimFontBold As Boolean
         Set(value As Boolean)
             Me._DimFontBold = value
@@ -1377,6 +1386,7 @@ Partial Public Class CsSettings
             Return Me._DimFontBold
         End Get
     End Property
+    <ComponentModel.Category("Dimensions")>
     Public Property DimFontItalic As Boolean
         Set(value As Boolean)
             Me._DimFontItalic = value
@@ -1393,6 +1403,7 @@ Partial Public Class CsSettings
     ''' is stored apart from DimTextColorByEntity, and setting either one leaves the other
     ''' untouched.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimTextColor As System.Windows.Media.Color
         Set(value As System.Windows.Media.Color)
             Me._DimTextColor = value
@@ -1406,6 +1417,7 @@ Partial Public Class CsSettings
             Return Me._DimTextColor
         End Get
     End Property
+    <ComponentModel.Category("Dimensions")>
     Public Property DimTextColorByEntity As Boolean
         Set(value As Boolean)
             Me._DimTextColorByEntity = value
@@ -1420,6 +1432,7 @@ Partial Public Class CsSettings
     ''' <summary>
     ''' The snap distance is stored with no check on zero, sign or NaN.
     ''' </summary>
+    <ComponentModel.Category("Dimensions")>
     Public Property DimExtensionSnapDistance As Double
         Set(value As Double)
             Me._DimExtensionSnapDistance = value

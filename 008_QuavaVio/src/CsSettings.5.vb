@@ -27,6 +27,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("General")>
     Public Property ExportMultiline As Boolean
         Get
             Return _ExportMultiline
@@ -39,6 +40,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("General")>
     Public Property ExportMultilineTolerance As Double
         Get
             Return _ExportMultilineTolerance
@@ -51,6 +53,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Landscape")>
     Public Property DisablePlantFills As Boolean
         Get
             Return _DisablePlantFills
@@ -177,6 +180,7 @@ Partial Public Class CsSettings
     ''' value to SaveScaleSetting. The key is a plain string, so renaming a property does not rename
     ''' its key. A new setting needs its own unique key.
     ''' </summary>
+    <ComponentModel.Category("General")>
     Public Property DefaultLayerThickness As Double
         Get
             Return pDefaultLayerThickness
@@ -189,6 +193,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property SprinklerArcThickness As Double
         Get
             Return pSprinklerArcThickness
@@ -199,6 +204,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property ZoneTextSize As Double
         Get
             Return pZoneTextSize
@@ -209,6 +215,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property ZoneSprinklerTextSize As Double
         Get
             Return pZoneSprinklerTextSize
@@ -219,6 +226,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property PipeLabelOffset As Double
         Get
             Return pPipeLabelOffset
@@ -229,6 +237,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property PipeLabelSize As Double
         Get
             Return pPipeLabelSize
@@ -239,6 +248,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property PipeLeaderThickness As Double
         Get
             Return pPipeLeaderThickness
@@ -249,6 +259,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property WireLabelOffset As Double
         Get
             Return pWireLabelOffset
@@ -259,6 +270,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property WireLabelSize As Double
         Get
             Return pWireLabelSize
@@ -269,6 +281,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property WireLeaderThickness As Double
         Get
             Return pWireLeaderThickness
@@ -279,6 +292,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property ValveNotationSize As Double
         Get
             Return pValveNotationSize
@@ -289,6 +303,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property MainlineLineThickness As Double
         Get
             Return pMainlineLineThickness
@@ -299,6 +314,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property MainlineLineScale As Double
         Get
             Return pMainlineLineScale
@@ -309,6 +325,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property LateralLineThickness As Double
         Get
             Return pLateralLineThickness
@@ -319,6 +336,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Irrigation")>
     Public Property PipeHopRadius As Double
         Get
             Return pPipeHopRadius
@@ -468,6 +486,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Drainage")>
     Public Property DrainagePipeLineThickness As Double
         Get
             Return pDrainagePipeLineThickness
@@ -478,6 +497,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Drainage")>
     Public Property DrainagePipeLineScale As Double
         Get
             Return pDrainagePipeLineScale
@@ -488,6 +508,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Dimensions")>
     Public Property DimExtensionOvershoot As Double
         Get
             Return pDimExtensionOvershoot
@@ -498,6 +519,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Dimensions")>
     Public Property DimExtensionOffset As Double
         Get
             Return pDimExtensionOffset
@@ -508,6 +530,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Dimensions")>
     Public Property DimTextOffset As Double
         Get
             Return pDimTextOffset
@@ -518,6 +541,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Dimensions")>
     Public Property DimArrowSize As Double
         Get
             Return pDimArrowSize
@@ -528,6 +552,7 @@ Partial Public Class CsSettings
         End Set
     End Property
 
+    <ComponentModel.Category("Dimensions")>
     Public Property DimTextSize As Double
         Get
             Return pDimTextSize

@@ -655,6 +655,7 @@ Partial Public Class CsSettings
 	''' name unless recording is suppressed. The name is appended even when the new value equals the
 	''' old one.
 	''' </summary>
+	<ComponentModel.Category("General")>
 	Public Property CrosshairSize() As Integer
 		Get
 			Return Me._CrosshairSize
@@ -675,6 +676,7 @@ Partial Public Class CsSettings
 		End Set
 	End Property
 
+	<ComponentModel.Category("General")>
 	Public Property AnchorSize() As Integer
 		Get
 			Return Me._AnchorSize
@@ -703,6 +705,7 @@ Partial Public Class CsSettings
 	''' Assigning any value of the CsUnits type is accepted, including an integer cast to the enum
 	''' that matches no named member.
 	''' </summary>
+	<ComponentModel.Category("General")>
 	Public Property DefaultUnits() As CsUnits
 		Get
 			Return Me._DefaultUnits
@@ -715,6 +718,7 @@ Partial Public Class CsSettings
 		End Set
 	End Property
 
+	<ComponentModel.Category("General")>
 	Public Property FeetDisplayFormat() As Integer
 		Get
 			Return Me._FeetDisplayFormat
@@ -727,6 +731,7 @@ Partial Public Class CsSettings
 		End Set
 	End Property
 
+	<ComponentModel.Category("General")>
 	Public Property FeetPrecision() As Integer
 		Get
 			Return Me._FeetPrecision
@@ -739,6 +744,7 @@ Partial Public Class CsSettings
 		End Set
 	End Property
 
+	<ComponentModel.Category("General")>
 	Public Property MeterPrecision() As Integer
 		Get
 			Return Me._MeterPrecision
@@ -830,6 +836,7 @@ Partial Public Class CsSettings
 		End Set
 	End Property
 
+	<ComponentModel.Category("General")>
 	Public Property ImageStoragePath() As String
 		Get
 			Return Me._ImageStoragePath
@@ -1066,6 +1073,7 @@ Partial Public Class CsSettings
 	''' PrintMode is a plain Integer with no range check. Any integer, including negative values, is
 	''' stored and recorded as a change.
 	''' </summary>
+	<ComponentModel.Category("General")>
 	Public Property PrintMode() As Integer
 		Get
 			Return Me._PrintMode
