@@ -41,8 +41,7 @@ Public Class CsOptions
             layers.Columns.Add(price, GetType(Double)).DefaultValue = 0.0
         Next
 
-        Dim rs As New ADODB.Recordset
-        rs.Open("SELECT * FROM Layers ORDER BY Name ASC", iConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Dim rs As ADODB.Recordset = OpenQuery(iConn, "SELECT * FROM Layers ORDER BY Name ASC")
         Do While Not rs.EOF
             layers.Rows.Add((From column As DataColumn In layers.Columns Select rs.Fields(column.ColumnName).Value).ToArray())
             rs.MoveNext()
@@ -56,17 +55,14 @@ Public Class CsOptions
 
     ''' <summary>
     ''' When any row was added, changed or deleted, the table is written again from the grid; a
-    ''' new row gets a new key.
+    ''' new row gets a Guid key (not generateRandomString, which repeats within one millisecond).
     ''' </summary>
     Private Sub saveLayers()
         If layers.GetChanges() Is Nothing Then Return
 
+        ExecuteQuery(iConn, "DELETE FROM Layers")
         Dim rs As New ADODB.Recordset
         rs.Open("SELECT * FROM Layers", iConn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        Do While Not rs.EOF
-            rs.Delete()
-            rs.MoveNext()
-        Loop
         For Each row As DataRow In layers.Rows
             If row.RowState = DataRowState.Deleted Then Continue For
             If IsDBNull(row("Key")) Then row("Key") = Guid.NewGuid.ToString()
