@@ -20,11 +20,7 @@ Public Class CsArray
     ''' </summary>
     Public Sub SetSelection(ByVal doc As CsDocument)
         Dim count As Integer = doc.Selection.Count
-        If count = 1 Then
-            lblSelection.Text = "1 entity selected"
-        Else
-            lblSelection.Text = count & " entities selected"
-        End If
+        lblSelection.Text = selectionCountText(count)
         btnOK.Enabled = count > 0
     End Sub
 

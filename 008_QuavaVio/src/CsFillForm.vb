@@ -18,11 +18,7 @@ Public Class CsFillForm
     ''' </summary>
     Public Sub SetSelection(ByVal doc As CsDocument)
         Dim count As Integer = doc.Selection.Count
-        If count = 1 Then
-            lblSelection.Text = "1 entity selected"
-        Else
-            lblSelection.Text = count & " entities selected"
-        End If
+        lblSelection.Text = selectionCountText(count)
         If count > 0 Then fillBuilder.Fill = doc.Selection.Items(0).Fill.Clone
         fillBuilder.Enabled = count > 0
     End Sub

@@ -22,11 +22,7 @@ Public Class CsPropertyForm
     ''' </summary>
     Public Sub SetSelection(ByVal doc As CsDocument)
         Dim count As Integer = doc.Selection.Count
-        If count = 1 Then
-            lblSelection.Text = "1 entity selected"
-        Else
-            lblSelection.Text = count & " entities selected"
-        End If
+        lblSelection.Text = selectionCountText(count)
         btnApply.Enabled = count > 0
         If count = 0 Then Return
 

@@ -193,6 +193,13 @@ Module modInterface
 
 
 #Region "Windows form related"
+    ''' <summary>
+    ''' The selection label of the forms that follow the drawing's selection (array, fill, properties).
+    ''' </summary>
+    Friend Function selectionCountText(count As Integer) As String
+        Return If(count = 1, "1 entity selected", count & " entities selected")
+    End Function
+
     Public Sub OpenForm(formToOpen As System.Windows.Forms.Form)
         Dim frmOpen As Form
 
