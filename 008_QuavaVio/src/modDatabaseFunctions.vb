@@ -273,7 +273,7 @@ Module modDatabaseFunctions
    ''' ALTER is skipped, so a second run changes nothing. Failures are only logged and never stop
    ''' start-up.
    ''' </summary>
-   Private Sub updateDatabases()
+   Friend Sub updateDatabases()
       ' This occurs with version 2.3.0 and 3.0.0  
       Try
          iConn.Execute("SELECT TOP 1 * FROM ControlValves WHERE Visible = TRUE")
