@@ -690,7 +690,8 @@ Partial Public Class CsMaterialEstimateForm
         'Base path used to find images and logos
         reportDoc.BasePath = csApp.Path & "\temp"
 
-        reportDoc.DrawingFileName = csApp.ActiveDocument.FullPath
+        ' A drawing never saved has no folder: Save to File then starts where Save As would.
+        reportDoc.DrawingFileName = If(csApp.ActiveDocument.Path = "", csApp.Settings.LastDrawingPath & "\", "") & csApp.ActiveDocument.FullPath
 
         'Add report fields to view
         For i As Integer = 0 To 8

@@ -465,7 +465,8 @@ Partial Public Class CsMaterialEstimateForm
 
         ' No trailing separator is added, so the path ends in "\temp".
         oReportDoc.BasePath = csApp.Path & "\temp"
-        oReportDoc.DrawingFileName = csApp.ActiveDocument.FullPath
+        ' A drawing never saved has no folder: Save to File then starts where Save As would.
+        oReportDoc.DrawingFileName = If(csApp.ActiveDocument.Path = "", csApp.Settings.LastDrawingPath & "\", "") & csApp.ActiveDocument.FullPath
 
         'report fields to display
         For i = 0 To 8

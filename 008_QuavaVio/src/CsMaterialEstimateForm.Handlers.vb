@@ -118,6 +118,7 @@ Partial Public Class CsMaterialEstimateForm
     ''' <summary>The report captions are edited on the Language page of the options.</summary>
     Private Sub btnLanguageSettings_Click(sender As Object, e As EventArgs) Handles btnLanguageSettings.Click
         Using options As New CsOptions
+            options.TabControl1.SelectedTab = options.tabPageLanguage
             options.ShowDialog(Me)
         End Using
     End Sub
@@ -129,6 +130,10 @@ Partial Public Class CsMaterialEstimateForm
 
     Private Sub reportViewer_FormClosing(sender As Object, e As FormClosingEventArgs) Handles reportViewer.FormClosing
         Me.Close()
+    End Sub
+
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+        Close()
     End Sub
 
     Private Sub Label1_Click(sender As Object, e As EventArgs) Handles Label1.Click

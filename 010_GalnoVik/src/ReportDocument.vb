@@ -1355,7 +1355,8 @@ Public Class ReportDocument
 
     ''' <summary>
     ''' Lays the plants out as buildExcelPlantCare does: a name band per plant, the picture at the
-    ''' left, label and value pairs in two columns beside it, then the general notes across the page.
+    ''' left, label and value pairs in two columns beside it, then the general notes across the page
+    ''' when ShowPlantCareGeneralNotes is set.
     ''' </summary>
     Private Sub buildXPSPlantCare()
 
@@ -1428,11 +1429,13 @@ Public Class ReportDocument
             field(col2, w2, fl.FlowerSeason, p.FlowerSeason) : nextLine(1)
             field(col2, w2, fl.Fragrance, p.Fragrance) : nextLine(2)
 
-            ' The notes start below the picture when it reaches further down this page.
+            ' The notes, or the next plant, start below the picture when it reaches further down this page.
             If Pages.Count = picturePage And CurrPage.currPoint.Y < pictureRect.Bottom + lineHeight Then CurrPage.currPoint.Y = pictureRect.Bottom + lineHeight
             CheckForPageWrap(CurrPage.currPoint.Y)
-            field(PageBounds.X, 0, fl.GeneralNotes, "") : nextLine(1)
-            If p.GeneralNotes <> "" Then DrawAutoWrapText(New Point(PageBounds.X, CurrPage.currPoint.Y), p.GeneralNotes, Settings.ItemFontSize, ReportHorizontalTextAlignment.Left, Settings.ItemTextColor, Settings.ReportFontName)
+            If Settings.ShowPlantCareGeneralNotes Then
+                field(PageBounds.X, 0, fl.GeneralNotes, "") : nextLine(1)
+                If p.GeneralNotes <> "" Then DrawAutoWrapText(New Point(PageBounds.X, CurrPage.currPoint.Y), p.GeneralNotes, Settings.ItemFontSize, ReportHorizontalTextAlignment.Left, Settings.ItemTextColor, Settings.ReportFontName)
+            End If
             nextLine(1)
 
         Next
@@ -2014,6 +2017,8 @@ Public Class ReportDocument
 
             nextRow()
 
+            If Not Settings.ShowPlantCareGeneralNotes Then Continue For
+
             setExcelCell(CurrRow, 0, Settings.FieldLabels.GeneralNotes, True)
             nextRow()
 
@@ -2504,8 +2509,9 @@ Public Class ReportDocument
         tw.WriteLine(s)
 
         For Each p As ReportPlant In PlantCareItems
-            ' Line breaks in notes become the marker |CRLF|, so each plant stays on one line.
-            s = csvLine(p.CommonName, p.BotanicalName, p.ClimateZone, p.PlantType, p.SoilPreference, p.Exposure, p.WaterRequirement, p.GrowthRate, p.LifeSpan, p.MatureHeight, p.MatureDiameter, p.FireResistance, p.FoliageColor, p.FallColor, p.FlowerColor, p.FlowerSize, p.FlowerSeason, p.Fragrance, (p.GeneralNotes & "").Replace(vbCrLf, "|CRLF|"), p.ImagePath)
+            ' Line breaks in notes become the marker |CRLF|, so each plant stays on one line. Notes
+            ' not shown leave their column empty, so the columns keep their places.
+            s = csvLine(p.CommonName, p.BotanicalName, p.ClimateZone, p.PlantType, p.SoilPreference, p.Exposure, p.WaterRequirement, p.GrowthRate, p.LifeSpan, p.MatureHeight, p.MatureDiameter, p.FireResistance, p.FoliageColor, p.FallColor, p.FlowerColor, p.FlowerSize, p.FlowerSeason, p.Fragrance, If(Settings.ShowPlantCareGeneralNotes, (p.GeneralNotes & "").Replace(vbCrLf, "|CRLF|"), ""), p.ImagePath)
             tw.WriteLine(s)
         Next
 
