@@ -26,6 +26,19 @@ INSERT INTO SprinklerPerformance VALUES ('SPR2-20', 'SPR2', 20, 0.65, 10, 7, 10,
 INSERT INTO SprinklerPerformance VALUES ('SPR2-30', 'SPR2', 30, 0.8, 12, 9, 12, 0, 0, 0);
 INSERT INTO SprinklerPerformance VALUES ('SPR3-40', 'SPR3', 40, 3, 35, 26, 35, 0, 0, 0);
 INSERT INTO SprinklerPerformance VALUES ('SPR3-50', 'SPR3', 50, 3.5, 38, 28, 38, 0, 0, 0);
+CREATE TABLE SprinklerDistribution ([Key] TEXT(50) PRIMARY KEY, SprinklerKey TEXT(50), Distance DOUBLE, PrecipRate DOUBLE);
+INSERT INTO SprinklerDistribution VALUES ('SPR1-2', 'SPR1', 2, 1.6);
+INSERT INTO SprinklerDistribution VALUES ('SPR1-6', 'SPR1', 6, 1.7);
+INSERT INTO SprinklerDistribution VALUES ('SPR1-10', 'SPR1', 10, 1.4);
+INSERT INTO SprinklerDistribution VALUES ('SPR1-12', 'SPR1', 12, 0.8);
+INSERT INTO SprinklerDistribution VALUES ('SPR2-2', 'SPR2', 2, 1.6);
+INSERT INTO SprinklerDistribution VALUES ('SPR2-6', 'SPR2', 6, 1.7);
+INSERT INTO SprinklerDistribution VALUES ('SPR2-10', 'SPR2', 10, 1.4);
+INSERT INTO SprinklerDistribution VALUES ('SPR2-12', 'SPR2', 12, 0.8);
+INSERT INTO SprinklerDistribution VALUES ('SPR3-5', 'SPR3', 5, 0.45);
+INSERT INTO SprinklerDistribution VALUES ('SPR3-15', 'SPR3', 15, 0.5);
+INSERT INTO SprinklerDistribution VALUES ('SPR3-25', 'SPR3', 25, 0.42);
+INSERT INTO SprinklerDistribution VALUES ('SPR3-35', 'SPR3', 35, 0.2);
 CREATE TABLE SprayNozzleBodies ([Key] TEXT(50) PRIMARY KEY, ManufacturerKey TEXT(50), Description TEXT(255), BodyType INTEGER, InletSize INTEGER, InletType INTEGER, PartNumber TEXT(50), ListPrice DOUBLE, DiscountRate DOUBLE, LaborRate DOUBLE, EquipmentCode TEXT(50), SupplierCode TEXT(50), TiedAssembly TEXT(50));
 INSERT INTO SprayNozzleBodies VALUES ('SNB1', 'MFR1', '4 in Pop-up Body', 0, 2, 3, 'PB-4', 2.2, 0, 0, '', 'SUP1', '');
 
