@@ -2,7 +2,9 @@ Imports System.Windows
 
 ''' <summary>
 ''' The equipment commands whose dialog picks the item from its database: filters, transformers,
-''' drainage equipment and the accessories of the four databases, all through CsEquipmentForm.
+''' drainage equipment and the accessories of the four databases, all through CsEquipmentForm; the
+''' Equipment Costs and Update Database commands, which work on those databases; and the Help menu's
+''' pages on the program's server.
 ''' </summary>
 Partial Public Class CsApplication
 
@@ -51,6 +53,35 @@ Partial Public Class CsApplication
             If Not sameKind(open) Then open.Close()
         Next
         OpenForm(f)
+    End Sub
+
+    ''' <summary>Edits the equipment tables' prices and symbol labels, with or without a drawing.</summary>
+    Private Sub menuToolsEquipmentCosts_Click(sender As Object, e As RoutedEventArgs) Handles menuToolsEquipmentCosts.Click
+        OpenForm(New CsEquipmentCosts)
+    End Sub
+
+    ''' <summary>Brings the open databases' tables up to the program's layout; safe to run again.</summary>
+    Private Sub menuToolsUpdateDatabase_Click(sender As Object, e As RoutedEventArgs) Handles menuToolsUpdateDatabase.Click
+        updateDatabases()
+        Settings.LastDatabaseUpdate = Date.Today.ToShortDateString
+        MsgBox("The databases are up to date.", , "Update Database")
+    End Sub
+
+    Private Sub menuHelpOlc_Click(sender As Object, e As RoutedEventArgs) Handles menuHelpOlc.Click
+        Process.Start(My.Settings.ServerAddress & "ixrorio/community.aspx")
+    End Sub
+
+    Private Sub menuHelpHelpdesk_Click(sender As Object, e As RoutedEventArgs) Handles menuHelpHelpdesk.Click
+        Process.Start(My.Settings.ServerAddress & "ixrorio/helpdesk.aspx")
+    End Sub
+
+    ''' <summary>Update to 64-bit is offered only in a 32-bit process.</summary>
+    Private Sub menuHelp_SubmenuOpened(sender As Object, e As RoutedEventArgs) Handles menuHelp.SubmenuOpened
+        menuHelpUpdate64.Visibility = If(Environment.Is64BitProcess, Visibility.Collapsed, Visibility.Visible)
+    End Sub
+
+    Private Sub menuHelpUpdate64_Click(sender As Object, e As RoutedEventArgs) Handles menuHelpUpdate64.Click
+        Process.Start(My.Settings.ServerAddress & "ixrorio/download64.aspx")
     End Sub
 
 End Class

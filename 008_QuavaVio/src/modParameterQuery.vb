@@ -11,7 +11,7 @@ Friend Module modParameterQuery
         cmd.CommandText = sql
         For i As Integer = 0 To values.Length - 1
             Dim value As Object = values(i)
-            cmd.Parameters.Append(cmd.CreateParameter("p" & i, ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(CStr(value))), value))
+            cmd.Parameters.Append(cmd.CreateParameter("p" & i, ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(value & "")), value))
         Next
         Return cmd
     End Function
