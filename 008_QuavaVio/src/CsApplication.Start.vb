@@ -46,10 +46,10 @@ Partial Public Class CsApplication
     End Sub
 
     ''' <summary>
-    ''' The start-up order: log, database driver and files, connections, settings, folders, fill
-    ''' templates, shortcuts, the Start tab, the drawings named on the command line, then the
-    ''' timers; the subscription check runs from startupTimer once the window is up. A step that
-    ''' fails closes the program.
+    ''' The start-up order: log, database driver and files, connections, the hosted calculator,
+    ''' settings, folders, fill templates, shortcuts, the Start tab, the drawings named on the
+    ''' command line, then the timers; the subscription check runs from startupTimer once the
+    ''' window is up. A step that fails closes the program.
     ''' </summary>
     Private Sub CsApplication_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         If Not setLog("QuavaVio " & My.Application.Info.Version.ToString(), True) Then Close() : Return
@@ -58,17 +58,33 @@ Partial Public Class CsApplication
             If Not Is64bitDatabaseDriverInstalled() Then Close() : Return
         End If
         If Not CheckDatabase() OrElse Not InitDatabaseConnections() Then Close() : Return
+        ' Irrigation > Irricalc: the calculator reads its database (built by CheckDatabase) and
+        ' writes its reports under the program folder.
+        With icApp
+            .ApplicationPath = Path
+            .TempFilePath = Path & "\temp"
+            .DatabaseConnection = New ADODB.Connection
+            .DatabaseConnection.Open("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Path & "\data\Irricalc.mdb; User Id=Admin; Password=")
+        End With
 
         Settings.Load()
         LanguageSettings.Load()
         Units = Settings.DefaultUnits
         LoadFormSettings(Me)
         setChangedVersion5to6Folders()
+        IO.Directory.CreateDirectory(Path & "\temp")
+        IO.Directory.CreateDirectory(Path & "\Drawing Backup")
         cleanTemp()
+        ' Deletes the backups older than the Keep Backups setting (DrawingBackupDays).
+        Call New CsBackup().CleanDrawingBackups()
         checkUpdateExe()
         loadFillTemplates()
         setCommandAndInputBindings()
         showRecentDrawings()
+        templateDrawings = New ObservableCollection(Of CsListViewItem) From {New CsListViewItem(Nothing, "New Drawing", Nothing, False)}
+        lvStartupNewDrawing.ItemsSource = templateDrawings
+        lvStartupOpenDrawing.DisplayMemberPath = "Text"
+        lvStartupNewDrawing.DisplayMemberPath = "Text"
 
         Dim startHeader As New CsDocumentHeader
         startHeader.HeaderType = CsDocumentHeader.HeaderTypeEnum.Startup
@@ -130,15 +146,21 @@ Partial Public Class CsApplication
         showRecentDrawings()
     End Sub
 
-    ''' <summary>The File menu's recent drawings; Tag is the slot menuFileLastDrawing1_Click reads.</summary>
+    ''' <summary>
+    ''' The recent drawings in the File menu and the Start tab's open-drawing list; Tag is the slot
+    ''' menuFileLastDrawing1_Click reads.
+    ''' </summary>
     Private Sub showRecentDrawings()
         Dim items As MenuItem() = {menuFileLastDrawing1, menuFileLastDrawing2, menuFileLastDrawing3, menuFileLastDrawing4}
         Dim files As String() = {Settings.LastDrawing1, Settings.LastDrawing2, Settings.LastDrawing3, Settings.LastDrawing4}
+        recentDrawings = New ObservableCollection(Of CsListViewItem)
         For i As Integer = 0 To 3
             items(i).Header = files(i)
             items(i).Tag = i + 1
             items(i).Visibility = If(files(i) = "", Visibility.Collapsed, Visibility.Visible)
+            If files(i) <> "" Then recentDrawings.Add(New CsListViewItem(Nothing, files(i), i + 1, False))
         Next
+        lvStartupOpenDrawing.ItemsSource = recentDrawings
     End Sub
 
 End Class

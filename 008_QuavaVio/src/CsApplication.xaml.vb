@@ -167,4 +167,16 @@ Partial Public Class CsApplication
     Friend menuTemplateDrawings As ObservableCollection(Of System.Windows.Controls.MenuItem)
 
     Private gettingStartedItems As ObservableCollection(Of CsListViewItem)
+
+    ''' <summary>
+    ''' A Start tab item opens on click: a recent drawing through the File menu's handler (Tag is
+    ''' its slot), the new-drawing item through NewDocument. The selection is cleared first, so the
+    ''' same item can be clicked again.
+    ''' </summary>
+    Private Sub lvStartup_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles lvStartupOpenDrawing.SelectionChanged, lvStartupNewDrawing.SelectionChanged
+        Dim item As CsListViewItem = sender.SelectedItem
+        If item Is Nothing Then Exit Sub
+        sender.SelectedItem = Nothing
+        If sender Is lvStartupNewDrawing Then NewDocument() Else menuFileLastDrawing1_Click(item, e)
+    End Sub
 End Class

@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Chooses the folder that holds the five product databases (the DatabaseLocation setting) and
 ''' lists the ones missing from it. At start-up CheckDatabase opens it when a database is missing
-''' and goes on only when MissingDatabaseCount is 0; from the Tools menu, OK also reopens the
-''' connections on the new folder.
+''' and goes on only when MissingDatabaseCount is 0. OK goes through CheckDatabase, which builds the
+''' missing databases in the new folder from the scripts; from the Tools menu it then reopens the
+''' connections there.
 ''' </summary>
 Public Class CsDatabaseLocation
 
@@ -35,7 +36,7 @@ Public Class CsDatabaseLocation
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         My.Settings.DatabaseLocation = txtLocation.Text.TrimEnd("\"c)
         My.Settings.Save()
-        If Not InitiatedFromApplicationLoad Then InitDatabaseConnections()
+        If CheckDatabase() AndAlso Not InitiatedFromApplicationLoad Then InitDatabaseConnections()
         Close()
     End Sub
 

@@ -45,7 +45,7 @@ Public Class CsUpdateWindow
 
                     ' Pass it off to the update app and shut down IXRORIO
                     Dim updateApp As Process
-                    updateApp = Process.Start("IXRORIO Update.exe")
+                    updateApp = Process.Start(csApp.Path & "\IXRORIO Update.exe")
 
                     Application.Current.Shutdown()
 

@@ -79,6 +79,7 @@ Module modDatabaseFunctions
          buildDatabaseFromScript(DatabaseLocation, "IXRORIO " & name)
       Next
       buildDatabaseFromScript(My.Application.Info.DirectoryPath, "IXRORIO Settings")
+      buildDatabaseFromScript(My.Application.Info.DirectoryPath & "\data", "Irricalc")
       Dim missingDatabases As Collection = getMissingDatabases(DatabaseLocation)
       If missingDatabases.Count = 0 Then
          Return True
