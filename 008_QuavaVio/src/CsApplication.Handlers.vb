@@ -527,8 +527,11 @@ Partial Public Class CsApplication
 
 #Region " Status bar: active properties, units and snaps "
 
+    ''' <summary>The layer window is filled from the active document each time it is shown.</summary>
     Private Sub canvasActiveLayer_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles canvasActiveLayer.MouseUp
-        If ActiveDocument IsNot Nothing Then showKeptForm(LayerForm)
+        If ActiveDocument Is Nothing Then Exit Sub
+        showKeptForm(LayerForm)
+        LayerForm.setLayersFromDocument(ActiveDocument)
     End Sub
 
     Private Sub menuActiveColor_GotFocus(sender As Object, e As RoutedEventArgs) Handles menuActiveColor.GotFocus

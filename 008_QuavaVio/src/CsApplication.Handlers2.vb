@@ -86,7 +86,7 @@ Partial Public Class CsApplication
         Else
             f.AssemblyType = 1
         End If
-        OpenForm(f)
+        openFormOfKind(f, Function(open) open.AssemblyType = f.AssemblyType)
     End Sub
 
 #End Region
@@ -131,7 +131,7 @@ Partial Public Class CsApplication
     End Sub
 
     Private Sub menuLightingLightingCalculations_Click(sender As Object, e As RoutedEventArgs) Handles menuLightingLightingCalculations.Click, tbLightVoltageDrop.Click
-        If ActiveDocument IsNot Nothing Then OpenForm(New csLightingCalculationSetup)
+        If ActiveDocument IsNot Nothing Then LightingCalculations.Calculate()
     End Sub
 
     Private Sub menuDrainageRunoff_Click(sender As Object, e As RoutedEventArgs) Handles menuDrainageRunoff.Click, tbDrainRunoffCalcs.Click
@@ -142,8 +142,22 @@ Partial Public Class CsApplication
 
 #Region " Tools "
 
+    ''' <summary>
+    ''' The dialog's Insert Image stores the image type and link or embed choice in the settings.
+    ''' Closing the dialog clears its Image, so the picture is taken from its FileName: the file it
+    ''' was opened from or saved to (Insert Image saves an edited, pasted or PDF image first).
+    ''' </summary>
     Private Sub tbBtnAddPixelateImage_Click(sender As Object, e As RoutedEventArgs) Handles menuToolsImageManagement.Click
-        If ActiveDocument IsNot Nothing Then OpenForm(New CsImageForm2)
+        Dim doc As CsDocument = ActiveDocument
+        If doc Is Nothing Then Exit Sub
+        Dim f As New CsImageForm2
+        If f.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        doc.ClearCurrentEntity()
+        Dim img As CsImage = If(Settings.ImageEmbed, New CsImage(doc, Settings.ImageType, GetBitmapImage(f.FileName)), New CsImage(doc, Settings.ImageType, f.FileName))
+        If img.Image Is Nothing Then img.Delete(True) : Exit Sub
+        img.ImageEmbedded = Settings.ImageEmbed
+        img.Opacity = Settings.ImageOpacity
+        placeEntity(img, CsMode.Image)
     End Sub
 
     Private Sub menuToolsAutoSymbolLabel_Click(sender As Object, e As RoutedEventArgs) Handles menuToolsAutoSymbolLabel.Click
@@ -183,7 +197,7 @@ Partial Public Class CsApplication
         ' The Options submenu lists its items in the order of CsOptions' pages.
         Dim frm As New CsOptions
         frm.TabControl1.SelectedIndex = menuToolsOptions.Items.IndexOf(sender)
-        OpenForm(frm)
+        openFormOfKind(frm, Function(open) open.TabControl1.SelectedIndex = frm.TabControl1.SelectedIndex)
     End Sub
 
 #End Region

@@ -388,7 +388,6 @@ Partial Public Class CsDocument
             ent.SheetNumber = pActiveSheetNumber
             addEntityToEntitiesCollection(ent, Entities)
             ent.Selected = True
-            Selection.Items.Add(ent)
             ent.Update(CsUpdateType.SelectionWithNoGrips)
             u.AddEntity(ent)
         Next
@@ -483,6 +482,9 @@ Partial Public Class CsDocument
                 Else
                     arc.Point3 = p : arc.Point3Set = True
                     placeCurrent()
+                    Dim nextArc As New CsArc(Me)
+                    nextArc.Type = arc.Type
+                    pCurrEntity = nextArc
                     Exit Sub
                 End If
                 Anchor.Point = p
@@ -504,6 +506,7 @@ Partial Public Class CsDocument
                     sym.InsertionPoint = p
                     sym.InsertionPointSet = True
                     If sym.CancelRotateOnPlacement Then
+                        If sym.IsTitleBlock Then Sheets(sym.SheetNumber).TitleBlocks.Add(sym)
                         placeCurrent()
                     Else
                         sym.IsRotating = True
@@ -1100,7 +1103,6 @@ Partial Public Class CsDocument
                 Dim c As Point = If(TypeOf ent Is CsSymbolReference, DirectCast(ent, CsSymbolReference).InsertionPoint, getRectCenterPoint(ent.Bounds))
                 If pointInBoundaryline(c, bl.Points) Then
                     ent.Selected = True
-                    Selection.Items.Add(ent)
                     ent.Update(CsUpdateType.SelectionWithNoGrips)
                 End If
             End If

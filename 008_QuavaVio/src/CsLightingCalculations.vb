@@ -150,6 +150,8 @@ Public Class CsLightingCalculations
         Next
 
 
+        ' An open or hidden viewer of an earlier run is closed, or OpenForm would show it instead.
+        If LightingCalculationViewer IsNot Nothing Then LightingCalculationViewer.Close()
         LightingCalculationViewer = New CsLightingCalculationViewer
         ' If handing over the transformers throws, one retry is made on a fresh viewer. A second
         ' failure propagates out of Calculate.

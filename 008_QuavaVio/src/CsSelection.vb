@@ -1007,8 +1007,41 @@ Public Class CsSelection
            Next e
        End Sub
 
+       ''' <summary>
+       ''' Walks Items forwards and moves each entity one step back, clamped to the first position;
+       ''' background images move among the background visuals only.
+       ''' </summary>
        Sub MoveBackOne()
+           Dim ent As CsEntity
+           Dim img As CsImage
+           For e As Integer = 0 To Items.Count - 1
+               Dim isBkg As Boolean = False
+               ent = Items(e)
+               If ent.EntityType = "CsImage" Then
+                   img = ent
+                   If img.Type = CsImageType.Background Then isBkg = True
+               End If
 
+               Try
+                   Dim currEntInd As Integer = Math.Max(Document.Entities.IndexOf(ent) - 1, 0)
+                   Document.Entities.Remove(ent)
+                   Document.Entities.Insert(currEntInd, ent)
+                   If isBkg = False Then
+                       Dim drawing As DrawingVisual = If(Document.Sheets(ent.SheetNumber).IsMasterSheet, Document.MasterDrawing, Document.Drawing)
+                       Dim currVisInd As Integer = Math.Max(drawing.Children.IndexOf(ent.EntityVisual) - 1, 0)
+                       drawing.Children.Remove(ent.EntityVisual)
+                       drawing.Children.Insert(currVisInd, ent.EntityVisual)
+                   Else
+                       Dim currVisInd As Integer = Math.Max(Document.BackgroundVisual.Children.IndexOf(img.EntityVisual) - 1, 0)
+                       Dim currTransVisInd As Integer = Math.Max(Document.BackgroundTransVisual.Children.IndexOf(img.TransVisual) - 1, 0)
+                       Document.BackgroundVisual.Children.Remove(img.EntityVisual)
+                       Document.BackgroundTransVisual.Children.Remove(img.TransVisual)
+                       Document.BackgroundVisual.Children.Insert(currVisInd, img.EntityVisual)
+                       Document.BackgroundTransVisual.Children.Insert(currTransVisInd, img.TransVisual)
+                   End If
+               Catch ex As Exception
+               End Try
+           Next e
        End Sub
 
        ''' <summary>
