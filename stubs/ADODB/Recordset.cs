@@ -5,7 +5,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text.RegularExpressions;
-using Mono.Data.Sqlite;
+using Microsoft.Data.Sqlite;
 
 namespace ADODB
 {
@@ -17,6 +17,7 @@ namespace ADODB
         string table;              // set when the rows can be written back
         internal string[] Names;
         bool[] textColumn;
+        Func<SqliteDataReader, int, object>[] readers;
         List<object[]> rows;       // a deleted row is null
         List<long> rowIds;
         int pos;
@@ -50,12 +51,14 @@ namespace ADODB
             using (SqliteCommand cmd = c.Command(sql, args?.Values))
             using (SqliteDataReader r = cmd.ExecuteReader())
             {
+                string[] types = c.DeclaredTypes(sql).Skip(skip).ToArray();
+                readers = types.Select(Connection.Reader).ToArray();
                 Names = new string[r.FieldCount - skip];
                 textColumn = new bool[Names.Length];
                 for (int i = 0; i < Names.Length; i++)
                 {
                     Names[i] = r.GetName(i + skip);
-                    textColumn[i] = Regex.IsMatch(r.GetDataTypeName(i + skip) ?? "", "CHAR|TEXT|MEMO", RegexOptions.IgnoreCase);
+                    textColumn[i] = Regex.IsMatch(types[i], "CHAR|TEXT|MEMO", RegexOptions.IgnoreCase);
                 }
                 while (r.Read())
                 {
@@ -69,11 +72,11 @@ namespace ADODB
             fields = new Fields(this);
         }
 
-        static object[] Read(SqliteDataReader r, int skip)
+        object[] Read(SqliteDataReader r, int skip)
         {
             var row = new object[r.FieldCount - skip];
             for (int i = 0; i < row.Length; i++)
-                row[i] = r.IsDBNull(i + skip) ? DBNull.Value : Connection.FromDb(r.GetValue(i + skip));
+                row[i] = Connection.FromDb(r, i + skip, readers[i]);
             return row;
         }
 
