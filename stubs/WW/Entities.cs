@@ -1,8 +1,8 @@
 // Stand-in for the WW CAD library's entity classes (WW.Cad.Model.Entities), written from
 // 008_QuavaVio's calls. Real: every entity is plain data (properties, vertex and edge
 // collections) with the DXF EntityType string and the class names the code compares through
-// GetType.Name; EntityColor; the hatch pattern store. Not rebuilt: reading patterns from .pat
-// files (IO.cs); only the members 008 uses exist.
+// GetType.Name; EntityColor; the hatch pattern store, whose patterns hold the line families
+// PatternReader reads from .pat files (IO.cs). Only the members 008 uses exist.
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -270,10 +270,20 @@ namespace WW.Cad.Model.Entities
 
     public enum HatchPatternType { UserDefined, Predefined, Custom }
 
-    /// <summary>A hatch pattern as a .pat file names it (its line families are not held).</summary>
+    /// <summary>A hatch pattern as a .pat file gives it: its name and line families.</summary>
     public class DxfPattern
     {
         public string Name { get; set; }
+        internal List<Line> Lines { get; } = new List<Line>();
+
+        /// <summary>Angle in degrees; Offset runs along and across the line; dashes: + dash, - gap, 0 dot.</summary>
+        internal class Line
+        {
+            public double Angle;
+            public Point2D Origin;
+            public Vector2D Offset;
+            public double[] Dashes;
+        }
     }
 
     /// <summary>The shared store of hatch patterns, looked up by name ignoring case.</summary>

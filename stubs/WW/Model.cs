@@ -2,8 +2,8 @@
 // colours (WW.Drawing.ArgbColor), written from 008_QuavaVio's calls. Real: a model holding
 // entities, layers, line types, text styles and blocks as plain data, collections looked up by
 // name (ignoring case) or index, a new model already holding layer "0" and the line types
-// Continuous, ByLayer and ByBlock. Not rebuilt: file reading/writing (see IO.cs); an indexed
-// colour keeps only its index (R, G, B read 0).
+// Continuous, ByLayer and ByBlock. DXF files are read and written in IO.cs. Not rebuilt: an
+// indexed colour keeps only its index (R, G, B read 0).
 using System;
 using System.Collections.ObjectModel;
 using System.Linq;
