@@ -283,6 +283,7 @@ Partial Public Class CsImportDwg
                 End If
             Catch ex As Exception
                 MsgBox("Error importing file:  " & ex.Message)
+                modInterface.CloseProgress()
                 Exit Sub
             End Try
 
@@ -350,6 +351,7 @@ Partial Public Class CsImportDwg
                 ef.txtError.Text = "Error setting DWG graphics:" & vbCrLf & vbCrLf & _
                     ex.Message & vbCrLf & vbCrLf & ex.StackTrace
                 ef.ShowDialog()
+                modInterface.CloseProgress()
                 Exit Sub
             End Try
 
@@ -385,6 +387,7 @@ Partial Public Class CsImportDwg
 
             Else
                 MsgBox("Error loading drawing:  No entity areas found.")
+                modInterface.CloseProgress()
                 Exit Sub
             End If
 
