@@ -29,6 +29,21 @@ Public Class DatabaseStartTests
         Assert.Equal(0, modDatabaseFunctions.getMissingDatabases(folder).Count)
     End Sub
 
+    ''' <summary>Picking a sprinkler (CsSprinkler.LoadRecord) reads its precipitation profile.</summary>
+    <Fact>
+    Public Sub IrrigationScript_GivesEachSprinklerItsDistribution()
+        build("IXRORIO Irrigation")
+        Dim conn As New ADODB.Connection
+        conn.Open("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Path.Combine(folder, "IXRORIO Irrigation.mdb"))
+        Dim sprinklers As ADODB.Recordset = conn.Execute("SELECT [Key] FROM Sprinklers")
+        Do While Not sprinklers.EOF
+            Dim rs As ADODB.Recordset = modParameterQuery.OpenQuery(conn, "SELECT Distance, PrecipRate FROM SprinklerDistribution WHERE SprinklerKey = ? ORDER BY Distance ASC", sprinklers("Key").Value)
+            Assert.False(rs.EOF, sprinklers("Key").Value)
+            sprinklers.MoveNext()
+        Loop
+        conn.Close()
+    End Sub
+
     <Fact>
     Public Sub ExistingDatabase_IsLeftAsItIs()
         Dim file As String = Path.Combine(folder, "IXRORIO Misc.mdb")
