@@ -72,8 +72,11 @@ Partial Public Class CsApplication
         Units = Settings.DefaultUnits
         LoadFormSettings(Me)
         setChangedVersion5to6Folders()
+        ' Folders the program reads: reports and images, backups, and the plants dialog's interior
+        ' symbols (none ship).
         IO.Directory.CreateDirectory(Path & "\temp")
         IO.Directory.CreateDirectory(Path & "\Drawing Backup")
+        IO.Directory.CreateDirectory(Path & "\Symbols\Plant Interiors")
         cleanTemp()
         ' Deletes the backups older than the Keep Backups setting (DrawingBackupDays).
         Call New CsBackup().CleanDrawingBackups()
