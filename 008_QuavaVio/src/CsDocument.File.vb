@@ -153,8 +153,8 @@ Partial Public Class CsDocument
 
 #Region "Import, export, print"
     ''' <summary>
-    ''' Reads a DWG or DXF file through the import dialog (layers, units, where the sheet sits)
-    ''' and adds its entities as one undo step.
+    ''' Reads a DWG or DXF file through the import dialog (layers, units, paper, where the sheet
+    ''' sits) and adds its entities as one undo step.
     ''' </summary>
     Public Sub Import()
         Dim ofd As New System.Windows.Forms.OpenFileDialog
@@ -163,6 +163,20 @@ Partial Public Class CsDocument
         Dim frm As New CsImportDwg
         frm.FileName = ofd.FileName
         If frm.ShowDialog() <> System.Windows.Forms.DialogResult.OK OrElse frm.Model Is Nothing Then Exit Sub
+        ' The active sheet takes the paper chosen in the dialog, as Page Setup sets it.
+        With frm.Sheet.Paper
+            ActiveSheet.Paper.PaperSize = .PaperSize
+            ActiveSheet.Paper.PaperOrientation = .PaperOrientation
+            ActiveSheet.Paper.PaperUnits = .PaperUnits
+            ActiveSheet.Paper.PaperScaleOutput = .PaperScaleOutput
+            ActiveSheet.Paper.PaperScaleUnits = .PaperScaleUnits
+            ActiveSheet.Paper.BorderMargin = .BorderMargin
+        End With
+        ActiveSheet.Paper.Update()
+        ActiveSheet.UpdateDocument()
+        ActiveSheet.UpdateClipping()
+        Grid.Update(False)
+        ZoomPaper()
         Dim t As New CsTranslateDwg
         Dim f As Double = frm.UnitConversionFactor
         t.UnitConversionFactor = f

@@ -428,9 +428,9 @@ Public Class CsLightingCalculations
         While doneWithEverythingYet = False
             Dim wireWasBrokenInLoop As Boolean = False
             For Each currentWire As CsWire In allWire
-                Dim wirePLine As CsPolyline = currentWire.ParentEntity
                 If wireWasBrokenInLoop = True Then Exit For
                 If currentWire.IsWireHop = False Then
+                    Dim wirePLine As CsPolyline = currentWire.ParentEntity
                     For Each otherWire As CsWire In allWire
                         ' A wire is never tested against itself.
                         If currentWire.Handle <> otherWire.Handle Then

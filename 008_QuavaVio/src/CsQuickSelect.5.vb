@@ -55,7 +55,7 @@ Partial Public Class CsQuickSelect
         ElseIf Objtype = "Revision Cloud" Then
             colTypes.Add("CsRevisionCloud")
         ElseIf Objtype = "Water Source" Then
-            colTypes.Add("CsWaterSource")
+            colTypes.Add("CsSymbolReference")
             entType = CsDataObjectType.CsWaterSource
         ElseIf Objtype = "Sprinkler" Then
             colTypes.Add("CsSymbolReference")
@@ -210,7 +210,7 @@ Partial Public Class CsQuickSelect
                                     entLen = ellipse.Length
                             End Select
 
-                            Select Case cmbOperator.SelectedItem
+                            Select Case cmbOperator.SelectedIndex
                                 Case 0
                                     If Math.Round(entLen, 3) = Math.Round(entlen2, 3) Then entSelect.Add(ent)
                                 Case 1
@@ -234,7 +234,7 @@ Partial Public Class CsQuickSelect
                             Dim entLen As Double
                             entLen = entDim.Measurement
 
-                            Select Case cmbOperator.SelectedItem
+                            Select Case cmbOperator.SelectedIndex
                                 Case 0
                                     If Math.Round(entLen, 3) = Math.Round(entLen2, 3) Then entSelect.Add(ent)
                                 Case 1
@@ -351,7 +351,7 @@ Partial Public Class CsQuickSelect
                             Dim entLen As Double
                             entLen = entDt.Length
 
-                            Select Case cmbOperator.SelectedItem
+                            Select Case cmbOperator.SelectedIndex
                                 Case 0
                                     If Math.Round(entLen, 3) = Math.Round(entLen2, 3) Then entSelect.Add(ent)
                                 Case 1
