@@ -96,8 +96,8 @@ INSERT INTO TubingCategories VALUES ('TC1', 'Inline Drip Tubing');
 CREATE TABLE Tubing ([Key] TEXT(50) PRIMARY KEY, TubingCategoryKey TEXT(50), Description TEXT(255), CFactor DOUBLE, Color TEXT(20), EmitterSpacing DOUBLE, InsideDiameter DOUBLE, DiameterType INTEGER, InletSize INTEGER, InletType INTEGER, DefaultPerformanceKey TEXT(50), PartNumber TEXT(50), ListPrice DOUBLE, DiscountRate DOUBLE, LaborRate DOUBLE, EquipmentCode TEXT(50), SupplierCode TEXT(50));
 INSERT INTO Tubing VALUES ('TB1', 'TC1', '0.6 gph 12 in Spacing', 140, '139,69,19', 12, 0.55, 0, 22, 4, 'TB1-30', 'DT-0612', 0.2, 0, 0.15, '', 'SUP1');
 CREATE TABLE TubingPerformance ([Key] TEXT(50) PRIMARY KEY, TubingKey TEXT(50), Pressure DOUBLE, Flow DOUBLE);
-INSERT INTO TubingPerformance VALUES ('TB1-15', 'TB1', 15, 0.6);
-INSERT INTO TubingPerformance VALUES ('TB1-30', 'TB1', 30, 0.6);
+INSERT INTO TubingPerformance VALUES ('TB1-15', 'TB1', 15, 0.01);
+INSERT INTO TubingPerformance VALUES ('TB1-30', 'TB1', 30, 0.01);
 
 CREATE TABLE ControllerManufacturers ([Key] TEXT(50) PRIMARY KEY, Name TEXT(100));
 INSERT INTO ControllerManufacturers VALUES ('MFR1', 'Generic');

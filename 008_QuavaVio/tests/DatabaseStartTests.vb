@@ -44,6 +44,30 @@ Public Class DatabaseStartTests
         conn.Close()
     End Sub
 
+    ''' <summary>
+    ''' The estimate's tied-assembly cache (CsReportWorker.taCache) and Auto Symbol Label's cache
+    ''' (CsAutoSymbolLabel.slCache) hold rows of all four product databases by Key alone.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductScripts_GiveCachedRowsKeysUniqueAcrossDatabases()
+        Dim seen As New HashSet(Of String)
+        For Each spec As String In {"Irrigation:TiedAssemblies,Sprinklers,Backflows,ControlValves,Filters,Controllers,IsolationValves,QuickCouplers,Accessories",
+                                    "Landscape:TiedAssemblies,Plants,Accessories", "Lighting:TiedAssemblies,Fixtures,Transformers,Accessories", "Drainage:TiedAssemblies,Equipment,Accessories"}
+            Dim name As String = spec.Split(":"c)(0)
+            build("IXRORIO " & name)
+            Dim conn As New ADODB.Connection
+            conn.Open("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Path.Combine(folder, "IXRORIO " & name & ".mdb"))
+            For Each table As String In spec.Split(":"c)(1).Split(","c)
+                Dim rs As ADODB.Recordset = conn.Execute("SELECT [Key] FROM " & table)
+                Do While Not rs.EOF
+                    Assert.True(seen.Add(rs("Key").Value), name & " " & table & " " & rs("Key").Value)
+                    rs.MoveNext()
+                Loop
+            Next
+            conn.Close()
+        Next
+    End Sub
+
     <Fact>
     Public Sub ExistingDatabase_IsLeftAsItIs()
         Dim file As String = Path.Combine(folder, "IXRORIO Misc.mdb")
