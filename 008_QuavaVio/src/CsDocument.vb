@@ -62,8 +62,8 @@ Partial Public Class CsDocument
 
 #Region "Visuals"
     ''' <summary>
-    ''' The element on the main window's canvas. Its RenderTransform holds the zoom (Scale, Y
-    ''' flipped) and the pan, so positions taken relative to it are drawing coordinates.
+    ''' The element on the main window's canvas. Its RenderTransform holds the zoom (Scale) and the
+    ''' pan, so positions taken relative to it are drawing coordinates; the canvas flips Y.
     ''' </summary>
     Public DrawingHost As New CsDrawingHost
     ''' <summary>Everything that prints, in drawing order; the utility visual sits above it.</summary>
@@ -279,7 +279,7 @@ Partial Public Class CsDocument
 
     Private Sub applyTransform()
         Dim tg As New TransformGroup
-        tg.Children.Add(New ScaleTransform(pScale, -pScale))
+        tg.Children.Add(New ScaleTransform(pScale, pScale))
         tg.Children.Add(New TranslateTransform(pOffset.X, pOffset.Y))
         DrawingHost.RenderTransform = tg
     End Sub
@@ -305,14 +305,14 @@ Partial Public Class CsDocument
         End Get
     End Property
 
-    ''' <summary>Drawing point to a point on the main window's canvas.</summary>
+    ''' <summary>Drawing point to a point on the main window's canvas (Y up, as the canvas flips it).</summary>
     Public Function GetClientPoint(ByVal drawingPoint As Point) As Point
-        Return New Point(drawingPoint.X * pScale + pOffset.X, -drawingPoint.Y * pScale + pOffset.Y)
+        Return New Point(drawingPoint.X * pScale + pOffset.X, drawingPoint.Y * pScale + pOffset.Y)
     End Function
 
     ''' <summary>Canvas point back to a drawing point.</summary>
     Friend Function GetDrawingPoint(ByVal clientPoint As Point) As Point
-        Return New Point((clientPoint.X - pOffset.X) / pScale, -(clientPoint.Y - pOffset.Y) / pScale)
+        Return New Point((clientPoint.X - pOffset.X) / pScale, (clientPoint.Y - pOffset.Y) / pScale)
     End Function
 
     ''' <summary>Fits the rectangle (drawing units) into the view with a small margin.</summary>
@@ -323,7 +323,7 @@ Partial Public Class CsDocument
         End If
         Dim vs As Size = viewSize
         Dim s As Double = Math.Min(vs.Width / rect.Width, vs.Height / rect.Height) * 0.95
-        pOffset = New Point(vs.Width / 2 - (rect.X + rect.Width / 2) * s, vs.Height / 2 + (rect.Y + rect.Height / 2) * s)
+        pOffset = New Point(vs.Width / 2 - (rect.X + rect.Width / 2) * s, vs.Height / 2 - (rect.Y + rect.Height / 2) * s)
         Scale = s
     End Sub
 
@@ -337,7 +337,7 @@ Partial Public Class CsDocument
     ''' <summary>Centres the view on the point, keeping the zoom.</summary>
     Public Sub ZoomToPoint(ByVal centerPoint As Point)
         Dim vs As Size = viewSize
-        pOffset = New Point(vs.Width / 2 - centerPoint.X * pScale, vs.Height / 2 + centerPoint.Y * pScale)
+        pOffset = New Point(vs.Width / 2 - centerPoint.X * pScale, vs.Height / 2 - centerPoint.Y * pScale)
         applyTransform()
     End Sub
 
@@ -345,7 +345,7 @@ Partial Public Class CsDocument
     Friend Sub ZoomAt(ByVal factor As Double, ByVal clientPoint As Point)
         Dim wp As Point = GetDrawingPoint(clientPoint)
         Dim s As Double = pScale * factor
-        pOffset = New Point(clientPoint.X - wp.X * s, clientPoint.Y + wp.Y * s)
+        pOffset = New Point(clientPoint.X - wp.X * s, clientPoint.Y - wp.Y * s)
         Scale = s
     End Sub
 
