@@ -58,6 +58,8 @@ Public Class CsOptions
     ''' new row gets a Guid key (not generateRandomString, which repeats within one millisecond).
     ''' </summary>
     Private Sub saveLayers()
+        dgvLayers.EndEdit()
+        BindingContext(layers).EndCurrentEdit()
         If layers.GetChanges() Is Nothing Then Return
 
         ExecuteQuery(iConn, "DELETE FROM Layers")

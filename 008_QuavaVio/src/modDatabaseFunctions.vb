@@ -883,7 +883,8 @@ Module modDatabaseFunctions
 
    ''' <summary>
    ''' Adds or updates the row whose Name equals key. The Value column is TEXT(255), so value is
-   ''' stored as text and must fit in 255 characters.
+   ''' stored as text and must fit in 255 characters. The value is also set under the calculator's
+   ''' registry key, which is where the hosted calculator reads it (IcSettings.Load).
    ''' </summary>
    Friend Function SaveIrricalcSetting(ByVal key As String, ByVal value As Object) As Boolean
       Dim recSet As New ADODB.Recordset
@@ -893,6 +894,7 @@ Module modDatabaseFunctions
 
       Call recSet.Open(sSQL, sConn, 1, 3)
       Try
+         Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4").SetValue(key, value)
          If recSet.EOF And recSet.BOF Then
             recSet.AddNew()
             recSet.Fields("Name").Value = key
