@@ -167,10 +167,17 @@ Partial Public Class CsApplication
         If ActiveDocument IsNot Nothing AndAlso ActiveDocument.Selection.Count > 0 Then copySelection()
     End Sub
 
-    Private Sub menuEditPaste_Click(sender As Object, e As RoutedEventArgs) Handles menuEditPaste.Click, tbBtnPaste.Click, menuEditPasteContinuous.Click, tbBtnPasteContinuous.Click
-        ' Paste carries the copies with the pointer until a click puts them down. Paste Continuous
-        ' pastes the same way; Repeat Last Command pastes again.
+    Private Sub menuEditPaste_Click(sender As Object, e As RoutedEventArgs) Handles menuEditPaste.Click, tbBtnPaste.Click
+        ' Paste carries the copies with the pointer until a click puts them down; Repeat Last
+        ' Command pastes again.
         If EntityClipboard IsNot Nothing Then startMode(CsMode.Paste, CsLastRepeatableMode.Paste)
+    End Sub
+
+    ''' <summary>Pastes as Paste does, and again after each click, until Esc or a right click.</summary>
+    Private Sub menuEditPasteContinuous_Click(sender As Object, e As RoutedEventArgs) Handles menuEditPasteContinuous.Click, tbBtnPasteContinuous.Click
+        If EntityClipboard Is Nothing OrElse ActiveDocument Is Nothing Then Exit Sub
+        startMode(CsMode.Paste, CsLastRepeatableMode.Paste)
+        ActiveDocument.PasteContinuous = True
     End Sub
 
     Private Sub tbBtnErase_Click(sender As Object, e As RoutedEventArgs) Handles menuEditDelete.Click
@@ -371,8 +378,15 @@ Partial Public Class CsApplication
         startMode(CsMode.Ellipse, CsLastRepeatableMode.Ellipse)
     End Sub
 
+    ''' <summary>An ellipse: its two radii follow the pointer apart (Draw > Circle keeps them equal).</summary>
     Private Sub tbBtnEllipse_Click(sender As Object, e As RoutedEventArgs)
-        tbBtnCircle_Click(sender, e)
+        Dim doc As CsDocument = ActiveDocument
+        If doc Is Nothing Then Exit Sub
+        doc.ClearCurrentEntity()
+        Dim el As New CsEllipse(doc)
+        el.ForceCircle = False
+        placeEntity(el, CsMode.Ellipse)
+        LastRepeatableMode = CsLastRepeatableMode.Ellipse
     End Sub
 
     Private Sub tbBtnRectangle_Click(sender As Object, e As RoutedEventArgs) Handles menuDrawRectangle.Click

@@ -15,6 +15,8 @@ Partial Public Class CsDocument
     Public VanPlacement As CsVanPlacement
     ''' <summary>Each polyline finished in Polyline mode gets a copy of this pipe, drip tubing, wire, drainage pipe or linear drain.</summary>
     Public PipeToDraw As CsDataObject
+    ''' <summary>Paste Continuous: each time the copies are put down the clipboard is pasted again, until Esc or a right click.</summary>
+    Public PasteContinuous As Boolean
     Private pipeHop As CsPipeHop
     Private boundary As CsBoundary
     Private measure As New CsMeasure
@@ -37,6 +39,7 @@ Partial Public Class CsDocument
     Private pickedDoorWindow As CsDoorWindow
     Private pickedLine As CsPolyline
     Private clipEdge As Integer = -1
+    Private dimensionType As CsDimension.CsDimensionType
 
     ' Pointer state
     Private panning As Boolean
@@ -110,6 +113,7 @@ Partial Public Class CsDocument
         clipEdge = -1
         appliedRotation = 0
         appliedScale = 1
+        PasteContinuous = False
         Anchor.Visible = False
         polarLine.Visible = False
         snap.Clear()
@@ -130,9 +134,10 @@ Partial Public Class CsDocument
     End Sub
 
     Private Sub startCommand()
-        ' What a dialog handed to one command does not carry over to another.
-        If pMode <> CsMode.Polyline Then PipeToDraw = Nothing
-        If pMode <> CsMode.Polyline And pMode <> CsMode.Selection And pMode <> CsMode.Boundary Then DrainageAreaToDraw = Nothing
+        ' What a dialog handed to one command does not carry over to another: a command handed its
+        ' entity (placeEntity) or a pipe takes nothing else.
+        If pMode <> CsMode.Polyline Or pCurrEntity IsNot Nothing Then PipeToDraw = Nothing
+        If (pMode <> CsMode.Polyline And pMode <> CsMode.Selection And pMode <> CsMode.Boundary) Or PipeToDraw IsNot Nothing Or pCurrEntity IsNot Nothing Then DrainageAreaToDraw = Nothing
         Select Case pMode
             Case CsMode.Move, CsMode.Rotate, CsMode.Scale, CsMode.Mirror
                 If Selection.Count = 0 Then
@@ -307,6 +312,7 @@ Partial Public Class CsDocument
         ' A grip already carried (a click-and-click move, a pasted or new legend) is dropped here.
         If Selection.GripEntity IsNot Nothing Then
             dropGrip(p)
+            If PasteContinuous Then pasteClipboard()
             Exit Sub
         End If
         Dim addTo As Boolean = ShiftPressed Or CtrlPressed
@@ -492,8 +498,14 @@ Partial Public Class CsDocument
             Case CsMode.Ellipse
                 Dim el As CsEllipse = If(TryCast(pCurrEntity, CsEllipse), New CsEllipse(Me))
                 pickCorner(el, el.StartPointSet, p)
+                ' The Ellipse button's command goes on with ellipses; Draw > Circle with circles.
+                If pCurrEntity Is Nothing And Not el.ForceCircle Then
+                    pCurrEntity = New CsEllipse(Me)
+                    DirectCast(pCurrEntity, CsEllipse).ForceCircle = False
+                End If
             Case CsMode.Rectangle
                 Dim rc As CsRectangle = If(TryCast(pCurrEntity, CsRectangle), New CsRectangle(Me))
+                rc.ForceSquare = False
                 pickCorner(rc, rc.StartPointSet, p)
             Case CsMode.Text, CsMode.Image
                 If pCurrEntity Is Nothing Then Exit Sub
@@ -520,6 +532,14 @@ Partial Public Class CsDocument
             Case CsMode.LegendPlacement
                 Dim lg As New CsLegend(Me)
                 lg.Point = p
+                With csApp.Settings
+                    lg.Font = .LegendFont : lg.Bold = .LegendBold : lg.TextSize = .LegendTextSize : lg.TextColor = .LegendTextColor
+                    lg.HeaderBackColor = .LegendHeaderBackColor : lg.HeaderTextColor = .LegendHeaderTextColor
+                    lg.GridVisibility = .LegendGrid : lg.GridColor = .LegendGridColor
+                    lg.ShowQuantity = .LegendShowQuantity : lg.ShowPartNumber = .LegendShowPartNumber
+                    lg.LandscapeSymbolSizeType = .LegendLandscapeSymbolSizeType : lg.LandscapeSymbolRadius = .LegendLandscapeSymbolRadius
+                    lg.LandscapeShowAbbreviation = .LegendLandscapeShowAbbreviation : lg.Rotation = .LegendRotation
+                End With
                 lg.Calculate(False)
             Case CsMode.SprinklerLayout
                 If Not sprinklerLayout.StartPointSet Then
@@ -847,6 +867,7 @@ Partial Public Class CsDocument
                 pts.RemoveAt(pts.Count - 1)
                 If pts.Count > 1 AndAlso pts(pts.Count - 1) = pts(pts.Count - 2) Then pts.RemoveAt(pts.Count - 1)
                 If pts.Count >= If(pMode = CsMode.Curve, 3, 2) Then
+                    If pMode = CsMode.Leader Then DirectCast(pCurrEntity, CsLeader).Text = InputBox("Leader Text: ", "Leader")
                     placeCurrent()
                 Else
                     ClearCurrentEntity()
@@ -855,6 +876,9 @@ Partial Public Class CsDocument
                 polarLine.Visible = False
                 If csApp IsNot Nothing AndAlso csApp.CommandLineUtility IsNot Nothing Then csApp.CommandLineUtility.Visible = False
             Case CsMode.Selection
+                ' Paste Continuous ends: the copies following the pointer were not put down.
+                If PasteContinuous And Selection.GripEntity IsNot Nothing Then Undo() : Selection.Clear()
+                PasteContinuous = False
                 If Selection.Count > 0 Then Selection.Clear()
             Case CsMode.ClippingRegionEdit
                 Mode = CsMode.Selection
@@ -878,7 +902,15 @@ Partial Public Class CsDocument
                 Case CsMode.Polyline : pCurrEntity = New CsPolyline(Me)
                 Case CsMode.Curve : pCurrEntity = New CsCurve(Me)
                 Case CsMode.RevisionCloud : pCurrEntity = New CsRevisionCloud(Me)
-                Case Else : pCurrEntity = New CsLeader(Me)
+                Case Else
+                    ' A new leader takes the leader settings.
+                    Dim ld As New CsLeader(Me)
+                    With csApp.Settings
+                        ld.LeaderType = .LeaderType : ld.ExtendLeader = .LeaderExtend : ld.ArrowSize = .LeaderArrowSize
+                        ld.Font = .LeaderTextFont : ld.TextAlignment = .LeaderTextAlignment : ld.TextSize = .LeaderTextSize
+                        ld.Bold = .LeaderTextBold : ld.Italic = .LeaderTextItalic
+                    End With
+                    pCurrEntity = ld
             End Select
         End If
         Dim pts As PointCollection = vertexPoints(pCurrEntity)
@@ -1007,12 +1039,13 @@ Partial Public Class CsDocument
             dm = New CsDimension(Me)
             pCurrEntity = dm
         End If
+        ' The command's own type: a quick dimension turns into the type of what it picked.
+        If dm.Points.Count = 0 Then dimensionType = dm.Type
         If dimensionDefined(dm) Then
             dm.Points(dm.Points.Count - 1) = p
-            Dim dimType As CsDimension.CsDimensionType = dm.Type
             placeCurrent()
             Dim nextDim As New CsDimension(Me)
-            nextDim.Type = dimType
+            nextDim.Type = dimensionType
             pCurrEntity = nextDim
             Exit Sub
         End If
@@ -1173,6 +1206,8 @@ Partial Public Class CsDocument
         Select Case e.Key
             Case Key.Escape
                 If pMode = CsMode.Selection Then
+                    If PasteContinuous And Selection.GripEntity IsNot Nothing Then Undo()
+                    PasteContinuous = False
                     If Selection.GripEntity IsNot Nothing Then
                         moveGrip(moveGripStartPoint, False)
                         Selection.GripEntity = Nothing

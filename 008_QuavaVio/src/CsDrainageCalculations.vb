@@ -103,7 +103,8 @@ Public Class CsDrainageCalculations
             newArea.Description = "New Area"
 
             ' The new area is handed to the document, and the form closes so the user can draw or
-            ' pick it on the plan.
+            ' pick it on the plan. A pipe handed to an earlier command does not go to it.
+            csApp.ActiveDocument.PipeToDraw = Nothing
             csApp.ActiveDocument.DrainageAreaToDraw = newArea
             Select Case cmbAddMode.SelectedIndex
                 Case 0
