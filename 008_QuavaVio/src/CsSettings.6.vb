@@ -318,7 +318,7 @@ Partial Public Class CsSettings
         LegendBold = LoadPreloadedSetting("LegendBold", False)
         LegendTextColor = Color.FromRgb(LoadPreloadedSetting("LegendTextColor-R", 0), LoadPreloadedSetting("LegendTextColor-G", 0), LoadPreloadedSetting("LegendTextColor-B", 0))
         LegendHeaderBackColor = Color.FromRgb(LoadPreloadedSetting("LegendHeaderBackColor-R", 200), LoadPreloadedSetting("LegendHeaderBackColor-G", 225), LoadPreloadedSetting("LegendHeaderBackColor-B", 225))
-        LegendHeaderTextColor = Color.FromRgb(LoadPreloadedSetting("LegendTextColor-R", 0), LoadPreloadedSetting("LegendTextColor-G", 0), LoadPreloadedSetting("LegendTextColor-B", 0))
+        LegendHeaderTextColor = Color.FromRgb(LoadPreloadedSetting("LegendHeaderTextColor-R", 0), LoadPreloadedSetting("LegendHeaderTextColor-G", 0), LoadPreloadedSetting("LegendHeaderTextColor-B", 0))
         LegendGrid = LoadPreloadedSetting("LegendGrid", CsGridVisibility.GridOn)
         LegendGridColor = Color.FromRgb(LoadPreloadedSetting("LegendGridColor-R", 0), LoadPreloadedSetting("LegendGridColor-G", 0), LoadPreloadedSetting("LegendGridColor-B", 0))
         LegendShowQuantity = LoadPreloadedSetting("LegendShowQuantity", True)
