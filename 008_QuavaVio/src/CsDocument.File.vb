@@ -164,14 +164,7 @@ Partial Public Class CsDocument
         frm.FileName = ofd.FileName
         If frm.ShowDialog() <> System.Windows.Forms.DialogResult.OK OrElse frm.Model Is Nothing Then Exit Sub
         ' The active sheet takes the paper chosen in the dialog, as Page Setup sets it.
-        With frm.Sheet.Paper
-            ActiveSheet.Paper.PaperSize = .PaperSize
-            ActiveSheet.Paper.PaperOrientation = .PaperOrientation
-            ActiveSheet.Paper.PaperUnits = .PaperUnits
-            ActiveSheet.Paper.PaperScaleOutput = .PaperScaleOutput
-            ActiveSheet.Paper.PaperScaleUnits = .PaperScaleUnits
-            ActiveSheet.Paper.BorderMargin = .BorderMargin
-        End With
+        copyPaper(frm.Sheet.Paper, ActiveSheet.Paper)
         ActiveSheet.Paper.Update()
         ActiveSheet.UpdateDocument()
         ActiveSheet.UpdateClipping()

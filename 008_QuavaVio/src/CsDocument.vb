@@ -218,20 +218,21 @@ Partial Public Class CsDocument
     Friend Function addSheet(ByVal sheetName As String) As CsSheet
         Dim sh As New CsSheet(Me)
         sh.Name = sheetName
-        If Sheets.Count > 0 Then
-            With ActiveSheet.Paper
-                sh.Paper.PaperSize = .PaperSize
-                sh.Paper.PaperOrientation = .PaperOrientation
-                sh.Paper.PaperUnits = .PaperUnits
-                sh.Paper.PaperScaleOutput = .PaperScaleOutput
-                sh.Paper.PaperScaleUnits = .PaperScaleUnits
-                sh.Paper.BorderMargin = .BorderMargin
-            End With
-        End If
+        If Sheets.Count > 0 Then copyPaper(ActiveSheet.Paper, sh.Paper)
         sh.ResetClippingRegionToPaper()
         Sheets.Add(sh)
         Return sh
     End Function
+
+    ''' <summary>Gives one paper the size, orientation, units, scale and border of another.</summary>
+    Private Shared Sub copyPaper(ByVal source As CsPaper, ByVal target As CsPaper)
+        target.PaperSize = source.PaperSize
+        target.PaperOrientation = source.PaperOrientation
+        target.PaperUnits = source.PaperUnits
+        target.PaperScaleOutput = source.PaperScaleOutput
+        target.PaperScaleUnits = source.PaperScaleUnits
+        target.BorderMargin = source.BorderMargin
+    End Sub
 
     ''' <summary>
     ''' After a load: each entity's visual goes to the drawing of its own sheet (master sheets
