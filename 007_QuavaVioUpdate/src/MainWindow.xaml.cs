@@ -132,34 +132,49 @@ namespace QuavaVio_Update
 		private void installPatchFile(string patchFileName)
 		{
 			patchError = false;
-			using (ZipArchive archive = ZipFile.OpenRead(patchFileName))
+			try
 			{
-				foreach (ZipArchiveEntry entry in archive.Entries)
+				using (ZipArchive archive = ZipFile.OpenRead(patchFileName))
 				{
-					try
+					foreach (ZipArchiveEntry entry in archive.Entries)
 					{
-						addInfo("Extracting file:  " + entry.FullName);
-						string destinationPath = Path.GetFullPath(Path.Combine(appPath, entry.FullName));
-						// Rejects entries whose resolved path escapes the install folder, such as
-						// ones containing "..", before anything is written.
-						if (!destinationPath.StartsWith(Path.GetFullPath(appPath), StringComparison.OrdinalIgnoreCase))
+						try
 						{
-							throw new IOException("Entry is outside of the application folder.");
+							addInfo("Extracting file:  " + entry.FullName);
+							string destinationPath = Path.GetFullPath(Path.Combine(appPath, entry.FullName));
+							// Rejects entries whose resolved path escapes the install folder, such as
+							// ones containing "..", before anything is written.
+							if (!destinationPath.StartsWith(Path.GetFullPath(appPath), StringComparison.OrdinalIgnoreCase))
+							{
+								throw new IOException("Entry is outside of the application folder.");
+							}
+							if (string.IsNullOrEmpty(entry.Name))
+							{
+								Directory.CreateDirectory(destinationPath);
+								continue;
+							}
+							Directory.CreateDirectory(Path.GetDirectoryName(destinationPath));
+							// Overwrites existing files in place; a file held open by the running
+							// program fails here and is logged.
+							entry.ExtractToFile(destinationPath, true);
 						}
-						// Overwrites existing files in place; a file held open by the running
-						// program fails here and is logged.
-						entry.ExtractToFile(destinationPath, true);
-					}
-					catch (Exception ex)
-					{
-						// One failed entry does not stop the loop, so the remaining entries are
-						// still extracted and the install may be partial.
-						patchError = true;
-						addInfo("Error extracting file:  " + ex.Message);
-						addInfo("QuavaVio may still be running");
-						this.Visibility = Visibility.Visible;
+						catch (Exception ex)
+						{
+							// One failed entry does not stop the loop, so the remaining entries are
+							// still extracted and the install may be partial.
+							patchError = true;
+							addInfo("Error extracting file:  " + ex.Message);
+							addInfo("QuavaVio may still be running");
+							this.Visibility = Visibility.Visible;
+						}
 					}
 				}
+			}
+			catch (Exception ex)
+			{
+				patchError = true;
+				addInfo("Error opening patch file:  " + ex.Message);
+				this.Visibility = Visibility.Visible;
 			}
 
 			if (!patchError)
