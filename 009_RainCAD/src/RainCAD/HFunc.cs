@@ -190,7 +190,11 @@ namespace RainCAD
 
                 // This expects PipeUsedForSizing to be in ascending diameter order. The first pipe
                 // larger than the current size is taken, so the run grows by one step. If no
-                // candidate was found, TmpWorstRun is null and this throws.
+                // candidate was found, the farthest run is used.
+                if (TmpWorstRun == null)
+                {
+                    TmpWorstRun = WorstRun;
+                }
                 foreach (var tmpPipe in PipeUsedForSizing)
                 {
                     if (tmpPipe.InsideDiameterInInches > TmpWorstRun.PipeSize.InsideDiameterInInches)
@@ -693,9 +697,8 @@ namespace RainCAD
                         try
                         {
                             // This is h/Q, the term in the Hardy-Cross denominator. With zero
-                            // flow, double division gives NaN and does not throw, so the catch is
-                            // not what handles it.
-                            FlowRate = LossPerFoot / PipeRunFlowBalanceFactor;
+                            // flow the term is taken as 0.
+                            FlowRate = PipeRunFlowBalanceFactor == 0 ? 0 : LossPerFoot / PipeRunFlowBalanceFactor;
                         }
                         catch
                         {
@@ -717,7 +720,7 @@ namespace RainCAD
                         // ΔQ is worked out once per loop and added to every run in that loop. For
                         // example, Σh = 2 psi and Σ(h/Q) = 0.5 give ΔQ = −2/(1.852·0.5) ≈ −2.16
                         // gpm.
-                        delta_Flow = -SumLossPerFoot / (1.852 * SumFlowRate);
+                        delta_Flow = SumFlowRate == 0 ? 0 : -SumLossPerFoot / (1.852 * SumFlowRate);
                     }
                     catch
                     {
