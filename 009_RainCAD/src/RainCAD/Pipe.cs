@@ -227,6 +227,7 @@ namespace RainCAD
             while (!sFound)
             {
                 lastRow = 0.0;
+                RcSprinkler farthest = null;
                 // Assumed done until a pass meets an unassigned sprinkler.
                 sFound = true;
 
@@ -237,9 +238,10 @@ namespace RainCAD
                     if (!rs.Assigned)
                     {
                         d = VFunc.nearestPointDistance(rs.Point, T, R, true);
-                        if (d > lastRow)
+                        if (d > lastRow || farthest == null)
                         {
                             lastRow = d;
+                            farthest = rs;
                         }
                     }
                 }
@@ -259,10 +261,9 @@ namespace RainCAD
                         sFound = false;
                         d = VFunc.nearestPointDistance(rs.Point, rowStart, B, true);
                         // The farthest sprinkler lies on its own row line, so its distance is
-                        // about zero; with a positive LateralRowVariance every pass assigns at
-                        // least it. With a variance of zero or less nothing is assigned and the
-                        // loop never ends.
-                        if (d < this.LateralRowVariance)
+                        // about zero; every pass assigns at least it, whatever the
+                        // LateralRowVariance.
+                        if (d < this.LateralRowVariance || rs == farthest)
                         {
                             row.Sprinklers.Add(rs);
                             rs.Assigned = true;
@@ -298,6 +299,10 @@ namespace RainCAD
             if (zoneAngle <= 90.0 && a >= 270.0)
             {
                 a -= 360.0;
+            }
+            else if (zoneAngle >= 270.0 && a <= 90.0)
+            {
+                a += 360.0;
             }
             if (a <= upperAngle && a >= lowerAngle)
             {
