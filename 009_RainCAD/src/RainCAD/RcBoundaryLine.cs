@@ -598,6 +598,7 @@ namespace RainCAD
         foreach (RcBoundaryLine sbl in this.IntersectingBoundaryLines)
         {
           tempVal = sbl.getValidSprinklerRadius(sprinkler, SprinklerPoint, SprinklerAngle, false, PercentOverSprayAllowed, AutoRadiusReduction);
+          tempVal = Conv.FeetToUnits(tempVal);
           if (tempVal == 0)
           {
             validRadius = 0;
@@ -697,11 +698,11 @@ namespace RainCAD
           toAngle = VFunc.getAngle(this.Points[i], this.Points[i + 1]);
           // Brings the two headings into one range before subtracting, so a turn across 0 degrees
           // counts as a small angle and not one near 360.
-          if (fromAngle <= 180 && toAngle > 180)
+          if (toAngle - fromAngle > 180)
           {
             toAngle -= 360;
           }
-          else if (toAngle <= 180 && fromAngle > 180)
+          else if (fromAngle - toAngle > 180)
           {
             fromAngle -= 360;
           }
