@@ -83,9 +83,9 @@ namespace RainCAD
             NewControlValve.IsValveInHeadSprinkler = this.IsValveInHeadSprinkler;
             NewControlValve.ControllerAssignment = this.ControllerAssignment;
 
-            // SprPressure is not copied; the clone starts with it at 0.0 while Flow,
-            // ActualPressure and PressureLoss carry over.
+            // Flow, SprPressure, ActualPressure and PressureLoss carry over.
             NewControlValve.Flow = this.Flow;
+            NewControlValve.SprPressure = this.SprPressure;
             NewControlValve.ActualPressure = this.ActualPressure;
             NewControlValve.PressureLoss = this.PressureLoss;
 
