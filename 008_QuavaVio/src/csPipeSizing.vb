@@ -844,6 +844,7 @@ Public Class CsPipeSizing
 
         Try
             PipeSizingResults = PipeSizing.CalculateMainline()
+            If PipeSizingResults Is Nothing Then Exit Sub
             ' The undo is only created once the calculation succeeds, so a failed calculation
             ' leaves no undo.
             undo = New CsUndoPipeSizing(doc)

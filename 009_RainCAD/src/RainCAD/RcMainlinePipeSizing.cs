@@ -38,7 +38,8 @@ namespace RainCAD
         /// <summary>
         /// Runs the whole sizing pass in a fixed order: sort equipment, make run sets and zones,
         /// build the shared node and run network, then size. Each step reads collections filled by
-        /// the one before, so they can't be reordered.
+        /// the one before, so they can't be reordered. Returns null when the network can't be built
+        /// or balanced.
         /// </summary>
         public RcPipeSizingCalculations CalculateMainline()
         {
@@ -48,8 +49,11 @@ namespace RainCAD
 
             SetEquipment();
             setNetwork();
-            buildNetwork();
-            SizePipe();
+            if (buildNetwork() < 0 || !SizePipe())
+            {
+                RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0.0, 0.0, ""));
+                return null;
+            }
 
             RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0.0, 0.0, ""));
 
@@ -364,6 +368,12 @@ namespace RainCAD
             foreach (RcRunSet rRunset in Runsets)
             {
                 hRunset = rRunset;
+                hRunset.WaterSources.Clear();
+                hRunset.Backflows.Clear();
+                hRunset.MasterValves.Clear();
+                hRunset.PipeRuns.Clear();
+                hRunset.Loops.Clear();
+                hRunset.Nodes.Clear();
                 foreach (RcWaterSource ws in hWaterSources)
                 {
                     hRunset.WaterSources.Add(ws.Clone());
