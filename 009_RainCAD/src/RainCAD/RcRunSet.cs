@@ -546,9 +546,9 @@ namespace RainCAD
             {
                 tdouble = tws.ActualPressure - tws.PressureLoss;
                 tdouble -= lossbwno;
-                // Unlike the lateral elevation terms, this difference is not passed through
+                // Like the lateral elevation terms, this difference is passed through
                 // Conv.UnitsToFeet.
-                tdouble -= ((node.Point.z - tws.Elevation) * 0.433);
+                tdouble -= (Conv.UnitsToFeet(node.Point.z - tws.Elevation) * 0.433);
             }
             catch (System.Exception ex)
             {
@@ -588,8 +588,8 @@ namespace RainCAD
                 #endregion
 
                 #region Flitler
-                // LossFilter is added to, not reset here, so it keeps adding up across repeated
-                // calculations on the same zone hydraulics.
+                // LossFilter is reset here and then added to for each zone filter.
+                tz.Hydraulics.LossFilter = 0;
                 if (tz.Filters.Count > 0)
                 {
                     foreach (RcFilter item in tz.Filters)
@@ -617,6 +617,7 @@ namespace RainCAD
                 // distance, which may not be the most lossy path.
                 if (tz.Valve.IsValveInHeadSprinkler == false)
                 {
+                    tz.Hydraulics.SprinklerRequirement = 0;
                     foreach (RcSprinkler item in tz.Sprinklers)
                     {
                         tempdistance = VFunc.getDistance(item.Point, tz.Valve.Point);
@@ -625,8 +626,7 @@ namespace RainCAD
                             longestpath = tempdistance;
                             tempSprin = (RcSprinkler)item;
                         }
-                        // SprinklerRequirement only rises here and is never reset, so a value from
-                        // an earlier run can remain.
+                        // SprinklerRequirement only rises here from the reset above.
                         if (item.Pressure > tz.Hydraulics.SprinklerRequirement)
                         {
                             tz.Hydraulics.SprinklerRequirement = item.Pressure;
@@ -733,7 +733,7 @@ namespace RainCAD
         }
         /// <summary>
         /// Pressure at a lateral node: valve actual pressure less valve loss, path friction, filter
-        /// losses on the path, and 0.433 psi per unit of rise above the valve.
+        /// losses on the path, and 0.433 psi per foot of rise above the valve.
         /// </summary>
         private double GetLateralComponentActualPressure(RcPipeNode node, RcZone zone)
         {
@@ -747,8 +747,8 @@ namespace RainCAD
             }
 
             RcFilter tempFilter;
-            // Filters here are the runset's mainline filters, not the zone's own filters.
-            foreach (RcFilter item in Filters)
+            // Filters here are the zone's own filters on the lateral path.
+            foreach (RcFilter item in zone.Filters)
             {
                 if (item.Node.Id != node.Id)
                 {
@@ -770,7 +770,7 @@ namespace RainCAD
                 // This overwrites the line above with the same result, built in steps.
                 tdouble = zone.Valve.ActualPressure - zone.Valve.PressureLoss;
                 tdouble -= lossbwnoh;
-                tdouble -= ((node.Point.z - zone.Valve.Point.z) * 0.433);
+                tdouble -= (Conv.UnitsToFeet(node.Point.z - zone.Valve.Point.z) * 0.433);
             }
             catch (System.Exception ex)
             {
