@@ -61,6 +61,7 @@ namespace RainCAD
             NewSprinkler.ManufacturerName = this.ManufacturerName;
             NewSprinkler.ManufacturerKey = this.ManufacturerKey;
             NewSprinkler.Description = this.Description;
+            NewSprinkler.SprinklerType = this.SprinklerType;
             NewSprinkler.ArcPattern = this.ArcPattern;
             // The nozzle body is shared, not copied, so editing it through the clone also changes
             // it for this sprinkler.
