@@ -36,9 +36,13 @@ namespace RainCAD
                 double seglength, u;
 
                 seglength = getDistance(segmentStartPoint, segmentEndPoint);
+                if (seglength == 0.0)
+                {
+                    return getDistance(point, segmentStartPoint);
+                }
                 u = (segmentStartPoint.y - point.y) * (segmentStartPoint.y - segmentEndPoint.y) - (segmentStartPoint.x - point.x) * (segmentEndPoint.x - segmentStartPoint.x);
-                // A zero-length segment divides by zero here; with doubles that gives NaN or
-                // infinity rather than an exception, so the catch below does not handle that case.
+                // A zero-length segment is settled above, because dividing by zero here gives NaN or
+                // infinity rather than an exception, so the catch below would not handle that case.
                 u = u / (seglength * seglength);
 
                 double v = (segmentStartPoint.y - point.y) * (segmentEndPoint.x - segmentStartPoint.x) - (segmentStartPoint.x - point.x) * (segmentEndPoint.y - segmentStartPoint.y);
@@ -373,20 +377,20 @@ namespace RainCAD
             double lAngle1 = lineAngle1;
             double lAngle2 = lineAngle2;
 
-            if (sprklrAngle >= 0 && sprklrAngle <= 180 && lAngle1 <= 360 && lAngle1 > 180)
+            if (sprklrAngle >= 0 && sprklrAngle <= 180 && lAngle1 <= 360 && lAngle1 > 180 && lAngle1 - sprklrAngle > 180)
             {
                 lAngle1 = lAngle1 - 360;
             }
-            else if (lAngle1 >= 0 && lAngle1 <= 180 && sprklrAngle < 360 && sprklrAngle > 180)
+            else if (lAngle1 >= 0 && lAngle1 <= 180 && sprklrAngle < 360 && sprklrAngle > 180 && sprklrAngle - lAngle1 > 180)
             {
                 lAngle1 = lAngle1 + 360;
             }
 
-            if (sprklrAngle >= 0 && sprklrAngle <= 180 && lAngle2 <= 360 && lAngle2 > 180)
+            if (sprklrAngle >= 0 && sprklrAngle <= 180 && lAngle2 <= 360 && lAngle2 > 180 && lAngle2 - sprklrAngle > 180)
             {
                 lAngle2 = lAngle2 - 360;
             }
-            else if (lAngle2 >= 0 && lAngle2 <= 180 && sprklrAngle <= 360 && sprklrAngle > 180)
+            else if (lAngle2 >= 0 && lAngle2 <= 180 && sprklrAngle <= 360 && sprklrAngle > 180 && sprklrAngle - lAngle2 > 180)
             {
                 lAngle2 = lAngle2 + 360;
             }
