@@ -754,7 +754,7 @@ Public Class CsPipeSizing
             If x > 9 Then x = 1
             Try
                 PipeSizingResults = PipeSizing.CalculateLateralZone(1, id)
-                SetLateralPipeRunPipeSizes(PipeSizingResults.PipeRuns, PipeSizingResults.Nodes, x)
+                If PipeSizingResults IsNot Nothing Then SetLateralPipeRunPipeSizes(PipeSizingResults.PipeRuns, PipeSizingResults.Nodes, x)
             Catch ex As Exception
                 MsgBox("Error calculating zone " & id & ":  " & ex.Message)
             End Try

@@ -44,7 +44,7 @@ namespace RainCAD
 
         /// <summary>
         /// Each stage wraps its errors with a stage label. Returns the sized runs and main nodes
-        /// for the zone.
+        /// for the zone, or null when the flows can't be balanced.
         /// </summary>
         public RcPipeSizingCalculations CalculateLateralZone(int WaterSourceId, int ZoneId)
         {
@@ -71,7 +71,11 @@ namespace RainCAD
             }
             try
             {
-                SizePipe();
+                if (!SizePipe())
+                {
+                    RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0, 0, ""));
+                    return null;
+                }
             }
             catch (Exception x)
             {
