@@ -104,6 +104,12 @@ public class RainCADTests
         Assert.Equal(1.0, l3.InsideDiameter);
         Assert.Equal(0.4085 * 6, l3.Velocity, 3);
         Assert.Equal(HW(6, 1.0, 150, 20), l3.FrictionLoss, 4);
+
+        // One run from the valve to a head is itself upsized: 1 in still loses 3.03 psi, 1.25 in 1.02.
+        var one = new RcIrrigationCollection { new RcControlValve { Point = new RcPoint(0, 0), WaterSourceId = 1, ZoneId = 1, ValvePerformance = Table(5, 1, 15, 3) },
+            Pipe("p", 0, 0, 100, 0, 0.75, 100), Head(100, 0, 10) };
+        new RcLateralPipeSizing { Equipment = one, PipeUsedForSizing = Sizes(0.5, 0.75, 1.0, 1.25), MaximumLateralVelocity = 10, PressureVariance = 4 }.CalculateLateralZone(1, 1);
+        Assert.Equal(1.25, Get<RcPipe>(one, "p").InsideDiameter);
     }
 
     [Fact]
@@ -138,6 +144,14 @@ public class RainCADTests
         // Every pipe end meets another pipe, a head or the valve.
         foreach (var e in ends)
             Assert.True(ends.Count(f => VFunc.getDistance(e, f) < 1e-6) > 1 || eq.OfType<RcSprinkler>().Any(s => VFunc.getDistance(s.Point, e) < 1e-6) || VFunc.getDistance(e, new RcPoint(10, -10)) < 1e-6);
+
+        // With the row variance left at 0 every head still gets its row, and the layout ends.
+        var eq0 = new RcIrrigationCollection { Head(0, 0, 2), Head(0, 20, 2), new RcControlValve { Point = new RcPoint(10, -10), WaterSourceId = 1, ZoneId = 1 } };
+        var layout = System.Threading.Tasks.Task.Run(() => new RcPiping { Equipment = eq0, RowAngle = 0, ValveOffshootLength = 5, MinimumLateralLengthBranches = 1 }.AutoPipeZone(1, 1));
+        Assert.True(layout.Wait(10000));
+        var ends0 = layout.Result.SelectMany(p => new[] { p.StartPoint, p.EndPoint }).ToList();
+        foreach (var h in eq0.OfType<RcSprinkler>())
+            Assert.Contains(ends0, e => VFunc.getDistance(e, h.Point) < 1e-6);
     }
 
     static RcBoundaryLine Boundary(params double[] xy)
@@ -203,12 +217,14 @@ public class RainCADTests
         return r;
     }
 
-    [Fact]
-    public void BalanceLoops_SplitsFlowSoParallelRunsLoseTheSame()
+    [Theory]
+    [InlineData(8, 2)]
+    [InlineData(10, 0)] // a run that starts with no flow
+    public void BalanceLoops_SplitsFlowSoParallelRunsLoseTheSame(double flowA, double flowB)
     {
         // Equal loss on 100 ft and 200 ft of the same pipe: Qa / Qb = 2^(1/1.852).
-        var a = Run(1, 2, 100, 8);
-        var b = Run(1, 2, 200, 2);
+        var a = Run(1, 2, 100, flowA);
+        var b = Run(1, 2, 200, flowB);
         var loop = new RcPipeLoop { StartNode = new RcPipeNode { Id = 1 } };
         loop.PipeRuns.Add(a); loop.PipeRuns.Add(b);
         HFunc.BalanceLoops(new RcPipeLoopCollection { loop }, 0, "");
