@@ -271,7 +271,7 @@ Public Class SFDataGrid
         Else
             ' DataType 3 and 4 store the text as typed, 2 stores a Double, 0 an Integer and 1 a
             ' Single. Any other DataType leaves the field as it was and returns False.
-            If Columns(selectedColumnIndex).DataType = 3 Then
+            If Columns(selectedColumnIndex).DataType = SFDataType.DataString Then
                 Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = txtEdit.Text
                 updateSelectedRow()
                 rArgs = New RecordEventArgs
@@ -279,7 +279,7 @@ Public Class SFDataGrid
                 rArgs.RecordIndex = selectedRowIndex
                 RaiseEvent RecordChanged(Me, rArgs)
                 tB = True
-            ElseIf Columns(selectedColumnIndex).DataType = 4 Then
+            ElseIf Columns(selectedColumnIndex).DataType = SFDataType.DataObject Then
                 Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = txtEdit.Text
                 updateSelectedRow()
                 rArgs = New RecordEventArgs
@@ -287,7 +287,7 @@ Public Class SFDataGrid
                 rArgs.RecordIndex = selectedRowIndex
                 RaiseEvent RecordChanged(Me, rArgs)
                 tB = True
-            ElseIf Columns(selectedColumnIndex).DataType = 2 Then
+            ElseIf Columns(selectedColumnIndex).DataType = SFDataType.DataDouble Then
                 If IsNumeric(txtEdit.Text) Then
                     Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = CDbl(txtEdit.Text)
                     updateSelectedRow()
@@ -303,7 +303,7 @@ Public Class SFDataGrid
                     txtEdit.SelectAll()
                     txtEdit.Focus()
                 End If
-            ElseIf Columns(selectedColumnIndex).DataType = 0 Then
+            ElseIf Columns(selectedColumnIndex).DataType = SFDataType.DataInteger Then
                 If IsNumeric(txtEdit.Text) Then
                     Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = CInt(txtEdit.Text)
                     updateSelectedRow()
@@ -317,7 +317,7 @@ Public Class SFDataGrid
                     txtEdit.SelectAll()
                     txtEdit.Focus()
                 End If
-            ElseIf Columns(selectedColumnIndex).DataType = 1 Then
+            ElseIf Columns(selectedColumnIndex).DataType = SFDataType.DataSingle Then
                 If IsNumeric(txtEdit.Text) Then
                     Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = CSng(txtEdit.Text)
                     updateSelectedRow()
