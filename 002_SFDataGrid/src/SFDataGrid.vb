@@ -47,7 +47,7 @@ Public Class SFDataGrid
     End Sub
 
     Private Sub buildDataBitmap()
-        Dim i, ii, X, itmp, c As Integer
+        Dim i, rowTop, X, itmp, c As Integer
         Dim dataFont As New Font("Arial", 8.25!, FontStyle.Regular, GraphicsUnit.Point)
         Dim g As Graphics
         Dim isEven As Boolean
@@ -76,9 +76,9 @@ Public Class SFDataGrid
         g = Graphics.FromImage(dataBitmap)
         g.Clear(Color.White)
         For i = 1 To Records.Count
-            ii = (i * 16) - 16
+            rowTop = (i * 16) - 16
             If isEven = True Then
-                g.FillRectangle(altColor, 0, ii + 1, nWidth, 14)
+                g.FillRectangle(altColor, 0, rowTop + 1, nWidth, 14)
             End If
             isEven = Not isEven
 
@@ -93,20 +93,20 @@ Public Class SFDataGrid
                 Try
                     ' Text is clipped 5 pixels inside each column edge, so a 60 pixel column shows
                     ' at most 50 pixels of text.
-                    g.SetClip(New Rectangle(X + leftPadding, ii, Columns(c).Width - (leftPadding * 2), 16), CombineMode.Replace)
+                    g.SetClip(New Rectangle(X + leftPadding, rowTop, Columns(c).Width - (leftPadding * 2), 16), CombineMode.Replace)
                     If Columns(c).isNumeric = True Then
                         ' Records and Columns are 1-based collections while Fields is indexed from
                         ' 0, hence c - 1.
-                        g.DrawString(Math.Round(Records(i).Fields(c - 1), 3), dataFont, Brushes.Black, X + leftPadding, ii + 2)
+                        g.DrawString(Math.Round(Records(i).Fields(c - 1), 3), dataFont, Brushes.Black, X + leftPadding, rowTop + 2)
                     Else
-                        g.DrawString(Records(i).Fields(c - 1), dataFont, Brushes.Black, X + leftPadding, ii + 2)
+                        g.DrawString(Records(i).Fields(c - 1), dataFont, Brushes.Black, X + leftPadding, rowTop + 2)
                     End If
                 Catch ex As Exception
 
                 End Try
             Next
             g.ResetClip()
-            g.DrawLine(Pens.Gray, 0, ii + 16, nWidth, ii + 16)
+            g.DrawLine(Pens.Gray, 0, rowTop + 16, nWidth, rowTop + 16)
         Next
         X = 0
         g.DrawLine(Pens.Gray, 0, 0, 0, nHeight)
@@ -132,14 +132,14 @@ Public Class SFDataGrid
         Dim altColor As New SolidBrush(Color.FromArgb(230, 235, 245))
         Dim g As Graphics = Graphics.FromImage(dataBitmap)
         ' Top of the selected row in the bitmap. Row 3 starts at Y = 32.
-        Dim yyi As Integer = ((selectedRowIndex * 16) - 16)
+        Dim rowTop As Integer = ((selectedRowIndex * 16) - 16)
 
         ' Even row numbers get the shaded fill, the same rule buildDataBitmap follows by shading
         ' every second row starting with row 2.
         If Math.Abs((selectedRowIndex / 2) - CInt(selectedRowIndex / 2)) = 0 Then
-            g.FillRectangle(altColor, 0, yyi + 1, dataBitmap.Width, 15)
+            g.FillRectangle(altColor, 0, rowTop + 1, dataBitmap.Width, 15)
         Else
-            g.FillRectangle(Brushes.White, 0, yyi + 1, dataBitmap.Width, 15)
+            g.FillRectangle(Brushes.White, 0, rowTop + 1, dataBitmap.Width, 15)
         End If
 
         X = 0
@@ -149,11 +149,11 @@ Public Class SFDataGrid
             End If
 
             Try
-                g.SetClip(New Rectangle(X + leftPadding, yyi, Columns(c).Width - (leftPadding * 2), 16), CombineMode.Replace)
+                g.SetClip(New Rectangle(X + leftPadding, rowTop, Columns(c).Width - (leftPadding * 2), 16), CombineMode.Replace)
                 If Columns(c).isNumeric = True Then
-                    g.DrawString(Math.Round(Records(selectedRowIndex).Fields(c - 1), 3), dataFont, Brushes.Black, X + leftPadding, yyi + 3)
+                    g.DrawString(Math.Round(Records(selectedRowIndex).Fields(c - 1), 3), dataFont, Brushes.Black, X + leftPadding, rowTop + 3)
                 Else
-                    g.DrawString(Records(selectedRowIndex).Fields(c - 1), dataFont, Brushes.Black, X + leftPadding, yyi + 3)
+                    g.DrawString(Records(selectedRowIndex).Fields(c - 1), dataFont, Brushes.Black, X + leftPadding, rowTop + 3)
                 End If
             Catch ex As Exception
 
@@ -162,13 +162,13 @@ Public Class SFDataGrid
         g.ResetClip()
 
         X = 0
-        g.DrawLine(Pens.Gray, 0, 0, 0, yyi + 16)
+        g.DrawLine(Pens.Gray, 0, 0, 0, rowTop + 16)
         For c = 1 To Columns.Count
             X = X + Columns(c).width
             If c < Columns.Count Then
-                g.DrawLine(Pens.Gray, X, yyi, X, yyi + 16)
+                g.DrawLine(Pens.Gray, X, rowTop, X, rowTop + 16)
             Else
-                g.DrawLine(Pens.Gray, X - 1, yyi, X - 1, yyi + 16)
+                g.DrawLine(Pens.Gray, X - 1, rowTop, X - 1, rowTop + 16)
             End If
         Next c
         g.Dispose()
