@@ -229,14 +229,14 @@ Public Class SFDataGrid
         ' edge belongs to the last column.
         selectedRowIndex = Math.Ceiling(e.Y / 16)
         selectedColumnIndex = -1
-        Dim eX, itmp, niX As Integer
+        Dim columnRight, itmp, columnLeft As Integer
 
         For itmp = 1 To Columns.Count
-            eX = niX + Columns(itmp).Width
-            If e.X >= niX And e.X <= eX Then
+            columnRight = columnLeft + Columns(itmp).Width
+            If e.X >= columnLeft And e.X <= columnRight Then
                 selectedColumnIndex = itmp
             End If
-            niX = eX
+            columnLeft = columnRight
         Next
 
         setTextEdit()
