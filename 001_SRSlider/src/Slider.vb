@@ -28,13 +28,13 @@ Public Class Slider
     End Property
 
     ' The Largest value
-    Private pMaximim As Integer
+    Private pMaximum As Integer
     Public Property Maximum() As Integer
         Get
-            Return pMaximim
+            Return pMaximum
         End Get
         Set(ByVal Value As Integer)
-            pMaximim = Value
+            pMaximum = Value
             numValue.Maximum = Value
         End Set
     End Property
