@@ -27,7 +27,7 @@ Public Class SFPanel
     ' declaration of the private fields
     ' ----------------------------------------------------------------------------- 
 
-    Private cHeight As Integer
+    Private heightBeforeCollapse As Integer
     Private cKey As String
 
     '
@@ -138,15 +138,15 @@ Public Class SFPanel
 
             If pCollapsed Then
                 ' Hide the controls if visible.
-                cHeight = Height
-                ' Each set to True overwrites cHeight with the current Height, so a second
+                heightBeforeCollapse = Height
+                ' Each set to True overwrites heightBeforeCollapse with the current Height, so a second
                 ' collapse in a row stores the header-only height, and expanding afterwards
                 ' restores that. The collapsed height equals Padding.Top, which Paint keeps at the
                 ' header height plus 3.
                 Height = Padding.Top
             Else
                 ' Show the controls if hidden.
-                Height = cHeight
+                Height = heightBeforeCollapse
             End If
         End Set
     End Property
