@@ -143,10 +143,10 @@ Public Class ReportPage
 
             If destRect.Width = 0 And destRect.Height > 0 Then
                 rect.Height = destRect.Height
-                rect.Width = CDbl((image.Width / image.Height * rect.Height))
+                rect.Width = image.Width / image.Height * rect.Height
             ElseIf destRect.Width > 0 And destRect.Height = 0 Then
                 rect.Width = destRect.Width
-                rect.Height = CDbl((image.Height / image.Width * rect.Width))
+                rect.Height = image.Height / image.Width * rect.Width
             Else
                 rect.Width = destRect.Width
                 rect.Height = destRect.Height
