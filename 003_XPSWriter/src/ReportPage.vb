@@ -73,7 +73,6 @@ Public Class ReportPage
         PageNumber = Me.Report.Pages.Count
 
         Dim txt As String = "Page " & PageNumber
-        Dim sSize As System.Windows.Size = ReportFunctions.GetTextSize(txt, 0.104)
         Dim sizeText As System.Windows.Rect
 
         ' Footer goes below the bottom of the page bounds at 0.104 inch, about 10 units.
