@@ -71,7 +71,6 @@ namespace QuavaVio_Update
 				string[] patchFiles = Directory.GetFiles(appPath + "patch", "IXRORIOPatch_*.zip");
 				foreach (string filePath in patchFiles)
 				{
-					string fileName = Path.GetFileName(filePath);
 					string fileNameWithoutExtension = Path.GetFileNameWithoutExtension(filePath);
 					try
 					{
