@@ -950,9 +950,8 @@ Public Class IcController
         Dim sSql As String
 
         sSql = "SELECT * FROM Controllers WHERE [Key] = ?"
-        ' 1 and 3 are adOpenKeyset and adLockOptimistic, which give an updatable cursor for
-        ' Update.
-        ctrlDs.Open(keyCommand(iConn, sSql, recordKey), , 1, 3)
+        ' adOpenKeyset and adLockOptimistic give an updatable cursor for Update.
+        ctrlDs.Open(keyCommand(iConn, sSql, recordKey), , CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         ' If no row matches recordKey, nothing is written. Name, manufacturer and programs are
         ' never written back.
         If ctrlDs.EOF = False And ctrlDs.BOF = False Then
