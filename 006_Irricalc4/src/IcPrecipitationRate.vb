@@ -18,7 +18,7 @@ Public Class IcPrecipitationRate
 
         ' Indexes follow the combo items: Triangular, Square, Rectangular, Single Row, Total Area.
         Select Case cmbPrecipType.SelectedIndex
-            Case 0, 1
+            Case IcPrecipitationRateType.Triangular, IcPrecipitationRateType.Square
                 lblFFCS.Visible = True
                 ' Visible rows are restacked in 26-pixel steps, and the result row moves just
                 ' below the last input.
@@ -39,7 +39,7 @@ Public Class IcPrecipitationRate
                 txtTA.Visible = False
                 lblPR.Top = 52
                 txtPR.Top = 52
-            Case 2
+            Case IcPrecipitationRateType.Rectangular
                 lblFFCS.Visible = True
                 lblFFCS.Top = 0
                 txtFFCS.Visible = True
@@ -60,7 +60,7 @@ Public Class IcPrecipitationRate
                 txtTA.Visible = False
                 lblPR.Top = 78
                 txtPR.Top = 78
-            Case 3
+            Case IcPrecipitationRateType.SingleRow
                 lblFFCS.Visible = True
                 lblFFCS.Top = 0
                 txtFFCS.Visible = True
@@ -81,7 +81,7 @@ Public Class IcPrecipitationRate
                 txtTA.Visible = False
                 lblPR.Top = 78
                 txtPR.Top = 78
-            Case 4
+            Case IcPrecipitationRateType.TotalArea
                 lblSBS.Visible = False
                 txtSBS.Visible = False
                 lblFFCS.Visible = False
@@ -142,24 +142,24 @@ Public Class IcPrecipitationRate
         Try
             ' With no type selected, pr stays 0 and the result shows 0.
             Select Case cmbPrecipType.SelectedIndex
-                Case 0
+                Case IcPrecipitationRateType.Triangular
                     ffcs = modIcUnitFunctions.convIcFlowToGPM(txtFFCS.Text, modIrricalc.izFlowType) '' Sprinkler Head Flow In GPM for a Full Circle Sprinkler
                     sbs = convIcUnitsToFeet(txtSBS.Text) '' Arc Spacing Between Sprinklers
                     ' 96.3 turns gallons per minute over square feet into inches per hour. A
                     ' triangular layout covers spacing² × 0.866 per head, so 4 gpm at 30 ft gives
                     ' 385.2 / 779.4 ≈ 0.49.
                     pr = ffcs * 96.3 / ((sbs ^ 2) * 0.866)
-                Case 1
+                Case IcPrecipitationRateType.Square
                     ffcs = modIcUnitFunctions.convIcFlowToGPM(txtFFCS.Text, modIrricalc.izFlowType) '' Sprinkler Head Flow In GPM for a Full Circle Sprinkler
                     sbs = convIcUnitsToFeet(txtSBS.Text) '' Arc Spacing Between Sprinklers
                     ' Square layout: 4 gpm at 30 ft gives 385.2 / 900 ≈ 0.43.
                     pr = ffcs * 96.3 / (sbs ^ 2)
-                Case 2
+                Case IcPrecipitationRateType.Rectangular
                     ffcs = modIcUnitFunctions.convIcFlowToGPM(txtFFCS.Text, modIrricalc.izFlowType) '' Sprinkler Head Flow In GPM for a Full Circle Sprinkler
                     sbs = convIcUnitsToFeet(txtSBS.Text) '' Arc Spacing Between Sprinklers
                     sbr = convIcUnitsToFeet(txtSBR.Text) '' Arc Spacing Between Rows
                     pr = ffcs * 96.3 / (sbs * sbr)
-                Case 3
+                Case IcPrecipitationRateType.SingleRow
                     ffcs = modIcUnitFunctions.convIcFlowToGPM(txtFFCS.Text, modIrricalc.izFlowType) '' Sprinkler Head Flow In GPM for a Full Circle Sprinkler
                     sbs = convIcUnitsToFeet(txtSBS.Text) '' Arc Spacing Between Sprinklers
                     sapr = convIcUnitsToFeet(txtSAPR.Text) '' Sprinkler Arc Pattern Radius
@@ -167,7 +167,7 @@ Public Class IcPrecipitationRate
                     ' Abs keeps the root argument non-negative. With r = 25 and s = 30, width = 2
                     ' × 20 = 40, so 4 gpm gives 385.2 / 1200 ≈ 0.32.
                     pr = ffcs * 96.3 / (sbs * (Math.Sqrt(Math.Abs((sapr ^ 2) - ((sbs * 0.5) ^ 2))) * 2))
-                Case 4
+                Case IcPrecipitationRateType.TotalArea
                     tf = modIcUnitFunctions.convIcFlowToGPM(txtTF.Text, modIrricalc.izFlowType) '' Total Flows
                     ' The area is square-rooted to a side length so the linear converter can be
                     ' used, then squared back into square feet. Non-numeric text throws here and
