@@ -772,19 +772,19 @@ Module modIcUnitFunctions
         ' and returns Nothing.
         Select Case irrigationType
 
-            Case Is = 0 ' Advanced
+            Case Is = IcIrrigationType.Advanced ' Advanced
 
                 getIrrigationType = ("Advanced")
 
-            Case Is = 1 ' Basic
+            Case Is = IcIrrigationType.Standard ' Basic
 
                 getIrrigationType = ("Basic")
 
-            Case Is = 2 ' Micro - Drip
+            Case Is = IcIrrigationType.DripDense ' Micro - Drip
 
                 getIrrigationType = ("Drip Dense")
 
-            Case Is = 3 ' Micro - Sprinkler		
+            Case Is = IcIrrigationType.DripSparse ' Micro - Sprinkler		
 
                 getIrrigationType = ("Drip Sparse")
 
