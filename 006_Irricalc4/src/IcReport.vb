@@ -146,15 +146,15 @@ Public Class IcReport
         ' Sort index 0 is Program and any other index is Station. With no report type selected,
         ' nothing is built, but the browser still navigates to the new path.
         Select Case cmbReportType.SelectedIndex
-            Case 0, 1
-                If cmbSortType.SelectedIndex = 0 Then
+            Case IcSchedulingReportType.Full, IcSchedulingReportType.Base
+                If cmbSortType.SelectedIndex = IcSchedulingSortType.ByProgram Then
                     Me.ReportType = IcReportType.Scheduling
                     calculateSchedulingByProgram(Project)
                 Else
                     Me.ReportType = IcReportType.Scheduling
                     calculateSchedulingByStation(Project)
                 End If
-            Case 2
+            Case IcSchedulingReportType.StationInformation
                 Me.ReportType = IcReportType.ControllerStationInformation
                 calculateControllerStationInformation(Project)
         End Select
