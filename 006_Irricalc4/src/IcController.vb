@@ -371,7 +371,7 @@ Public Class IcController
                         Case IcIrrigationType.DripDense   'dense drip irrigation type
 
                             emitterSpace = stntPrg.emitterSpacing
-                            flowUnit = CDbl(stntPrg.emitterFlowRate) * 60
+                            flowUnit = stntPrg.emitterFlowRate * 60
                             ' Worked example: flow 0.5 × 60 = 30, and 231 × 30 / (18 × 18) =
                             ' 21.39. With efficiency 0.9, the adjusted value is 19.25.
                             rawva = 231 * flowUnit / (emitterSpace * emitterSpace)
