@@ -155,8 +155,7 @@ Module modIrricalc
             sOut.Close()
             ' The Bitmap keeps this file locked until it is disposed. The format is detected from
             ' the file content, not the extension.
-            Dim iStream As Bitmap = Image.FromFile(tmpLoc)
-            Return iStream
+            Return Image.FromFile(tmpLoc)
         Catch ex As Exception
             ' Every failure also returns Nothing, so callers cannot tell it apart from an empty
             ' field.
