@@ -79,69 +79,69 @@ Public Class IcPlantFactor
     End Sub
 
     Private Sub cmbPlantingScheme_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbPlantingScheme.SelectedIndexChanged
-        Dim dens(2) As String
-        Dim spec(2) As String
-        Dim micro(2) As String
+        Dim high(2) As String
+        Dim average(2) As String
+        Dim low(2) As String
 
         ' Each array index picks one combo: 0 fills species, 1 density, 2 microclimate. Within
-        ' an index, dens holds the High value, spec the Average and micro the Low.
+        ' an index, high holds the High value, average the Average and low the Low.
         Select Case cmbPlantingScheme.SelectedIndex
             Case 0 'Ground cover
-                dens(0) = "0.70"
-                spec(0) = "0.50"
-                micro(0) = "0.20"
-                dens(1) = "1.10"
-                spec(1) = "1.00"
-                micro(1) = "0.50"
-                dens(2) = "1.20"
-                spec(2) = "1.00"
-                micro(2) = "0.50"
+                high(0) = "0.70"
+                average(0) = "0.50"
+                low(0) = "0.20"
+                high(1) = "1.10"
+                average(1) = "1.00"
+                low(1) = "0.50"
+                high(2) = "1.20"
+                average(2) = "1.00"
+                low(2) = "0.50"
             Case 1 'Shrubs
-                dens(0) = "0.70"
-                spec(0) = "0.50"
-                micro(0) = "0.20"
-                dens(1) = "1.10"
-                spec(1) = "1.00"
-                micro(1) = "0.50"
-                dens(2) = "1.30"
-                spec(2) = "1.00"
-                micro(2) = "0.50"
+                high(0) = "0.70"
+                average(0) = "0.50"
+                low(0) = "0.20"
+                high(1) = "1.10"
+                average(1) = "1.00"
+                low(1) = "0.50"
+                high(2) = "1.30"
+                average(2) = "1.00"
+                low(2) = "0.50"
             Case 2 'Trees
-                dens(0) = "0.90"
-                spec(0) = "0.50"
-                micro(0) = "0.20"
-                dens(1) = "1.30"
-                spec(1) = "1.00"
-                micro(1) = "0.50"
-                dens(2) = "1.40"
-                spec(2) = "1.00"
-                micro(2) = "0.50"
+                high(0) = "0.90"
+                average(0) = "0.50"
+                low(0) = "0.20"
+                high(1) = "1.30"
+                average(1) = "1.00"
+                low(1) = "0.50"
+                high(2) = "1.40"
+                average(2) = "1.00"
+                low(2) = "0.50"
             Case 3 'Turf
-                dens(0) = "0.80"
-                spec(0) = "0.70"
-                micro(0) = "0.60"
-                dens(1) = "1.00"
-                spec(1) = "1.00"
-                micro(1) = "0.60"
-                dens(2) = "1.2"
-                spec(2) = "1.0"
-                micro(2) = "0.8"
+                high(0) = "0.80"
+                average(0) = "0.70"
+                low(0) = "0.60"
+                high(1) = "1.00"
+                average(1) = "1.00"
+                low(1) = "0.60"
+                high(2) = "1.2"
+                average(2) = "1.0"
+                low(2) = "0.8"
             Case 4 'Mixed
-                dens(0) = "0.90"
-                spec(0) = "0.50"
-                micro(0) = "0.20"
-                dens(1) = "1.30"
-                spec(1) = "1.10"
-                micro(1) = "0.60"
-                dens(2) = "1.40"
-                spec(2) = "1.00"
-                micro(2) = "0.50"
+                high(0) = "0.90"
+                average(0) = "0.50"
+                low(0) = "0.20"
+                high(1) = "1.30"
+                average(1) = "1.10"
+                low(1) = "0.60"
+                high(2) = "1.40"
+                average(2) = "1.00"
+                low(2) = "0.50"
         End Select
         'Load Species into cmbBox
         cmbSpecies.Items.Clear()
-        addIcComboItem(cmbSpecies, dens(0) & "  (High)", dens(0))
-        addIcComboItem(cmbSpecies, spec(0) & "  (Average)", spec(0))
-        addIcComboItem(cmbSpecies, micro(0) & "  (Low)", micro(0))
+        addIcComboItem(cmbSpecies, high(0) & "  (High)", high(0))
+        addIcComboItem(cmbSpecies, average(0) & "  (Average)", average(0))
+        addIcComboItem(cmbSpecies, low(0) & "  (Low)", low(0))
         ' Each SelectedIndex assignment below raises that combo's handler and so calls
         ' ComputeLCF. Only the last one, for microclimate, sees all three lists filled, so it
         ' sets the final LCF.
@@ -149,16 +149,16 @@ Public Class IcPlantFactor
 
         'Load density into cmbBox
         cmbDensity.Items.Clear()
-        addIcComboItem(cmbDensity, dens(1) & "  (High)", dens(1))
-        addIcComboItem(cmbDensity, spec(1) & "  (Average)", spec(1))
-        addIcComboItem(cmbDensity, micro(1) & "  (Low)", micro(1))
+        addIcComboItem(cmbDensity, high(1) & "  (High)", high(1))
+        addIcComboItem(cmbDensity, average(1) & "  (Average)", average(1))
+        addIcComboItem(cmbDensity, low(1) & "  (Low)", low(1))
         cmbDensity.SelectedIndex = 0
 
         'Microclimate
         cmbMicroclimate.Items.Clear()
-        addIcComboItem(cmbMicroclimate, dens(2) & "  (High)", dens(2))
-        addIcComboItem(cmbMicroclimate, spec(2) & "  (Average)", spec(2))
-        addIcComboItem(cmbMicroclimate, micro(2) & "  (Low)", micro(2))
+        addIcComboItem(cmbMicroclimate, high(2) & "  (High)", high(2))
+        addIcComboItem(cmbMicroclimate, average(2) & "  (Average)", average(2))
+        addIcComboItem(cmbMicroclimate, low(2) & "  (Low)", low(2))
         cmbMicroclimate.SelectedIndex = 0
 
     End Sub
