@@ -28,7 +28,7 @@ Partial Class IcPlantFactor
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.cmbPresetPlantFactors = New System.Windows.Forms.ComboBox()
         Me.txtPlantFactor = New System.Windows.Forms.TextBox()
-        Me.lblFFCS = New System.Windows.Forms.Label()
+        Me.lblPlantFactor = New System.Windows.Forms.Label()
         Me.TabPage2 = New System.Windows.Forms.TabPage()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.txtLCF = New System.Windows.Forms.TextBox()
@@ -65,7 +65,7 @@ Partial Class IcPlantFactor
         '
         Me.TabPage1.Controls.Add(Me.cmbPresetPlantFactors)
         Me.TabPage1.Controls.Add(Me.txtPlantFactor)
-        Me.TabPage1.Controls.Add(Me.lblFFCS)
+        Me.TabPage1.Controls.Add(Me.lblPlantFactor)
         Me.TabPage1.Location = New System.Drawing.Point(4, 22)
         Me.TabPage1.Name = "TabPage1"
         Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
@@ -92,14 +92,14 @@ Partial Class IcPlantFactor
         Me.txtPlantFactor.TabIndex = 32
         Me.txtPlantFactor.Text = "0"
         '
-        'lblFFCS
+        'lblPlantFactor
         '
-        Me.lblFFCS.Location = New System.Drawing.Point(18, 80)
-        Me.lblFFCS.Name = "lblFFCS"
-        Me.lblFFCS.Size = New System.Drawing.Size(111, 22)
-        Me.lblFFCS.TabIndex = 33
-        Me.lblFFCS.Text = "Plant Factor:"
-        Me.lblFFCS.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblPlantFactor.Location = New System.Drawing.Point(18, 80)
+        Me.lblPlantFactor.Name = "lblPlantFactor"
+        Me.lblPlantFactor.Size = New System.Drawing.Size(111, 22)
+        Me.lblPlantFactor.TabIndex = 33
+        Me.lblPlantFactor.Text = "Plant Factor:"
+        Me.lblPlantFactor.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TabPage2
         '
@@ -280,7 +280,7 @@ Partial Class IcPlantFactor
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents cmbPresetPlantFactors As System.Windows.Forms.ComboBox
     Friend WithEvents txtPlantFactor As System.Windows.Forms.TextBox
-    Friend WithEvents lblFFCS As System.Windows.Forms.Label
+    Friend WithEvents lblPlantFactor As System.Windows.Forms.Label
     Friend WithEvents cmbPlantingScheme As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtLCF As System.Windows.Forms.TextBox
