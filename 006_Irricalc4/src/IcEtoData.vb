@@ -124,30 +124,30 @@ Public Class IcEtoData
         Get
             Dim i As Integer
             Dim worst As Double
-            Dim month As Integer
+            Dim days As Integer
             For i = 0 To 11
                 ' The strict comparison keeps the first month on ties. If no rate is above zero, 0
                 ' is returned. February always counts as 28 days.
                 If Me.Rate(i) > worst Then
                     worst = Me.Rate(i)
                     Select Case i
-                        Case 0 : month = 31
-                        Case 1 : month = 28
-                        Case 2 : month = 31
-                        Case 3 : month = 30
-                        Case 4 : month = 31
-                        Case 5 : month = 30
-                        Case 6 : month = 31
-                        Case 7 : month = 31
-                        Case 8 : month = 30
-                        Case 9 : month = 31
-                        Case 10 : month = 30
-                        Case 11 : month = 31
+                        Case 0 : days = 31
+                        Case 1 : days = 28
+                        Case 2 : days = 31
+                        Case 3 : days = 30
+                        Case 4 : days = 31
+                        Case 5 : days = 30
+                        Case 6 : days = 31
+                        Case 7 : days = 31
+                        Case 8 : days = 30
+                        Case 9 : days = 31
+                        Case 10 : days = 30
+                        Case 11 : days = 31
                     End Select
 
                 End If
             Next
-            Return month
+            Return days
         End Get
     End Property
 
