@@ -139,7 +139,7 @@ Public Class IcController
 
         Dim precipMoist2 As Double
         Dim emitterSpace, flowUnit, applicationIn As Double
-        Dim wUnit, wdDaily, SparseDripLusum, rootZone, supplyRate, sumApply, timeApp, cycles, dailyIrrigation, waterRequired, moisture As Double
+        Dim wUnit, wdDaily, SparseDripLusum, rootZone, supplyRate, sumApply, timeApp, sparseMinutes, sparseCycles, wateringDays, sparseDbi As Double
 
         For Each thisProgram In cSchedule.programs 'loop through each of the programs.
             ' Months are indexed 0 to 11 for etoData.Rate and the per-month station arrays.
@@ -494,29 +494,29 @@ Public Class IcController
 
                             'NUMBER OF CYCLES
                             'M14 in O14 
-                            cycles = timeApp * 60
-                            ' In this section "cycles" holds minutes. It is written to Minutes,
-                            ' Cycles is always 1, and "moisture" is the DTI written to DBI.
-                            waterRequired = getNumberOfDays(j) / 7 * thisProgram.DTI(j)  'Used_Days=1/7*DTI
+                            sparseMinutes = timeApp * 60
+                            ' sparseMinutes is written to Minutes, Cycles is always 1, and
+                            ' sparseDbi is the DTI written to DBI.
+                            wateringDays = getNumberOfDays(j) / 7 * thisProgram.DTI(j)  'Used_Days=1/7*DTI
                             ' This step scales the daily minutes by days / watering days, which
                             ' works out to 7 / DTI. For example, 10 minutes a day with DTI 2 gives
                             ' 35 minutes per run. A DTI of 0 gives Infinity, which the guard
                             ' zeroes.
-                            cycles = getNumberOfDays(j) / waterRequired * cycles
+                            sparseMinutes = getNumberOfDays(j) / wateringDays * sparseMinutes
                             'Q14 daily irrigation
 
-                            dailyIrrigation = 1
-                            moisture = thisProgram.DTI(j)
+                            sparseCycles = 1
+                            sparseDbi = thisProgram.DTI(j)
 
-                            If Double.IsNaN(cycles) Or Double.IsInfinity(cycles) Or Double.IsNaN(dailyIrrigation) Or Double.IsInfinity(dailyIrrigation) Or Double.IsNaN(moisture) Or Double.IsInfinity(moisture) Then
-                                cycles = 0
-                                dailyIrrigation = 0
-                                moisture = 0
+                            If Double.IsNaN(sparseMinutes) Or Double.IsInfinity(sparseMinutes) Or Double.IsNaN(sparseCycles) Or Double.IsInfinity(sparseCycles) Or Double.IsNaN(sparseDbi) Or Double.IsInfinity(sparseDbi) Then
+                                sparseMinutes = 0
+                                sparseCycles = 0
+                                sparseDbi = 0
                             End If
 
-                            stntPrg.Minutes(j) = cycles / stntPrg.getNumberOfPrograms() 'taking care of dual entry  
-                            stntPrg.Cycles(j) = dailyIrrigation
-                            stntPrg.DBI(j) = moisture       'D-Apply= W14 Moisture Content Sparse Drip
+                            stntPrg.Minutes(j) = sparseMinutes / stntPrg.getNumberOfPrograms() 'taking care of dual entry  
+                            stntPrg.Cycles(j) = sparseCycles
+                            stntPrg.DBI(j) = sparseDbi       'D-Apply= W14 Moisture Content Sparse Drip
 
                     End Select
                 Next
