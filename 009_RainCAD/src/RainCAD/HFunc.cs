@@ -645,8 +645,8 @@ namespace RainCAD
         public static void BalanceLoops(RcPipeLoopCollection Loops, double OverallProgress, string ProgressMessage)
         {
             RcPipeNode tmpNode;
-            double PipeRunFlowBalanceFactor, FlowRate, LossPerFoot, delta_Flow;
-            double SumFlowRate, SumLossPerFoot;
+            double SignedFlow, LossPerFlow, HeadLoss, delta_Flow;
+            double SumLossPerFlow, SumHeadLoss;
             int EndlessLoopExit = 0;
             double BiggestDelta = 100000;
             RcPipeRun tmpRN;
@@ -655,15 +655,15 @@ namespace RainCAD
             {
                 EndlessLoopExit = EndlessLoopExit + 1;
                 BiggestDelta = 0;
-                SumLossPerFoot = 0;
-                SumFlowRate = 0;
+                SumHeadLoss = 0;
+                SumLossPerFlow = 0;
                 foreach (RcPipeLoop tmpPP in Loops)
                 {
-                    PipeRunFlowBalanceFactor = 0;
-                    FlowRate = 0;
-                    LossPerFoot = 0;
-                    SumLossPerFoot = 0;
-                    SumFlowRate = 0;
+                    SignedFlow = 0;
+                    LossPerFlow = 0;
+                    HeadLoss = 0;
+                    SumHeadLoss = 0;
+                    SumLossPerFlow = 0;
                     // The walk follows the loop's runs in stored order, using the shared node to
                     // find which end comes next. This assumes the loop's runs are listed
                     // consecutively around the loop.
@@ -671,41 +671,41 @@ namespace RainCAD
                     foreach (var RN in tmpPP.PipeRuns)
                     {
                         tmpRN = RN;
-                        PipeRunFlowBalanceFactor = tmpRN.Flow;
+                        SignedFlow = tmpRN.Flow;
                         // Flow leaving the current node in the walk's direction is counted as
                         // negative, and flow against it as positive, which gives one consistent
                         // sign convention around the loop.
                         if (((tmpRN.FNode.Id == tmpNode.Id) & (tmpRN.FlowDirection < 1)) | ((tmpRN.TNode.Id == tmpNode.Id) & (tmpRN.FlowDirection > 0)))
                         {
-                            PipeRunFlowBalanceFactor = -PipeRunFlowBalanceFactor;
+                            SignedFlow = -SignedFlow;
                         }
                         try
                         {
-                            // Despite its name, this is the Hazen-Williams head loss in psi over
-                            // the run's full length, with the same formula as in UpsizePipeBranch.
-                            // It is given the sign of the flow.
-                            LossPerFoot = 0.433 * ((0.2083 * Math.Pow((100 / tmpRN.PipeSize.CFactor), 1.852))) * (Math.Pow(Math.Abs(PipeRunFlowBalanceFactor), 1.852) / (Math.Pow(tmpRN.PipeSize.InsideDiameterInInches, 4.866))) / 100 * tmpRN.Length;
-                            if (PipeRunFlowBalanceFactor < 0)
+                            // This is the Hazen-Williams head loss in psi over the run's full
+                            // length, with the same formula as in UpsizePipeBranch. It is given
+                            // the sign of the flow.
+                            HeadLoss = 0.433 * ((0.2083 * Math.Pow((100 / tmpRN.PipeSize.CFactor), 1.852))) * (Math.Pow(Math.Abs(SignedFlow), 1.852) / (Math.Pow(tmpRN.PipeSize.InsideDiameterInInches, 4.866))) / 100 * tmpRN.Length;
+                            if (SignedFlow < 0)
                             {
-                                LossPerFoot = -LossPerFoot;
+                                HeadLoss = -HeadLoss;
                             }
                         }
                         catch
                         {
-                            LossPerFoot = 0;
+                            HeadLoss = 0;
                         }
                         try
                         {
                             // This is h/Q, the term in the Hardy-Cross denominator. With zero
                             // flow the term is taken as 0.
-                            FlowRate = PipeRunFlowBalanceFactor == 0 ? 0 : LossPerFoot / PipeRunFlowBalanceFactor;
+                            LossPerFlow = SignedFlow == 0 ? 0 : HeadLoss / SignedFlow;
                         }
                         catch
                         {
-                            FlowRate = 0;
+                            LossPerFlow = 0;
                         }
-                        SumLossPerFoot += LossPerFoot;
-                        SumFlowRate += FlowRate;
+                        SumHeadLoss += HeadLoss;
+                        SumLossPerFlow += LossPerFlow;
                         if (tmpRN.FNode.Id == tmpNode.Id)
                         {
                             tmpNode = tmpRN.TNode.Clone();
@@ -720,7 +720,7 @@ namespace RainCAD
                         // ΔQ is worked out once per loop and added to every run in that loop. For
                         // example, Σh = 2 psi and Σ(h/Q) = 0.5 give ΔQ = −2/(1.852·0.5) ≈ −2.16
                         // gpm.
-                        delta_Flow = SumFlowRate == 0 ? 0 : -SumLossPerFoot / (1.852 * SumFlowRate);
+                        delta_Flow = SumLossPerFlow == 0 ? 0 : -SumHeadLoss / (1.852 * SumLossPerFlow);
                     }
                     catch
                     {
@@ -736,13 +736,13 @@ namespace RainCAD
                     foreach (var RN in tmpPP.PipeRuns)
                     {
                         tmpRN = RN;
-                        PipeRunFlowBalanceFactor = tmpRN.Flow;
+                        SignedFlow = tmpRN.Flow;
                         if (((tmpRN.FNode.Id == tmpNode.Id) & (tmpRN.FlowDirection < 1)) | ((tmpRN.TNode.Id == tmpNode.Id) & (tmpRN.FlowDirection > 0)))
                         {
-                            PipeRunFlowBalanceFactor = -PipeRunFlowBalanceFactor;
+                            SignedFlow = -SignedFlow;
                         }
 
-                        if (((PipeRunFlowBalanceFactor < 0) && ((PipeRunFlowBalanceFactor + delta_Flow) > 0)) | ((PipeRunFlowBalanceFactor > 0) && ((PipeRunFlowBalanceFactor + delta_Flow) < 0)))
+                        if (((SignedFlow < 0) && ((SignedFlow + delta_Flow) > 0)) | ((SignedFlow > 0) && ((SignedFlow + delta_Flow) < 0)))
                         {
                             if (tmpRN.FlowDirection < 1)
                             {
@@ -753,7 +753,7 @@ namespace RainCAD
                                 tmpRN.FlowDirection = 0;
                             }
                         }
-                        tmpRN.Flow = Math.Abs(PipeRunFlowBalanceFactor + delta_Flow);
+                        tmpRN.Flow = Math.Abs(SignedFlow + delta_Flow);
                         if (tmpRN.FNode.Id == tmpNode.Id)
                         {
                             tmpNode = tmpRN.TNode.Clone();
