@@ -795,7 +795,7 @@ namespace RainCAD
             RcDripTubingCollection smolDripTubings = new RcDripTubingCollection();
             RcPipeCollection PipeHop = new RcPipeCollection();
 
-            bool Finished;
+            bool PipeAdded;
             RcPipe Pe;
             RcDripTubing TmpDripTubing;
             RcSprinkler Sprinkler_Loop;
@@ -1073,12 +1073,12 @@ namespace RainCAD
                     }
                 }
             }
-            Finished = true;
+            PipeAdded = true;
             // Flood fill. Unassigned pipe whose end touches an end of zone pipe is added, and the
             // loop repeats while anything was added, so whole connected branches are gathered.
-            while (Finished)
+            while (PipeAdded)
             {
-                Finished = false;
+                PipeAdded = false;
                 foreach (var TmpLateralP in LateralPipe)
                 {
                     Pe = TmpLateralP;
@@ -1092,7 +1092,7 @@ namespace RainCAD
                                 try
                                 {
                                     Pe.assigned = true;
-                                    Finished = true;
+                                    PipeAdded = true;
                                     Zone.LateralPipe.Add(Pe);
                                     break;
                                 }
@@ -1303,7 +1303,7 @@ namespace RainCAD
             RcPipeRunCollection PipeRuns = new RcPipeRunCollection();
             RcPipeNode Nde, ThisNode;
             bool isFinishedPipeRun = false;
-            bool ShouldLoopRunAgain = false, isValidNode = false;
+            bool NoBranchLeft = false, isValidNode = false;
             RcPipeNode InputNode;
             RcPipeRun tmpPipeRun;
             RcPipe Pipe_Loop;
@@ -1311,10 +1311,10 @@ namespace RainCAD
             foreach (RcPipeNode tmpNode in MainNodes)
             {
                 InputNode = tmpNode;
-                ShouldLoopRunAgain = false;
-                while (ShouldLoopRunAgain == false)
+                NoBranchLeft = false;
+                while (NoBranchLeft == false)
                 {
-                    ShouldLoopRunAgain = true;
+                    NoBranchLeft = true;
                     tmpPipeRun = new RcPipeRun();
                     tmpPipeRun.FNode = InputNode.Clone();
                     ThisNode = tmpPipeRun.FNode.Clone();
@@ -1423,7 +1423,7 @@ namespace RainCAD
                     // giving one run for each branch that leaves the node.
                     if (isValidNode == true)
                     {
-                        ShouldLoopRunAgain = false;
+                        NoBranchLeft = false;
                     }
                 }
             }
@@ -1463,7 +1463,7 @@ namespace RainCAD
             RcPipeRunCollection tmpPipeRuns = new RcPipeRunCollection();
             RcPipeRunCollection NodeRuns = new RcPipeRunCollection();
             RcPipeLoop TmpLp;
-            bool changed;
+            bool finished;
             bool HasInput, HasOutput;
             double LeftMost;
             bool isValid;
@@ -1477,13 +1477,13 @@ namespace RainCAD
                 TmpPipeRuns.Add(TMPPIPE);
             }
 
-            changed = false;
+            finished = false;
             // Repeatedly prunes runs that lack a neighbour at one of their ends. What is left is
             // only the runs that lie on cycles. One run is removed per pass, because removing
             // during the enumeration would break it.
-            while (!changed)
+            while (!finished)
             {
-                changed = true;
+                finished = true;
                 foreach (var RP in TmpPipeRuns)
                 {
                     TMPPIPE = RP;
@@ -1510,7 +1510,7 @@ namespace RainCAD
                     }
                     if (HasInput == false || HasOutput == false)
                     {
-                        changed = false;
+                        finished = false;
                         TmpPipeRuns.Remove(TMPPIPE.Key);
                         break;
                     }
@@ -1616,10 +1616,10 @@ namespace RainCAD
                     }
                     try
                     {
-                        changed = false;
-                        while (!changed)
+                        finished = false;
+                        while (!finished)
                         {
-                            changed = true;
+                            finished = true;
                             tmpPipeRuns = new RcPipeRunCollection();
                             foreach (var RunPipe in TmpPipeRuns)
                             {
@@ -1647,7 +1647,7 @@ namespace RainCAD
                                     ThisNode = TMPPIPE.FNode.Clone();
                                     LeftMost = TMPPIPE.FNode.InputAngle;
                                 }
-                                changed = false;
+                                finished = false;
                             }
                             else if (tmpPipeRuns.Count > 1)
                             {
@@ -1667,25 +1667,25 @@ namespace RainCAD
                                     ThisNode = NDEPIPERUN.FNode.Clone();
                                     LeftMost = NDEPIPERUN.FNode.InputAngle;
                                 }
-                                changed = false;
+                                finished = false;
                             }
                             else
                             {
                                 // The walk has reached a dead end without getting back to the
                                 // start node, so the loop is dropped.
-                                changed = true;
+                                finished = true;
                                 isValid = false;
                             }
-                            if (changed == false)
+                            if (finished == false)
                             {
                                 // The walk ends once it returns to the start node.
                                 if (ThisNode.Id == Nd.Id)
                                 {
-                                    changed = true;
+                                    finished = true;
                                 }
                                 else
                                 {
-                                    changed = false;
+                                    finished = false;
                                 }
                             }
                         }

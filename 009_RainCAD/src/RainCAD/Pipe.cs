@@ -124,7 +124,7 @@ namespace RainCAD
             RcPoint L = new RcPoint();
 
             double rectangleRadius = 0;
-            bool sFound = false;
+            bool allAssigned = false;
 
             Collection<RcPipingRow> rows = new Collection<RcPipingRow>();
 
@@ -219,17 +219,17 @@ namespace RainCAD
 
             RcEvents.ChangeProgress(this, new RcProgressChangedEventArgs(25, 25, "Calculating pipe locations."));
             #region Create rows
-            sFound = false;
+            allAssigned = false;
             // Each pass takes the unassigned sprinkler farthest from the base line T-R, starts a
             // row line through it parallel to the row angle, and picks up every unassigned
             // sprinkler within LateralRowVariance of that line. The loop ends only after a pass
             // finds no unassigned sprinkler.
-            while (!sFound)
+            while (!allAssigned)
             {
                 lastRow = 0.0;
                 RcSprinkler farthest = null;
                 // Assumed done until a pass meets an unassigned sprinkler.
-                sFound = true;
+                allAssigned = true;
 
                 lastRow = 0.0;
                 foreach (RcSprinkler ss1 in zoneSprinklers)
@@ -258,7 +258,7 @@ namespace RainCAD
                     if (!rs.Assigned)
                     {
                         // Check to see if any sprinklers are not already assigned
-                        sFound = false;
+                        allAssigned = false;
                         d = VFunc.nearestPointDistance(rs.Point, rowStart, B, true);
                         // The farthest sprinkler lies on its own row line, so its distance is
                         // about zero; every pass assigns at least it, whatever the
