@@ -453,7 +453,7 @@ namespace RainCAD
             RcPipeRunCollection PipeRunSet;
             double MaxDelta = 1e+06;
             double New_Flow, FlowBalanceFactor, FlowBalanceFactor_Prev1;
-            int It_exit = 0, between2001_3001 = 0, it_exit_2 = 0;
+            int It_exit = 0, StalledPasses = 0, it_exit_2 = 0;
             int iNodeCount;
             RcPipeNode Nd;
             string Key;
@@ -523,15 +523,15 @@ namespace RainCAD
                     // and reports success without reaching the tolerance.
                     if (Math.Round(Math.Abs(MaxDeltatmp), 4) == Math.Round(Math.Abs(Flow), 4))
                     {
-                        between2001_3001 = between2001_3001 + 1;
-                        if (between2001_3001 > 2000)
+                        StalledPasses = StalledPasses + 1;
+                        if (StalledPasses > 2000)
                         {
                             return true;
                         }
                     }
                     else
                     {
-                        between2001_3001 = 0;
+                        StalledPasses = 0;
                     }
                     // A hard cap of 100000 passes. This is the only path that returns false.
                     if (it_exit_2 > 100000)
@@ -791,8 +791,8 @@ namespace RainCAD
         {
             // Non-master valves belonging to other zones. Pipe that touches one of them is kept
             // out of this zone when matched through drip tubing.
-            RcControlValveCollection SmolValves = new RcControlValveCollection();
-            RcDripTubingCollection smolDripTubings = new RcDripTubingCollection();
+            RcControlValveCollection OtherZoneValves = new RcControlValveCollection();
+            RcDripTubingCollection BoundaryDripTubings = new RcDripTubingCollection();
             RcPipeCollection PipeHop = new RcPipeCollection();
 
             bool PipeAdded;
@@ -837,7 +837,7 @@ namespace RainCAD
                 }
                 else if (Valve.IsMasterValve == false)
                 {
-                    SmolValves.Add(Valve);
+                    OtherZoneValves.Add(Valve);
                 }
             }
 
@@ -962,14 +962,14 @@ namespace RainCAD
                             }
                             else
                             {
-                                smolDripTubings.Add(TmpDripTubing);
+                                BoundaryDripTubings.Add(TmpDripTubing);
                                 TmpDripTubing.Assigned = true;
                             }
                         }
                     }
                 }
             }
-            foreach (var tmpDripTb in smolDripTubings)
+            foreach (var tmpDripTb in BoundaryDripTubings)
             {
                 foreach (var tmpDripTbLoop in DripTubing)
                 {
@@ -1009,7 +1009,7 @@ namespace RainCAD
                             if (TmpDripTubing.PipeConnected(Pe))
                             {
                                 bNoLateralMatch = false;
-                                foreach (var ValveL in SmolValves)
+                                foreach (var ValveL in OtherZoneValves)
                                 {
                                     ValveLoop = ValveL;
                                     dTi = 0;
@@ -1038,13 +1038,13 @@ namespace RainCAD
                     }
                     if (Pe.assigned == false && Pe.DripDisabled == false)
                     {
-                        foreach (var Ds in smolDripTubings)
+                        foreach (var Ds in BoundaryDripTubings)
                         {
                             TmpDripTubing = Ds;
                             if (TmpDripTubing.PipeConnected(Pe))
                             {
                                 bNoLateralMatch = false;
-                                foreach (var ValveL in SmolValves)
+                                foreach (var ValveL in OtherZoneValves)
                                 {
                                     ValveLoop = ValveL;
                                     dTi = 0;
@@ -1457,24 +1457,24 @@ namespace RainCAD
         public static RcPipeLoopCollection GetLoopsFromPipe(RcPipeRunCollection pipeRuns)
         {
             RcPipeLoopCollection Loops = new RcPipeLoopCollection();
-            RcPipeRunCollection TmpPipeRuns = new RcPipeRunCollection();
+            RcPipeRunCollection CycleRuns = new RcPipeRunCollection();
             RcNodeCollection StartNodes = new RcNodeCollection();
             RcPipeNode Nd;
-            RcPipeRunCollection tmpPipeRuns = new RcPipeRunCollection();
+            RcPipeRunCollection NextRuns = new RcPipeRunCollection();
             RcPipeRunCollection NodeRuns = new RcPipeRunCollection();
             RcPipeLoop TmpLp;
             bool finished;
             bool HasInput, HasOutput;
-            double LeftMost;
+            double ArrivalAngle;
             bool isValid;
             int n;
-            RcPipeRun TMPPIPE, TmpPIPE2, NDEPIPERUN;
+            RcPipeRun TMPPIPE, TmpPIPE2, NextRun;
             bool ALREADYPROCESSED;
 
             foreach (var tmpPipeRun in pipeRuns)
             {
                 TMPPIPE = tmpPipeRun;
-                TmpPipeRuns.Add(TMPPIPE);
+                CycleRuns.Add(TMPPIPE);
             }
 
             finished = false;
@@ -1484,12 +1484,12 @@ namespace RainCAD
             while (!finished)
             {
                 finished = true;
-                foreach (var RP in TmpPipeRuns)
+                foreach (var RP in CycleRuns)
                 {
                     TMPPIPE = RP;
                     HasInput = false;
                     HasOutput = false;
-                    foreach (var tmpPipe in TmpPipeRuns)
+                    foreach (var tmpPipe in CycleRuns)
                     {
                         TmpPIPE2 = tmpPipe;
                         if (TMPPIPE.Key != TmpPIPE2.Key)
@@ -1511,15 +1511,15 @@ namespace RainCAD
                     if (HasInput == false || HasOutput == false)
                     {
                         finished = false;
-                        TmpPipeRuns.Remove(TMPPIPE.Key);
+                        CycleRuns.Remove(TMPPIPE.Key);
                         break;
                     }
                 }
             }
 
-            if (TmpPipeRuns.Count > 0)
+            if (CycleRuns.Count > 0)
             {
-                foreach (var tmpPipeRun in TmpPipeRuns)
+                foreach (var tmpPipeRun in CycleRuns)
                 {
                     TMPPIPE = tmpPipeRun;
                     n = 0;
@@ -1568,7 +1568,7 @@ namespace RainCAD
                 }
                 if (StartNodes.Count == 0)
                 {
-                    StartNodes.Add(TmpPipeRuns[0].FNode);
+                    StartNodes.Add(CycleRuns[0].FNode);
                 }
             }
 
@@ -1578,7 +1578,7 @@ namespace RainCAD
                 Nd = nde;
                 n = n + 1;
                 NodeRuns = new RcPipeRunCollection();
-                foreach (var tmpPipeRun in TmpPipeRuns)
+                foreach (var tmpPipeRun in CycleRuns)
                 {
                     TmpPIPE2 = tmpPipeRun;
                     if (TmpPIPE2.FNode.Id == Nd.Id || TmpPIPE2.TNode.Id == Nd.Id)
@@ -1594,7 +1594,7 @@ namespace RainCAD
                     TmpLp.StartNode = Nd.Clone();
                     isValid = true;
                     var ThisNode = Nd.Clone();
-                    foreach (var RunPipe in TmpPipeRuns)
+                    foreach (var RunPipe in CycleRuns)
                     {
                         TMPPIPE = RunPipe;
                         TMPPIPE.Assigned = false;
@@ -1607,12 +1607,12 @@ namespace RainCAD
                     if (TmpPIPE2.FNode.Id == Nd.Id)
                     {
                         ThisNode = TmpPIPE2.TNode.Clone();
-                        LeftMost = TmpPIPE2.TNode.InputAngle;
+                        ArrivalAngle = TmpPIPE2.TNode.InputAngle;
                     }
                     else
                     {
                         ThisNode = TmpPIPE2.FNode.Clone();
-                        LeftMost = TmpPIPE2.FNode.InputAngle;
+                        ArrivalAngle = TmpPIPE2.FNode.InputAngle;
                     }
                     try
                     {
@@ -1620,52 +1620,52 @@ namespace RainCAD
                         while (!finished)
                         {
                             finished = true;
-                            tmpPipeRuns = new RcPipeRunCollection();
-                            foreach (var RunPipe in TmpPipeRuns)
+                            NextRuns = new RcPipeRunCollection();
+                            foreach (var RunPipe in CycleRuns)
                             {
                                 TMPPIPE = RunPipe;
                                 if (TMPPIPE.Assigned == false)
                                 {
                                     if (TMPPIPE.FNode.Id == ThisNode.Id || TMPPIPE.TNode.Id == ThisNode.Id)
                                     {
-                                        tmpPipeRuns.Add(TMPPIPE);
+                                        NextRuns.Add(TMPPIPE);
                                     }
                                 }
                             }
-                            if (tmpPipeRuns.Count == 1)
+                            if (NextRuns.Count == 1)
                             {
-                                TMPPIPE = tmpPipeRuns[0];
+                                TMPPIPE = NextRuns[0];
                                 TMPPIPE.Assigned = true;
                                 TmpLp.PipeRuns.Add(TMPPIPE);
                                 if (TMPPIPE.FNode.Id == ThisNode.Id)
                                 {
                                     ThisNode = TMPPIPE.TNode.Clone();
-                                    LeftMost = TMPPIPE.TNode.InputAngle;
+                                    ArrivalAngle = TMPPIPE.TNode.InputAngle;
                                 }
                                 else
                                 {
                                     ThisNode = TMPPIPE.FNode.Clone();
-                                    LeftMost = TMPPIPE.FNode.InputAngle;
+                                    ArrivalAngle = TMPPIPE.FNode.InputAngle;
                                 }
                                 finished = false;
                             }
-                            else if (tmpPipeRuns.Count > 1)
+                            else if (NextRuns.Count > 1)
                             {
                                 // At a branch point the walk takes the run with the smallest angle
                                 // relative to the arrival angle, keeping to one side so that it
                                 // traces a single face of the network.
-                                NDEPIPERUN = GetRightMostPipeRun(ThisNode, LeftMost, tmpPipeRuns);
-                                NDEPIPERUN.Assigned = true;
-                                TmpLp.PipeRuns.Add(NDEPIPERUN);
-                                if (NDEPIPERUN.FNode.Id == ThisNode.Id)
+                                NextRun = GetRightMostPipeRun(ThisNode, ArrivalAngle, NextRuns);
+                                NextRun.Assigned = true;
+                                TmpLp.PipeRuns.Add(NextRun);
+                                if (NextRun.FNode.Id == ThisNode.Id)
                                 {
-                                    ThisNode = NDEPIPERUN.TNode.Clone();
-                                    LeftMost = NDEPIPERUN.TNode.InputAngle;
+                                    ThisNode = NextRun.TNode.Clone();
+                                    ArrivalAngle = NextRun.TNode.InputAngle;
                                 }
                                 else
                                 {
-                                    ThisNode = NDEPIPERUN.FNode.Clone();
-                                    LeftMost = NDEPIPERUN.FNode.InputAngle;
+                                    ThisNode = NextRun.FNode.Clone();
+                                    ArrivalAngle = NextRun.FNode.InputAngle;
                                 }
                                 finished = false;
                             }
