@@ -458,9 +458,9 @@ namespace RainCAD
         {
             RcPipeRunCollection nodePath = HFunc.TracePathFromOutputNode(node, PipeRuns);
             RcPipeRun p;
-            RcWaterSource tws = null;
-            double lossbwno = 0;
-            double tdouble = 0;
+            RcWaterSource pathSource = null;
+            double pathLoss = 0;
+            double pressure = 0;
 
             foreach (RcWaterSource ws in WaterSources)
             {
@@ -469,19 +469,19 @@ namespace RainCAD
                     p = item;
                     if ((ws.Node.Id == p.TNode.Id) || (ws.Node.Id == p.FNode.Id))
                     {
-                        tws = ws;
+                        pathSource = ws;
                         break;
                     }
                 }
                 // The first source whose node touches the path is used; later sources are not
                 // checked.
-                if (tws != null)
+                if (pathSource != null)
                     break;
             }
             foreach (RcPipeRun item in nodePath)
             {
                 p = item;
-                lossbwno += p.FrictionLoss;
+                pathLoss += p.FrictionLoss;
             }
 
             RcBackflow tempBackflow;
@@ -497,7 +497,7 @@ namespace RainCAD
                         p = item1;
                         if ((tempBackflow.Node.Id == p.TNode.Id) || (tempBackflow.Node.Id == p.FNode.Id))
                         {
-                            lossbwno += tempBackflow.PressureLoss;
+                            pathLoss += tempBackflow.PressureLoss;
                             break;
                         }
                     }
@@ -515,7 +515,7 @@ namespace RainCAD
                         p = item1;
                         if ((tempMasterValve.MainNode.Id == p.TNode.Id) || (tempMasterValve.MainNode.Id == p.FNode.Id))
                         {
-                            lossbwno += tempMasterValve.PressureLoss;
+                            pathLoss += tempMasterValve.PressureLoss;
                             break;
                         }
                     }
@@ -533,27 +533,27 @@ namespace RainCAD
                         p = item1;
                         if ((tempFilter.Node.Id == p.TNode.Id) || (tempFilter.Node.Id == p.FNode.Id))
                         {
-                            lossbwno += tempFilter.PressureLoss;
+                            pathLoss += tempFilter.PressureLoss;
                             break;
                         }
                     }
                 }
             }
 
-            // If no source lies on the path, tws is null and the exception is swallowed, so 0 is
-            // returned.
+            // If no source lies on the path, pathSource is null and the exception is swallowed, so
+            // 0 is returned.
             try
             {
-                tdouble = tws.ActualPressure - tws.PressureLoss;
-                tdouble -= lossbwno;
+                pressure = pathSource.ActualPressure - pathSource.PressureLoss;
+                pressure -= pathLoss;
                 // Like the lateral elevation terms, this difference is passed through
                 // Conv.UnitsToFeet.
-                tdouble -= (Conv.UnitsToFeet(node.Point.z - tws.Elevation) * 0.433);
+                pressure -= (Conv.UnitsToFeet(node.Point.z - pathSource.Elevation) * 0.433);
             }
             catch (System.Exception ex)
             {
             }
-            return tdouble;
+            return pressure;
         }
         /// <summary>
         /// For each zone, sets mainline, valve, filter, lateral and elevation figures. Valve actual
@@ -739,11 +739,11 @@ namespace RainCAD
         {
             RcPipeRunCollection nodePath = HFunc.TracePathFromOutputNode(node, zone.PipeRuns);
             RcPipeRun p;
-            double lossbwnoh = 0, tdouble = 0;
+            double pathLoss = 0, pressure = 0;
             foreach (RcPipeRun item in nodePath)
             {
                 p = item;
-                lossbwnoh += p.FrictionLoss;
+                pathLoss += p.FrictionLoss;
             }
 
             RcFilter tempFilter;
@@ -758,7 +758,7 @@ namespace RainCAD
                         p = item1;
                         if ((tempFilter.Node.Id == p.TNode.Id) || (tempFilter.Node.Id == p.FNode.Id))
                         {
-                            lossbwnoh += tempFilter.PressureLoss;
+                            pathLoss += tempFilter.PressureLoss;
                             break;
                         }
                     }
@@ -766,16 +766,16 @@ namespace RainCAD
             }
             try
             {
-                tdouble = zone.Valve.ActualPressure - zone.Valve.PressureLoss - lossbwnoh;
+                pressure = zone.Valve.ActualPressure - zone.Valve.PressureLoss - pathLoss;
                 // This overwrites the line above with the same result, built in steps.
-                tdouble = zone.Valve.ActualPressure - zone.Valve.PressureLoss;
-                tdouble -= lossbwnoh;
-                tdouble -= (Conv.UnitsToFeet(node.Point.z - zone.Valve.Point.z) * 0.433);
+                pressure = zone.Valve.ActualPressure - zone.Valve.PressureLoss;
+                pressure -= pathLoss;
+                pressure -= (Conv.UnitsToFeet(node.Point.z - zone.Valve.Point.z) * 0.433);
             }
             catch (System.Exception ex)
             {
             }
-            return tdouble;
+            return pressure;
         }
         #endregion
         #endregion
