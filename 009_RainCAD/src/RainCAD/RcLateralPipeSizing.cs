@@ -259,7 +259,7 @@ namespace RainCAD
             RcPipeNode n;
             RcPipe p;
             
-            bool a, b;
+            bool walkDone, pipeFound;
             double v;
             
             if (zDripTubing.Count == 0)
@@ -329,16 +329,16 @@ namespace RainCAD
                             }
                             catch { r.FrictionLoss = 0; }
 
-                            a = false;
+                            walkDone = false;
                             
                             n = r.FNode;
                             // Walks the run's pipes from FNode to TNode, setting each pipe's
                             // direction against the run's. The walk stops when TNode is reached or
                             // no pipe joins the current node.
-                            while (!a)
+                            while (!walkDone)
                             {
-                                a = true;
-                                b = false;
+                                walkDone = true;
+                                pipeFound = false;
                                 foreach (RcPipe p2 in r.RunPipe)
                                 {
                                     p = p2;
@@ -353,7 +353,7 @@ namespace RainCAD
                                             p.FlowDirection = 0;
                                         }
                                         n = p.TNode.Clone();
-                                        b = true;
+                                        pipeFound = true;
                                     }
                                     else if (p.TNode.Id == n.Id)
                                     {
@@ -366,18 +366,18 @@ namespace RainCAD
                                             p.FlowDirection = 1;
                                         }
                                         n = p.FNode.Clone();
-                                        b = true;
+                                        pipeFound = true;
                                     }
                                 }
-                                if (b)
+                                if (pipeFound)
                                 {
                                     if (n.Id == r.TNode.Id)
                                     {
-                                        a = true;
+                                        walkDone = true;
                                     }
-                                    else { a = false; }
+                                    else { walkDone = false; }
                                 }
-                                else { a = true; }
+                                else { walkDone = true; }
                             }
                         }
                         bool upsized;

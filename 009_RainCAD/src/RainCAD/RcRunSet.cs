@@ -64,7 +64,7 @@ namespace RainCAD
         /// </summary>
         internal void CalculateHydraulics(double OverallProgress)
         {
-            bool test, ftest;
+            bool walkDone, pipeFound;
             // BUILD THE NETWORK!!!
             HFunc.ConsolidateRunsetNetwork(this);
             bool isinput = false;
@@ -141,12 +141,12 @@ namespace RainCAD
                     // Walks the run from its FNode, passing pipe to pipe by shared node, and gives
                     // each pipe a direction relative to the run's direction. A pipe whose FNode
                     // matches keeps the run's direction; a pipe entered at its TNode is reversed.
-                    test = false;
+                    walkDone = false;
                     pn = item.FNode;
-                    while (test == false)
+                    while (walkDone == false)
                     {
-                        test = true;
-                        ftest = false;
+                        walkDone = true;
+                        pipeFound = false;
                         foreach (RcPipe tempPipe in item.RunPipe)
                         {
                             p = tempPipe;
@@ -161,7 +161,7 @@ namespace RainCAD
                                     p.FlowDirection = (int)RcPipe.PipeFlowDirection.Backwards;
                                 }
                                 pn = p.TNode.Clone();
-                                ftest = true;
+                                pipeFound = true;
                             }
                             else if (p.TNode.Id == pn.Id)
                             {
@@ -174,26 +174,26 @@ namespace RainCAD
                                     p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                                 }
                                 pn = p.FNode.Clone();
-                                ftest = true;
+                                pipeFound = true;
                             }
                         }
                         // Stops when the walk reaches the run's TNode or no pipe touches the
                         // current node. A run that cycles back to a visited node without reaching
                         // TNode would keep looping.
-                        if (ftest == true)
+                        if (pipeFound == true)
                         {
                             if (pn.Id == item.TNode.Id)
                             {
-                                test = true;
+                                walkDone = true;
                             }
                             else
                             {
-                                test = false;
+                                walkDone = false;
                             }
                         }
                         else
                         {
-                            test = true;
+                            walkDone = true;
                         }
                     }
                 }

@@ -185,7 +185,7 @@ namespace RainCAD
             }
 
             HFunc.BalanceLoops(Loops, overallProgress, "Calculating Zone " + WaterSourceId + "-" + ZoneId + " network..\r\nBalancing network loops.");
-            bool test, ftest;
+            bool walkDone, pipeFound;
             RcPipeNode pn;
             RcPipe item;
             foreach (RcPipeRun pr in PipeRuns)
@@ -223,12 +223,12 @@ namespace RainCAD
                 }
                 // Same direction walk as the mainline: pipes entered at their TNode get the
                 // opposite of the run's direction.
-                test = false;
+                walkDone = false;
                 pn = pr.FNode;
-                while (test == false)
+                while (walkDone == false)
                 {
-                    test = true;
-                    ftest = false;
+                    walkDone = true;
+                    pipeFound = false;
                     foreach (RcPipe tempPipe in pr.RunPipe)
                     {
                         item = tempPipe;
@@ -243,7 +243,7 @@ namespace RainCAD
                                 item.FlowDirection = (int)RcPipe.PipeFlowDirection.Backwards;
                             }
                             pn = item.TNode.Clone();
-                            ftest = true;
+                            pipeFound = true;
                         }
                         else if (item.TNode.Id == pn.Id)
                         {
@@ -256,24 +256,24 @@ namespace RainCAD
                                 item.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                             }
                             pn = item.FNode.Clone();
-                            ftest = true;
+                            pipeFound = true;
                         }
 
                     }
-                    if (ftest == true)
+                    if (pipeFound == true)
                     {
                         if (pn.Id == pr.TNode.Id)
                         {
-                            test = true;
+                            walkDone = true;
                         }
                         else
                         {
-                            test = false;
+                            walkDone = false;
                         }
                     }
                     else
                     {
-                        test = true;
+                        walkDone = true;
                     }
                 }
             }
