@@ -117,7 +117,7 @@ namespace RainCAD
             //Values for the boundary rectangle
             RcPoint TL = null; 	//Top left corner of boundary rectangle
             RcPoint BR = null; //Bottom right corner of boundary rectangle
-            RcPoint useMe = new RcPoint(); 	//Center of rectangle
+            RcPoint origin = new RcPoint(); 	//Center of rectangle
             RcPoint T = new RcPoint();
             RcPoint B = new RcPoint();
             RcPoint R = new RcPoint();
@@ -208,11 +208,11 @@ namespace RainCAD
                 }
             }
 
-            // useMe is the centre of the bounding box, e.g. TL (0,0) and BR (40,20) give (20,10).
-            useMe.x = (BR.x - TL.x) / 2.0 + TL.x;
-            useMe.y = (BR.y - TL.y) / 2.0 + TL.y;
+            // origin is the centre of the bounding box, e.g. TL (0,0) and BR (40,20) give (20,10).
+            origin.x = (BR.x - TL.x) / 2.0 + TL.x;
+            origin.y = (BR.y - TL.y) / 2.0 + TL.y;
             //start at TL
-            T = VFunc.getPointPolar(useMe, (rectangleRadius * 2.0f), minAngle);
+            T = VFunc.getPointPolar(origin, (rectangleRadius * 2.0f), minAngle);
             R = VFunc.getPointPolar(T, (rectangleRadius * 3.0f), zoneAngle);
             L = VFunc.getPointPolar(T, (rectangleRadius * 3.0f), pipeAngle90);
             #endregion
@@ -290,7 +290,7 @@ namespace RainCAD
             // The valve's offshoot runs along the row angle when the centre of the layout lies
             // within 90 degrees of that direction as seen from the valve, and along the opposite
             // direction otherwise.
-            a = VFunc.getAngle(valve.Point, useMe);
+            a = VFunc.getAngle(valve.Point, origin);
             upperAngle = zoneAngle + 90.0;
             lowerAngle = zoneAngle - 90.0;
             // For small row angles, a bearing near 360 is moved below zero so it can be compared
@@ -314,8 +314,8 @@ namespace RainCAD
                 valvePipe.StartPoint = valve.Point.Clone();
                 valvePipe.EndPoint = VFunc.getPointPolar(valvePipe.StartPoint, this.ValveOffshootLength, opposingPipeAngle);
             }
-            // From here on useMe is the end of the valve offshoot, not the centre of the layout.
-            useMe = valvePipe.EndPoint.Clone();
+            // From here on origin is the end of the valve offshoot, not the centre of the layout.
+            origin = valvePipe.EndPoint.Clone();
             #endregion
 
             RcEvents.ChangeProgress(this, new RcProgressChangedEventArgs(75, 75, "Calculating pipe locations."));
@@ -327,10 +327,10 @@ namespace RainCAD
 
             // Construction lines through the offshoot end: T-B runs along the rows and R-L across
             // them, forming the column line the rows are joined along.
-            T = VFunc.getPointPolar(useMe, (rectangleRadius * 3.0f), zoneAngle);
-            B = VFunc.getPointPolar(useMe, (rectangleRadius * 3.0f), opposingPipeAngle);
-            R = VFunc.getPointPolar(useMe, (rectangleRadius * 3.0f), pipeAngle90);
-            L = VFunc.getPointPolar(useMe, (rectangleRadius * 3.0f), opposingPipeAngle90);
+            T = VFunc.getPointPolar(origin, (rectangleRadius * 3.0f), zoneAngle);
+            B = VFunc.getPointPolar(origin, (rectangleRadius * 3.0f), opposingPipeAngle);
+            R = VFunc.getPointPolar(origin, (rectangleRadius * 3.0f), pipeAngle90);
+            L = VFunc.getPointPolar(origin, (rectangleRadius * 3.0f), opposingPipeAngle90);
 
             #region Multiple rows of sprinklers
 
@@ -485,7 +485,7 @@ namespace RainCAD
                 for (x = 0; x <= bufferPipe.Count - 1; x++)
                 {
                     RcPipe bp1 = bufferPipe[x];
-                    bp1.iDistance = VFunc.nearestPointDistance(useMe, bp1.StartPoint, bp1.EndPoint);
+                    bp1.iDistance = VFunc.nearestPointDistance(origin, bp1.StartPoint, bp1.EndPoint);
                     if (bp1.iDistance < intersect.iDistance)
                     {
                         intersect = bp1;
@@ -517,14 +517,14 @@ namespace RainCAD
                 else
                 {
                     RcPipe temp = new RcPipe();
-                    if (VFunc.getDistance(useMe, intersect.StartPoint) < VFunc.getDistance(useMe, intersect.EndPoint))
+                    if (VFunc.getDistance(origin, intersect.StartPoint) < VFunc.getDistance(origin, intersect.EndPoint))
                     {
-                        temp.StartPoint = useMe.Clone();
+                        temp.StartPoint = origin.Clone();
                         temp.EndPoint = intersect.StartPoint.Clone();
                     }
                     else
                     {
-                        temp.StartPoint = useMe.Clone();
+                        temp.StartPoint = origin.Clone();
                         temp.EndPoint = intersect.EndPoint.Clone();
                     }
                     bufferPipe.Add(temp);
@@ -578,7 +578,7 @@ namespace RainCAD
                         double c, b;
                         RcPoint tempR;
 
-                        c = VFunc.getAngle(valve.Point, useMe);
+                        c = VFunc.getAngle(valve.Point, origin);
                         if (VFunc.getDistance(valve.Point, intersect.StartPoint) < VFunc.getDistance(valve.Point, intersect.EndPoint))
                         {
                             b = VFunc.getAngle(valve.Point, intersect.StartPoint);
