@@ -685,12 +685,10 @@ namespace RainCAD
         /// </summary>
         public void BuildPipe(double RowAngle, double MinimumLateralLengthBranches)
         {
-            RcPoint TL = new RcPoint();
-            RcPoint BR = new RcPoint();
             RcSprinkler rs;
             double[] Arr = new double[4];
-            RcPoint A3 = null;
-            RcPoint A4 = null;
+            RcPoint TL = null;
+            RcPoint BR = null;
             RcPoint P1 = new RcPoint();
             RcPoint P2 = new RcPoint();
             RcPoint P3 = new RcPoint();
@@ -714,28 +712,28 @@ namespace RainCAD
             foreach (RcSprinkler s1 in Sprinklers)
             {
                 rs = s1;
-                if (A3 == null && A4 == null)
+                if (TL == null && BR == null)
                 {
                     // If first pass, create temporary values
-                    A3 = rs.Point.Clone();
-                    A4 = rs.Point.Clone();
+                    TL = rs.Point.Clone();
+                    BR = rs.Point.Clone();
                 }
 
-                if (rs.Point.x < A3.x)
+                if (rs.Point.x < TL.x)
                 {
-                    A3.x = rs.Point.x;
+                    TL.x = rs.Point.x;
                 }
-                if (rs.Point.y < A3.y)
+                if (rs.Point.y < TL.y)
                 {
-                    A3.y = rs.Point.y;
+                    TL.y = rs.Point.y;
                 }
-                if (rs.Point.x > A4.x)
+                if (rs.Point.x > BR.x)
                 {
-                    A4.x = rs.Point.x;
+                    BR.x = rs.Point.x;
                 }
-                if (rs.Point.y > A4.y)
+                if (rs.Point.y > BR.y)
                 {
-                    A4.y = rs.Point.y;
+                    BR.y = rs.Point.y;
                 }
 
                 foreach (RcSprinkler s2 in Sprinklers)
@@ -748,8 +746,8 @@ namespace RainCAD
                 }
             }
 
-            C.x = (A4.x - A3.x) / 2.0 + A3.x;
-            C.y = (A4.y - A3.y) / 2.0 + A3.y;
+            C.x = (BR.x - TL.x) / 2.0 + TL.x;
+            C.y = (BR.y - TL.y) / 2.0 + TL.y;
 
             // E lies twice the row's largest spacing behind the row centre, against the row angle,
             // so distance from E sorts sprinklers along the row.
