@@ -224,10 +224,9 @@ namespace RainCAD
                 }
             }
 
-            foreach (RcRunSet rRunset in Runsets)
+            foreach (RcRunSet runset in Runsets)
             {
-                RcRunSet hRunset = rRunset;
-                foreach (RcZone rZone in hRunset.Zones)
+                foreach (RcZone rZone in runset.Zones)
                 {
                     z = rZone;
 
@@ -259,7 +258,6 @@ namespace RainCAD
             RcPipeNode Node;
             RcBackflow b;
             RcControlValve v;
-            RcRunSet hRunset;
             RcZone z;
             RcPipeRun r;
             RcPipeLoop l;
@@ -318,10 +316,9 @@ namespace RainCAD
                     }
                 }
 
-                foreach (RcRunSet rRunset in Runsets)
+                foreach (RcRunSet runset in Runsets)
                 {
-                    hRunset = rRunset;
-                    foreach (RcZone rZone in hRunset.Zones)
+                    foreach (RcZone rZone in runset.Zones)
                     {
                         z = rZone;
                         if (z.Valve != null)
@@ -365,36 +362,35 @@ namespace RainCAD
             setProgress(0, (6d / (7 + Runsets.Count * 4)) * 100, "Building mainline network.");
 
             //build for each runset
-            foreach (RcRunSet rRunset in Runsets)
+            foreach (RcRunSet runset in Runsets)
             {
-                hRunset = rRunset;
-                hRunset.WaterSources.Clear();
-                hRunset.Backflows.Clear();
-                hRunset.MasterValves.Clear();
-                hRunset.PipeRuns.Clear();
-                hRunset.Loops.Clear();
-                hRunset.Nodes.Clear();
+                runset.WaterSources.Clear();
+                runset.Backflows.Clear();
+                runset.MasterValves.Clear();
+                runset.PipeRuns.Clear();
+                runset.Loops.Clear();
+                runset.Nodes.Clear();
                 foreach (RcWaterSource ws in hWaterSources)
                 {
-                    hRunset.WaterSources.Add(ws.Clone());
+                    runset.WaterSources.Add(ws.Clone());
                 }
 
                 foreach (RcBackflow bf in hBackflows)
                 {
                     b = bf;
-                    hRunset.Backflows.Add(b.Clone());
+                    runset.Backflows.Add(b.Clone());
                 }
 
                 foreach (RcControlValve vf in hMasterValves)
                 {
                     v = vf;
-                    hRunset.MasterValves.Add(v.Clone());
+                    runset.MasterValves.Add(v.Clone());
                 }
 
                 foreach (RcPipeRun rPipeRun in hPipeRuns)
                 {
                     r = rPipeRun;
-                    hRunset.PipeRuns.Add(r.Clone());
+                    runset.PipeRuns.Add(r.Clone());
                 }
 
                 foreach (RcPipeLoop rLoop in hLoops)
@@ -406,10 +402,10 @@ namespace RainCAD
                     foreach (RcPipeRun rPipeRun in rLoop.PipeRuns)
                     {
                         r = rPipeRun;
-                        hrun = hRunset.PipeRuns[r.Key];
+                        hrun = runset.PipeRuns[r.Key];
                         l.PipeRuns.Add(hrun);
                     }
-                    hRunset.Loops.Add(l);
+                    runset.Loops.Add(l);
                 }
 
                 foreach (RcPipeNode rNode in hMainNodes)
@@ -420,7 +416,7 @@ namespace RainCAD
                     // holds.
                     if (Node.IsOutput)
                     {
-                        foreach (RcZone rZone in hRunset.Zones)
+                        foreach (RcZone rZone in runset.Zones)
                         {
                             z = rZone;
                             if (z.Valve != null)
@@ -434,7 +430,7 @@ namespace RainCAD
                             }
                         }
                     }
-                    hRunset.Nodes.Add(Node);
+                    runset.Nodes.Add(Node);
                 }
             }
 
@@ -459,11 +455,9 @@ namespace RainCAD
             double prog = 7;
             double max = 7 + Runsets.Count * 4;
 
-            foreach (RcRunSet rRunset in Runsets)
+            foreach (RcRunSet runset in Runsets)
             {
-                RcRunSet hRunset = rRunset;
-
-                HFunc.ConsolidateRunsetNetwork(hRunset);
+                HFunc.ConsolidateRunsetNetwork(runset);
 
                 foreach (RcPipeNode Node in hMainNodes)
                 {
@@ -474,13 +468,13 @@ namespace RainCAD
 
                 if (!inputNodeExists)
                 {
-                    throw new System.Exception("No water source is connected to the mainline for runset " + hRunset.Key + ".");
+                    throw new System.Exception("No water source is connected to the mainline for runset " + runset.Key + ".");
                 }
 
                 prog++;
-                if (HFunc.BalanceFlows(hRunset.Nodes,
-                                       hRunset.PipeRuns,
-                                       hRunset.WaterSources,
+                if (HFunc.BalanceFlows(runset.Nodes,
+                                       runset.PipeRuns,
+                                       runset.WaterSources,
                                        prog / max * 100,
                                        "Calculating mainline network.\r\nBalancing network flows.")==false)
                 {
@@ -490,7 +484,7 @@ namespace RainCAD
                 }
 
                 prog++;
-                HFunc.BalanceLoops(hRunset.Loops,
+                HFunc.BalanceLoops(runset.Loops,
                                    prog / max * 100,
                                    "Calculating mainline network.\r\nBalancing network loops.");
                 setProgress(0, prog / max * 100, "Calculating mainline network.");
@@ -502,12 +496,11 @@ namespace RainCAD
             {
                 r = rPipeRun;
                 r.Flow = 0.0;
-                foreach (RcRunSet rRunset in Runsets)
+                foreach (RcRunSet runset in Runsets)
                 {
-                    RcRunSet hRunset = rRunset;
                     try
                     {
-                        RcPipeRun hrun = hRunset.PipeRuns[r.Key];
+                        RcPipeRun hrun = runset.PipeRuns[r.Key];
                         if (hrun.Flow > r.Flow) r.Flow = hrun.Flow;
                     }
                     catch { // continue
@@ -538,14 +531,13 @@ namespace RainCAD
                     r.PipeSize.SetSizeFromPipe(p);
                 }
 
-                foreach (RcRunSet rRunset in Runsets)
+                foreach (RcRunSet runset in Runsets)
                 {
-                    RcRunSet hRunset = rRunset;
                     try
                     {
                         // Copies the chosen size back to every run set so the second balance uses
                         // the final diameters.
-                        hRunset.PipeRuns[r.Key].PipeSize = (RcPipe)r.PipeSize.Clone();
+                        runset.PipeRuns[r.Key].PipeSize = (RcPipe)r.PipeSize.Clone();
                     }
                     catch
                     {
@@ -554,14 +546,12 @@ namespace RainCAD
                 }
             }
 
-            foreach (RcRunSet rRunset in Runsets)
+            foreach (RcRunSet runset in Runsets)
             {
-                RcRunSet hRunset = rRunset;
-
                 prog++;
                 // Balances again with the final sizes. No water sources are passed in this time.
-                if (HFunc.BalanceFlows(hRunset.Nodes,
-                                       hRunset.PipeRuns,
+                if (HFunc.BalanceFlows(runset.Nodes,
+                                       runset.PipeRuns,
                                        null,
                                        prog / max * 100,
                                        "Calculating mainline network.\r\nBalancing network flows.") == false)
@@ -572,11 +562,11 @@ namespace RainCAD
                 }
 
                 prog++;
-                HFunc.BalanceLoops(hRunset.Loops,
+                HFunc.BalanceLoops(runset.Loops,
                                    prog / max * 100,
                                    "Calculating mainline network.\r\nBalancing network loops.");
 
-                foreach (RcPipeRun rPipeRun in hRunset.PipeRuns)
+                foreach (RcPipeRun rPipeRun in runset.PipeRuns)
                 {
                     r = rPipeRun;
 
