@@ -105,11 +105,11 @@ namespace RainCAD
                         // their own list.
                         if (!cv.IsMasterValve)
                         {
-                            hControlValves.Add((RcControlValve)o);
+                            hControlValves.Add(cv);
                         }
                         else
                         {
-                            hMasterValves.Add((RcControlValve)o);
+                            hMasterValves.Add(cv);
                         }
                         break;
                     case RcObjectType.RcFilter:

@@ -126,7 +126,7 @@ namespace RainCAD
                         cv = (RcControlValve)o;
                         if (!cv.IsMasterValve)
                         {
-                            cvs.Add((RcControlValve)o);
+                            cvs.Add(cv);
                         }
                         break;
                     case RcObjectType.RcPipe:

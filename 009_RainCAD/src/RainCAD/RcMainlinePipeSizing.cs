@@ -102,11 +102,11 @@ namespace RainCAD
                         RcControlValve valveObj = (RcControlValve)Obj;
                         if (!valveObj.IsMasterValve)
                         {
-                            hControlValves.Add((RcControlValve)Obj);
+                            hControlValves.Add(valveObj);
                         }
                         else
                         {
-                            hMasterValves.Add((RcControlValve)Obj);
+                            hMasterValves.Add(valveObj);
                         }
                         break;
 
@@ -518,7 +518,7 @@ namespace RainCAD
                     cur_vel = (0.4085 * (r.Flow / (rPipe.InsideDiameterInInches * rPipe.InsideDiameterInInches)));
                     if (cur_vel <= MaximumMainlineVelocity)
                     {
-                        p = (RcPipe)rPipe.Clone();
+                        p = rPipe.Clone();
                         break;
                     }
                 }
@@ -537,7 +537,7 @@ namespace RainCAD
                     {
                         // Copies the chosen size back to every run set so the second balance uses
                         // the final diameters.
-                        runset.PipeRuns[r.Key].PipeSize = (RcPipe)r.PipeSize.Clone();
+                        runset.PipeRuns[r.Key].PipeSize = r.PipeSize.Clone();
                     }
                     catch
                     {

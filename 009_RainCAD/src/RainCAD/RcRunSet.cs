@@ -311,7 +311,7 @@ namespace RainCAD
             {
                 foreach (RcBackflow item in Backflows)
                 {
-                    tempBackflow = (RcBackflow)item;
+                    tempBackflow = item;
                     tempBackflow.Flow = 0;
                     // Only runs leaving the device node in their flow direction add to its flow;
                     // inflow is not subtracted.
@@ -395,7 +395,7 @@ namespace RainCAD
             {
                 foreach (RcFilter item in Filters)
                 {
-                    tempFilter = (RcFilter)item;
+                    tempFilter = item;
                     tempFilter.Flow = 0;
                     foreach (RcPipeRun item1 in PipeRuns)
                     {
@@ -434,7 +434,7 @@ namespace RainCAD
             // other devices on its path.
             foreach (RcBackflow item in Backflows)
             {
-                tempBackflow = (RcBackflow)item;
+                tempBackflow = item;
                 tempBackflow.ActualPressure = GetMainlineComponentActualPressure(tempBackflow.Node);
             }
             foreach (RcControlValve item in MasterValves)
@@ -444,7 +444,7 @@ namespace RainCAD
             }
             foreach (RcFilter item in Filters)
             {
-                tempFilter = (RcFilter)item;
+                tempFilter = item;
                 tempFilter.ActualPressure = GetMainlineComponentActualPressure(tempFilter.Node);
             }
             return;
@@ -594,7 +594,7 @@ namespace RainCAD
                 {
                     foreach (RcFilter item in tz.Filters)
                     {
-                        tempFilter = (RcFilter)item;
+                        tempFilter = item;
                         tempFilter.Flow = tz.TotalFlow;
                         tempFilter.PressureLoss = HFunc.GetLossFromFlowLossPerformance(tempFilter.Flow, tempFilter.FilterPerformance);
                         if (tempFilter.PressureLoss == -1)
@@ -624,7 +624,7 @@ namespace RainCAD
                         if (tempdistance > longestpath)
                         {
                             longestpath = tempdistance;
-                            tempSprin = (RcSprinkler)item;
+                            tempSprin = item;
                         }
                         // SprinklerRequirement only rises here from the reset above.
                         if (item.Pressure > tz.Hydraulics.SprinklerRequirement)
@@ -651,12 +651,12 @@ namespace RainCAD
 
                     foreach (RcFilter item in tz.Filters)
                     {
-                        tempFilter = (RcFilter)item;
+                        tempFilter = item;
                         tempFilter.ActualPressure = GetLateralComponentActualPressure(tempFilter.Node, tz);
                     }
                     foreach (RcSprinkler item in tz.Sprinklers)
                     {
-                        tempSprin = (RcSprinkler)item;
+                        tempSprin = item;
                         tempSprin.ActualPressure = GetLateralComponentActualPressure(tempSprin.Node, tz);
                     }
                 }
