@@ -163,7 +163,7 @@ namespace RainCAD
                 RcPipe p = p1;
 
                 p.Flow = 0;
-                p.FlowDirection = 1;
+                p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
 
                 p.FNode.Point = p.StartPoint.Clone();
                 p.TNode.Point = p.EndPoint.Clone();
@@ -344,26 +344,26 @@ namespace RainCAD
                                     p = p2;
                                     if (p.FNode.Id == n.Id)
                                     {
-                                        if (r.FlowDirection == 1)
+                                        if (r.FlowDirection == (int)RcPipe.PipeFlowDirection.Forward)
                                         {
-                                            p.FlowDirection = 1;
+                                            p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                                         }
                                         else
                                         {
-                                            p.FlowDirection = 0;
+                                            p.FlowDirection = (int)RcPipe.PipeFlowDirection.Backwards;
                                         }
                                         n = p.TNode.Clone();
                                         pipeFound = true;
                                     }
                                     else if (p.TNode.Id == n.Id)
                                     {
-                                        if (r.FlowDirection == 1)
+                                        if (r.FlowDirection == (int)RcPipe.PipeFlowDirection.Forward)
                                         {
-                                            p.FlowDirection = 0;
+                                            p.FlowDirection = (int)RcPipe.PipeFlowDirection.Backwards;
                                         }
                                         else
                                         {
-                                            p.FlowDirection = 1;
+                                            p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                                         }
                                         n = p.FNode.Clone();
                                         pipeFound = true;

@@ -267,7 +267,7 @@ namespace RainCAD
             {
                 p = pv;
                 p.Flow = 0.0;
-                p.FlowDirection = 1;
+                p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                 p.FNode.Point = p.StartPoint.Clone();
                 p.TNode.Point = p.EndPoint.Clone();
                 // Starts every mainline pipe at the first sizing pipe, so PipeUsedForSizing must
@@ -627,26 +627,26 @@ namespace RainCAD
                             p = rPipe;
                             if (p.FNode.Id == OutletNode.Id)
                             {
-                                if (r.FlowDirection == 1)
+                                if (r.FlowDirection == (int)RcPipe.PipeFlowDirection.Forward)
                                 {
-                                    p.FlowDirection = 1;
+                                    p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                                 }
                                 else
                                 {
-                                    p.FlowDirection = 0;
+                                    p.FlowDirection = (int)RcPipe.PipeFlowDirection.Backwards;
                                 }
                                 OutletNode = p.TNode.Clone();
                                 found = true;
                             }
                             else if (p.TNode.Id == OutletNode.Id)
                             {
-                                if (r.FlowDirection == 1)
+                                if (r.FlowDirection == (int)RcPipe.PipeFlowDirection.Forward)
                                 {
-                                    p.FlowDirection = 0;
+                                    p.FlowDirection = (int)RcPipe.PipeFlowDirection.Backwards;
                                 }
                                 else
                                 {
-                                    p.FlowDirection = 1;
+                                    p.FlowDirection = (int)RcPipe.PipeFlowDirection.Forward;
                                 }
                                 OutletNode = p.FNode.Clone();
                                 found = true;
