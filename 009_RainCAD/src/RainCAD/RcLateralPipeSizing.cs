@@ -93,7 +93,7 @@ namespace RainCAD
         /// </summary>
         private void SetEquipment()
         {
-            RcSprinklerCollection x = new RcSprinklerCollection();
+            RcSprinklerCollection sprinklers = new RcSprinklerCollection();
             RcControlValveCollection cvs = new RcControlValveCollection();
             RcPipeCollection lp = new RcPipeCollection();
             RcDripTubingCollection dt = new RcDripTubingCollection();
@@ -120,7 +120,7 @@ namespace RainCAD
                 switch (o.ObjectType)
                 {
                     case RcObjectType.RcSprinkler:
-                        x.Add((RcSprinkler)o);
+                        sprinklers.Add((RcSprinkler)o);
                         break;
                     case RcObjectType.RcControlValve:
                         cv = (RcControlValve)o;
@@ -142,7 +142,7 @@ namespace RainCAD
                         break;
                 }
             }
-            HFunc.BuildZone(Z, x, cvs, lp, dt,null);
+            HFunc.BuildZone(Z, sprinklers, cvs, lp, dt,null);
 
             zSprinklers = Z.Sprinklers;
             zValve = Z.Valve;
