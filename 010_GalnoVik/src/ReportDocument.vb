@@ -1050,7 +1050,7 @@ Public Class ReportDocument
 
         Dim overheadForLabor As Double = directLabor * (ProjectInformation.OverheadLabor / 100)
         Dim overheadForMaterials As Double = materialTotal * (ProjectInformation.OverheadMaterials / 100)
-        Dim grandTotal2 As Double
+        Dim subtotal As Double
         Dim profit As Double
         Dim grandTotal As Double
         Dim w As Double
@@ -1065,22 +1065,22 @@ Public Class ReportDocument
             directLabor = ProjectInformation.DirectLabor
         End If
 
-        grandTotal2 = materialTotal + overheadForLabor + overheadForMaterials + directLabor + contractLabor + salesTax + feesPermits
+        subtotal = materialTotal + overheadForLabor + overheadForMaterials + directLabor + contractLabor + salesTax + feesPermits
 
         Dim i As Integer
         ' All seven custom expense slots, indices 0 to 6, are added to the subtotal whether or not
         ' they are listed below.
         For i = 0 To 6
 
-            grandTotal2 += ProjectInformation.CustomExpenses(i)
+            subtotal += ProjectInformation.CustomExpenses(i)
 
         Next
 
         ' Profit is a percentage of the whole subtotal, including overheads, tax, fees and custom
         ' expenses.
-        profit = grandTotal2 * (ProjectInformation.Profit / 100)
+        profit = subtotal * (ProjectInformation.Profit / 100)
 
-        grandTotal = grandTotal2 + profit
+        grandTotal = subtotal + profit
 
         Dim ts As Size
         ts = GetTextSize(convToMoney(grandTotal), Settings.ItemFontSize, Settings.ReportFontName)
@@ -1192,7 +1192,7 @@ Public Class ReportDocument
             CheckForPageWrap(CurrPage.currPoint.Y)
 
             .DrawText(New Point(columnLastX - w, CurrPage.currPoint.Y), Settings.FieldLabels.Subtotal & ":", Settings.ItemFontSize, ReportHorizontalTextAlignment.Right, Settings.ItemTextColor, Settings.ReportFontName)
-            .DrawText(New Point(columnLastX - TextPaddingX, CurrPage.currPoint.Y), convToMoney(grandTotal2), Settings.ItemFontSize, ReportHorizontalTextAlignment.Right, Settings.ItemTextColor, Settings.ReportFontName)
+            .DrawText(New Point(columnLastX - TextPaddingX, CurrPage.currPoint.Y), convToMoney(subtotal), Settings.ItemFontSize, ReportHorizontalTextAlignment.Right, Settings.ItemTextColor, Settings.ReportFontName)
             .currPoint.Y += ts.Height + (TextPaddingY * 2)
             CheckForPageWrap(CurrPage.currPoint.Y)
 
@@ -2164,7 +2164,7 @@ Public Class ReportDocument
 
         Dim overheadForLabor As Double = directLabor * (ProjectInformation.OverheadLabor / 100)
         Dim overheadForMaterials As Double = materialTotal * (ProjectInformation.OverheadMaterials / 100)
-        Dim grandTotal2 As Double
+        Dim subtotal As Double
         Dim profit As Double
         Dim grandTotal As Double
 
@@ -2174,18 +2174,18 @@ Public Class ReportDocument
             directLabor = ProjectInformation.DirectLabor
         End If
 
-        grandTotal2 = materialTotal + overheadForLabor + overheadForMaterials + directLabor + contractLabor + salesTax + feesPermits
+        subtotal = materialTotal + overheadForLabor + overheadForMaterials + directLabor + contractLabor + salesTax + feesPermits
 
         Dim i As Integer
         For i = 0 To 6
 
-            grandTotal2 += ProjectInformation.CustomExpenses(i)
+            subtotal += ProjectInformation.CustomExpenses(i)
 
         Next
 
-        profit = grandTotal2 * (ProjectInformation.Profit / 100)
+        profit = subtotal * (ProjectInformation.Profit / 100)
 
-        grandTotal = grandTotal2 + profit
+        grandTotal = subtotal + profit
 
 
         nextRow()
@@ -2296,7 +2296,7 @@ Public Class ReportDocument
 
         CurrRow.Cells(lastColumnIndex - 1).Value = Settings.FieldLabels.Subtotal & ":"
         CurrRow.Cells(lastColumnIndex).Style.StringFormat = "$#,##0.00"
-        CurrRow.Cells(lastColumnIndex).Value = grandTotal2
+        CurrRow.Cells(lastColumnIndex).Value = subtotal
 
         nextRow()
 
