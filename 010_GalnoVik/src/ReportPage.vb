@@ -48,15 +48,15 @@ Friend Class ReportPage
     End Function
 
     Public Sub StopPage()
-        Dim fte As Size, font As String
+        Dim fte As Size, footerText As String
         Dim footerRect As Rect
         PageNumber = Report.Pages.Count
-        font = "Page " & PageNumber
-        fte = ReportFunctions.GetTextSize(font, Settings.FooterFontSize, "Arial", False, False, False)
+        footerText = "Page " & PageNumber
+        fte = ReportFunctions.GetTextSize(footerText, Settings.FooterFontSize, "Arial", False, False, False)
         ' Center alignment centres the footer on the point, the middle of PageBounds; bounds
         ' from 0.5 with width 7.5 give x = 0.5 + 3.75 = 4.25.
         Call ReportFunctions.DrawText(dc, New Point(Report.PageBounds.Left + (Report.PageBounds.Width / 2), Report.PageBounds.Bottom + footerRect.Height), _
-         font, Settings.FooterFontSize, ReportHorizontalTextAlignment.Center, Colors.Black, "Arial", False, False, False)
+         footerText, Settings.FooterFontSize, ReportHorizontalTextAlignment.Center, Colors.Black, "Arial", False, False, False)
 
         pContent = New PageContent
         fPage = New FixedPage
