@@ -415,13 +415,13 @@ Public Class ReportDocument
     Public Sub DrawAutoWrapText(ByVal point As Point, ByVal text As String, ByVal size As Double, ByVal alignment As ReportHorizontalTextAlignment, ByVal color As Color, Optional ByVal font As String = "Arial", Optional ByVal bold As Boolean = False, Optional ByVal italic As Boolean = False, Optional ByVal underline As Boolean = False)
 
 
-        Dim l As New Collection
+        Dim paragraphs As New Collection
         Dim s As String
-        Dim altext() As String
+        Dim words() As String
         Dim t2 As String
         ' Each hard line break starts a new paragraph.
         For Each t2 In text.Split(vbCrLf)
-            l.Add(t2.Replace(vbCrLf, ""))
+            paragraphs.Add(t2.Replace(vbCrLf, ""))
         Next
 
         Dim ts As Size
@@ -434,7 +434,7 @@ Public Class ReportDocument
         Dim lineHeight As Double = ts.Height
 
         Dim j As Integer
-        For Each s In l
+        For Each s In paragraphs
             Me.CurrPage.currPoint.X = point.X
 
             ' A paragraph whose first line would not fit starts on a new page.
@@ -445,36 +445,36 @@ Public Class ReportDocument
 
             ' Trim also removes any line feed left at the start of a piece.
             s = s.Replace(vbCrLf, "").Trim
-            altext = s.Split(" ")
-            For j = 0 To altext.Length - 1
+            words = s.Split(" ")
+            For j = 0 To words.Length - 1
 
-                Dim word As String = altext(j).Trim
+                Dim word As String = words(j).Trim
 
                 ' Empty pieces come from repeated spaces. Each one still advances by one space
                 ' width, so the gap is kept.
                 If word <> "" Then
 
-                    Dim tw As Size
-                    tw = GetTextSize(word, size, font, bold)
+                    Dim wordSize As Size
+                    wordSize = GetTextSize(word, size, font, bold)
 
                     ' Wraps before a word when the word plus one space would pass the right edge.
                     ' A single word wider than the line is still drawn on a line of its own and
                     ' runs past the margin.
-                    If Me.CurrPage.currPoint.X + tw.Width + spaceWidth > PageBounds.Right Then
+                    If Me.CurrPage.currPoint.X + wordSize.Width + spaceWidth > PageBounds.Right Then
                         Me.CurrPage.currPoint.X = point.X
-                        Me.CurrPage.currPoint.Y += tw.Height
+                        Me.CurrPage.currPoint.Y += wordSize.Height
                         If Me.CurrPage.currPoint.Y >= PageBounds.Bottom Then
                             NewPage()
                             Me.CurrPage.currPoint.X = point.X
                         End If
                     End If
                     DrawText(Me.CurrPage.dc, New Point(Me.CurrPage.currPoint.X, Me.CurrPage.currPoint.Y), word, size, alignment, color, font, bold)
-                    Me.CurrPage.currPoint.X += tw.Width
-                    If j < altext.Length - 1 Then Me.CurrPage.currPoint.X += spaceWidth
+                    Me.CurrPage.currPoint.X += wordSize.Width
+                    If j < words.Length - 1 Then Me.CurrPage.currPoint.X += spaceWidth
                     ' If X has passed the edge after this word, the next word starts a new line.
-                    If Me.CurrPage.currPoint.X > PageBounds.Right And j < altext.Length - 1 Then
+                    If Me.CurrPage.currPoint.X > PageBounds.Right And j < words.Length - 1 Then
                         Me.CurrPage.currPoint.X = point.X
-                        Me.CurrPage.currPoint.Y += tw.Height
+                        Me.CurrPage.currPoint.Y += wordSize.Height
                         If Me.CurrPage.currPoint.Y >= PageBounds.Bottom Then
                             NewPage()
                             Me.CurrPage.currPoint.X = point.X
