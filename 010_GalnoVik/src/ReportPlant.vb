@@ -38,8 +38,8 @@ Public Class ReportPlant
     Friend Shared Sub reorderPlants(ByVal PlantCareItems As System.Collections.ObjectModel.Collection(Of ReportPlant), ByVal nameDisplay As LandscapeNameDisplayType)
 
         Dim plantCategories As New Collection
-        Dim plantLevelOnes As New Collection
-        Dim plantLevelTwos As New Collection
+        Dim plantNames As New Collection
+        Dim orderedPlants As New Collection
 
         For Each p As ReportPlant In PlantCareItems
 
@@ -53,9 +53,9 @@ Public Class ReportPlant
 
             Try
                 If nameDisplay = LandscapeNameDisplayType.Common Then
-                    plantLevelOnes.Add(p.CommonName & "", p.CommonName & "")
+                    plantNames.Add(p.CommonName & "", p.CommonName & "")
                 Else
-                    plantLevelOnes.Add(p.BotanicalName & "", p.BotanicalName & "")
+                    plantNames.Add(p.BotanicalName & "", p.BotanicalName & "")
                 End If
             Catch ex As Exception
             End Try
@@ -75,27 +75,27 @@ Public Class ReportPlant
 
 
         i = 0
-        Dim plantLevelOnesArray(plantLevelOnes.Count - 1) As String
-        For Each s In plantLevelOnes
-            plantLevelOnesArray(i) = s
+        Dim plantNamesArray(plantNames.Count - 1) As String
+        For Each s In plantNames
+            plantNamesArray(i) = s
             i += 1
         Next
-        Array.Sort(plantLevelOnesArray)
+        Array.Sort(plantNamesArray)
 
         ' The scan costs categories × names × plants comparisons. For example, 10 categories, 40
         ' names and 50 plants make 20,000 comparisons.
         For i = 0 To plantCategoriesArray.Length - 1
-            For j = 0 To plantLevelOnesArray.Length - 1
+            For j = 0 To plantNamesArray.Length - 1
                 For Each p As ReportPlant In PlantCareItems
-                    If StrComp(p.CategoryName, plantCategoriesArray(i), CompareMethod.Text) = 0 And ((nameDisplay = LandscapeNameDisplayType.Common And StrComp(p.CommonName, plantLevelOnesArray(j), CompareMethod.Text) = 0) Or (nameDisplay = LandscapeNameDisplayType.Botanical And StrComp(p.BotanicalName, plantLevelOnesArray(j), CompareMethod.Text) = 0)) Then
-                        plantLevelTwos.Add(p)
+                    If StrComp(p.CategoryName, plantCategoriesArray(i), CompareMethod.Text) = 0 And ((nameDisplay = LandscapeNameDisplayType.Common And StrComp(p.CommonName, plantNamesArray(j), CompareMethod.Text) = 0) Or (nameDisplay = LandscapeNameDisplayType.Botanical And StrComp(p.BotanicalName, plantNamesArray(j), CompareMethod.Text) = 0)) Then
+                        orderedPlants.Add(p)
                     End If
                 Next
             Next
         Next
 
         PlantCareItems.Clear()
-        For Each p As ReportPlant In plantLevelTwos
+        For Each p As ReportPlant In orderedPlants
             PlantCareItems.Add(p)
         Next
 
