@@ -107,13 +107,11 @@ Class ReportFunctions
     End Function
 
     Public Shared Function ConvDegreeToRadian(ByVal angle As Double) As Double
-        Dim _angle As Double = (angle * System.Math.PI) / 180.0
-        Return _angle
+        Return (angle * System.Math.PI) / 180.0
     End Function
 
     Public Shared Function ConvRadianToDegree(ByVal radian As Double) As Double
-        Dim _degree As Double = (radian / System.Math.PI) * 180
-        Return _degree
+        Return (radian / System.Math.PI) * 180
     End Function
 
     ' =====================================================================
@@ -157,8 +155,7 @@ Class ReportFunctions
         If italic Then fontStyle = FontStyles.Italic Else fontStyle = FontStyles.Normal
         If bold Then fontWeight = FontWeights.Bold Else fontWeight = FontWeights.Normal
 
-        Dim typeFace As New System.Windows.Media.Typeface(New System.Windows.Media.FontFamily(fontFamily), fontStyle, fontWeight, FontStretches.Normal)
-        Return typeFace
+        Return New System.Windows.Media.Typeface(New System.Windows.Media.FontFamily(fontFamily), fontStyle, fontWeight, FontStretches.Normal)
     End Function
 
     ' =====================================================================
