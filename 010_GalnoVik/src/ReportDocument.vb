@@ -673,7 +673,6 @@ Public Class ReportDocument
         If CompanyInformation.CompanyName <> "" Then s &= CompanyInformation.CompanyName & vbCrLf
         If CompanyInformation.Address <> "" Then s &= CompanyInformation.Address & vbCrLf
 
-        Dim r As Rect
         Dim ts As Size
 
         ' The line is written when any of city, state or zip is set, so missing parts leave bare
@@ -2524,8 +2523,6 @@ Public Class ReportDocument
     ''' draws the images into it.
     ''' </summary>
     Private Sub buildPDFReport()
-
-        Dim pdfDocument As New PdfSharp.Pdf.PdfDocument
 
         ' startXpsThread returns only after the XPS worker sets ReportCompleted or about 60
         ' seconds pass. The XPS file is written to FileName, or to a generated name under BasePath

@@ -119,7 +119,6 @@ Class ReportFunctions
     ' ---------------------------------------------------------------------
     Public Shared Sub DrawText(ByRef dc As DrawingContext, ByVal point As Point, ByVal text As String, ByVal size As Double, ByVal alignment As ReportHorizontalTextAlignment, ByVal color As Color, Optional ByVal font As String = "Arial", Optional ByVal bold As Boolean = False, Optional ByVal italic As Boolean = False, Optional ByVal underline As Boolean = False)
         Dim brush As New SolidColorBrush(color)
-        Dim transformGroup As New TransformGroup()
         Dim formattedText As New FormattedText(text, System.Globalization.CultureInfo.CurrentCulture, FlowDirection.LeftToRight, getTypeFaceFromFont(font, bold, italic), size, brush)
 
         If underline Then formattedText.SetTextDecorations(TextDecorations.Underline)

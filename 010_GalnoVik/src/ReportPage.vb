@@ -82,7 +82,6 @@ Friend Class ReportPage
     Public Sub DrawText(ByVal point As Point, ByVal text As String, ByVal size As Double, ByVal alignment As ReportHorizontalTextAlignment, ByVal color As Color, Optional ByVal font As String = "Arial", Optional ByVal bold As Boolean = False, Optional ByVal italic As Boolean = False, Optional ByVal underline As Boolean = False)
         Dim fText As FormattedText
         Dim brush As New SolidColorBrush
-        Dim rotate As New TransformGroup, rt As RotateTransform
 
         brush.Color = color
         fText = New FormattedText(text, Globalization.CultureInfo.CurrentCulture, FlowDirection.LeftToRight, _
