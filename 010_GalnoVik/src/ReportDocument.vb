@@ -2529,7 +2529,7 @@ Public Class ReportDocument
         ' when FileName is empty.
         startXpsThread()
 
-        ' xpsFileName is assigned only after the XPS worker has finished. Only waitForXPS and the
+        ' xpsFileName is assigned only after the XPS worker has finished. Only copyXpsFile and the
         ' converter use it.
         xpsFileName = BasePath & "\" & generateHandle() & ".xps"
 
@@ -2539,7 +2539,7 @@ Public Class ReportDocument
         ' starts, or the wait loop below would end at once.
         ReportCompleted = False
 
-        rThread = New Thread(AddressOf waitForXPS)
+        rThread = New Thread(AddressOf copyXpsFile)
         rThread.ApartmentState = ApartmentState.STA
         rThread.Start()
 
@@ -2615,7 +2615,7 @@ Public Class ReportDocument
 
     End Sub
 
-    Private Sub waitForXPS()
+    Private Sub copyXpsFile()
 
         Try
             ' Runs on its own thread. ReportCompleted is set only when the copy succeeds;
