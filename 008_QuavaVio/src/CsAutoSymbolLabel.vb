@@ -46,9 +46,9 @@ Public Class CsAutoSymbolLabel
     ''' exactly. If no name matches, the first font is selected.
     ''' </summary>
     Private Sub setFonts()
-        For Each mli As System.Windows.Media.FontFamily In System.Windows.Media.Fonts.SystemFontFamilies
-            cmbFont.Items.Add(mli.Source)
-            If mli.Source = csApp.Settings.ASLTextFont Then
+        For Each ff As System.Windows.Media.FontFamily In System.Windows.Media.Fonts.SystemFontFamilies
+            cmbFont.Items.Add(ff.Source)
+            If ff.Source = csApp.Settings.ASLTextFont Then
                 cmbFont.SelectedIndex = cmbFont.Items.Count - 1
             End If
         Next

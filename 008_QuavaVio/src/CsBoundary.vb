@@ -50,30 +50,30 @@ Public Class CsBoundary
     Public Sub Update()
         Dim dc As DrawingContext
         Dim pen As Pen
-        Dim bpcIns As Brush
-        Dim gpcp As New PathGeometry
-        Dim pgpcp As New PathFigure
-        Dim pfcp As New PathFigureCollection
-        Dim plspcp As New PolyLineSegment
-        Dim pcpcp As New PointCollection
+        Dim fillBrush As Brush
+        Dim geometry As New PathGeometry
+        Dim figure As New PathFigure
+        Dim figures As New PathFigureCollection
+        Dim segment As New PolyLineSegment
+        Dim figurePoints As New PointCollection
 
         dc = dv.RenderOpen
 
         ' Needs at least two points. The figure is closed back to the first point and filled in
         ' translucent yellow.
         If Points.Count > 1 Then
-            pgpcp.StartPoint = Points(0)
+            figure.StartPoint = Points(0)
             For p1 As Integer = 1 To Points.Count - 1
-                pcpcp.Add(Points(p1))
+                figurePoints.Add(Points(p1))
             Next
-            plspcp.Points = pcpcp
-            pgpcp.Segments.Add(plspcp)
-            pgpcp.IsClosed = True
-            pfcp.Add(pgpcp)
-            gpcp.Figures = pfcp
-            bpcIns = New SolidColorBrush(Color.FromArgb(50, 255, 255, 0))
+            segment.Points = figurePoints
+            figure.Segments.Add(segment)
+            figure.IsClosed = True
+            figures.Add(figure)
+            geometry.Figures = figures
+            fillBrush = New SolidColorBrush(Color.FromArgb(50, 255, 255, 0))
             pen = New Pen(Brushes.Black, 0.1)
-            dc.DrawGeometry(bpcIns, pen, gpcp)
+            dc.DrawGeometry(fillBrush, pen, geometry)
         End If
         dc.Close()
     End Sub

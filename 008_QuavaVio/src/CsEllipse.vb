@@ -390,10 +390,10 @@ Public Class CsEllipse
             Dim objName As String = br.ReadString
             Select Case objName
                 Case "CsPipe"
-                    Dim dleem As New CsPipe
-                    dleem.Load(br, rev)
-                    dleem.ParentEntity = Me
-                    DataObject = dleem
+                    Dim pipe As New CsPipe
+                    pipe.Load(br, rev)
+                    pipe.ParentEntity = Me
+                    DataObject = pipe
                 Case "CsDripTubing"
 
             End Select

@@ -43,7 +43,7 @@ Public Class CsHydraulicsForm
     Sub SetZones()
         'This function builds the list of zones on the current sheet
         Dim ent As CsEntity, bz As CsZone
-        Dim bcphs As New Collection, bcpls As New Collection
+        Dim zoneTubing As New Collection, singleLineTubing As New Collection
         zones = New Collection
         For Each ent In doc.Entities
             If ent.SheetNumber = doc.ActiveSheetNumber Then
@@ -130,10 +130,10 @@ Public Class CsHydraulicsForm
                                     If bdt.Type = CsDripTubingType.SingleLine Then
                                         ' Single-line tubing is only counted through the
                                         ' boundaries that contain it. Every other tubing type goes
-                                        ' to bcphs.
-                                        bcpls.Add(bdt)
+                                        ' to zoneTubing.
+                                        singleLineTubing.Add(bdt)
                                     Else
-                                        bcphs.Add(bdt)
+                                        zoneTubing.Add(bdt)
                                     End If
                                 End If
                             End If
@@ -143,7 +143,7 @@ Public Class CsHydraulicsForm
             'Get comb flow where area type drip; boundary-line type assign to a zone
             'IMPORTANT NOTE:  If area drip lines overlap, they're added to both zones
             Dim bo As CsDripTubing
-            For Each bo In bcphs
+            For Each bo In zoneTubing
                 Select Case bo.Type
                     Case CsDripTubingType.Area
                         Try
@@ -155,7 +155,7 @@ Public Class CsHydraulicsForm
                     ' its points. Exit For stops after the first matching point, so one tube is
                     ' counted at most once per boundary.
                     Case CsDripTubingType.Boundary
-                        For Each bdp As CsDripTubing In bcpls
+                        For Each bdp As CsDripTubing In singleLineTubing
                             For i = 0 To bdp.Points.Count - 1
                                 If pointInBoundaryline(bdp.Points(i), bo.Points, True, pipeConnectionDistance) = True Then 'assign to that zone
                                     Try
