@@ -8,10 +8,10 @@ Partial Public Class CsImageForm2
 
     Private gripIndex As Integer = -1
     ''' <summary>
-    ''' Holds a raw pixel count despite the name: 20000000 pixels is, for example, a 5000 by 4000
+    ''' A raw pixel count: 20000000 pixels is, for example, a 5000 by 4000
     ''' image.
     ''' </summary>
-    Private maxWarningMegaPixels = 20000000
+    Private maxWarningPixels = 20000000
     Private maxImageFiles As Integer = 100
 
     Private WithEvents canvas As New Controls.Canvas

@@ -60,9 +60,9 @@ Partial Public Class CsImageForm2
                 ' imageHold keeps a separate copy of the image as assigned, before later edits.
                 imageHold = pImage.Clone
 
-                ' Pixel count compared with maxWarningMegaPixels, e.g. 4000 x 3000 gives
+                ' Pixel count compared with maxWarningPixels, e.g. 4000 x 3000 gives
                 ' 12,000,000.
-                If pImage.PixelWidth * pImage.PixelHeight > maxWarningMegaPixels Then
+                If pImage.PixelWidth * pImage.PixelHeight > maxWarningPixels Then
                     panelWarning.Visible = True
                 Else : panelWarning.Visible = False
                 End If
