@@ -797,9 +797,9 @@ Public Class CsCurve
     Public Sub Import(ByRef doc As CsDocument, ByVal acEnt As WW.Cad.Model.Entities.DxfEntity, Optional skipPoints As Boolean = False)
         'Translate Draw to IXRORIO
         Me.Layer = acEnt.Layer.Name
-        GetCsColorFromDxfEntity(Me, DirectCast(acEnt, WW.Cad.Model.Entities.DxfEntity))
-        Me.LineStyle = convDxfLineStyle(DirectCast(acEnt, WW.Cad.Model.Entities.DxfEntity).LineType)
-        Me.LineThickness = convDxfLineThickness(doc, DirectCast(acEnt, WW.Cad.Model.Entities.DxfEntity).LineWeight)
+        GetCsColorFromDxfEntity(Me, acEnt)
+        Me.LineStyle = convDxfLineStyle(acEnt.LineType)
+        Me.LineThickness = convDxfLineThickness(doc, acEnt.LineWeight)
 
         ' With skipPoints, only layer and style are taken over.
         If skipPoints Then Exit Sub

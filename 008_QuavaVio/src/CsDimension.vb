@@ -2626,8 +2626,8 @@ Partial Public Class CsDimension
 
                         ' When the two chosen segments' lines do not meet, this returns
                         ' Nothing and the Else branch reports the segments as parallel.
-                        ip = lineIntersectionPointExt(myPolyline1.Points.Item(CInt(ip1)), myPolyline1.Points.Item(CInt(ip1 + 1)), _
-                                        myPolyline2.Points.Item(CInt(ip2)), myPolyline2.Points.Item(CInt(ip2 + 1)))
+                        ip = lineIntersectionPointExt(myPolyline1.Points.Item(ip1), myPolyline1.Points.Item(ip1 + 1), _
+                                        myPolyline2.Points.Item(ip2), myPolyline2.Points.Item(ip2 + 1))
 
                         'if there is an intersection find the four corners of 
                         'the intersections and create a point array 
@@ -2639,22 +2639,22 @@ Partial Public Class CsDimension
                             ' Each line's end nearer the vertex is stored first, so indexes 1
                             ' and 3 are the near ends and 2 and 4 the far ends, as the
                             ' extension logic in Update expects.
-                            If getDistance(Points.Item(0), myPolyline1.Points.Item(CInt(ip1))) < _
-                                    getDistance(Points.Item(0), myPolyline1.Points.Item(CInt(ip1 + 1))) Then
-                                Points.Add(myPolyline1.Points.Item(CInt(ip1)))
-                                Points.Add(myPolyline1.Points.Item(CInt(ip1 + 1)))
+                            If getDistance(Points.Item(0), myPolyline1.Points.Item(ip1)) < _
+                                    getDistance(Points.Item(0), myPolyline1.Points.Item(ip1 + 1)) Then
+                                Points.Add(myPolyline1.Points.Item(ip1))
+                                Points.Add(myPolyline1.Points.Item(ip1 + 1))
                             Else
-                                Points.Add(myPolyline1.Points.Item(CInt(ip1 + 1)))
-                                Points.Add(myPolyline1.Points.Item(CInt(ip1)))
+                                Points.Add(myPolyline1.Points.Item(ip1 + 1))
+                                Points.Add(myPolyline1.Points.Item(ip1))
                             End If
 
-                            If getDistance(Points.Item(0), myPolyline2.Points.Item(CInt(ip2))) < _
-                                    getDistance(Points.Item(0), myPolyline2.Points.Item(CInt(ip2 + 1))) Then
-                                Points.Add(myPolyline2.Points.Item(CInt(ip2)))
-                                Points.Add(myPolyline2.Points.Item(CInt(ip2 + 1)))
+                            If getDistance(Points.Item(0), myPolyline2.Points.Item(ip2)) < _
+                                    getDistance(Points.Item(0), myPolyline2.Points.Item(ip2 + 1)) Then
+                                Points.Add(myPolyline2.Points.Item(ip2))
+                                Points.Add(myPolyline2.Points.Item(ip2 + 1))
                             Else
-                                Points.Add(myPolyline2.Points.Item(CInt(ip2 + 1)))
-                                Points.Add(myPolyline2.Points.Item(CInt(ip2)))
+                                Points.Add(myPolyline2.Points.Item(ip2 + 1))
+                                Points.Add(myPolyline2.Points.Item(ip2))
                             End If
 
                             'add defining point

@@ -708,11 +708,11 @@ Public Class CsDoorWindow
                 If IsLeft Then
                     oP2 = getPointPolar(StartPoint, Width, angle + 45)
                     g.DrawLine(pn, CType(StartPoint.X, Single), CType(StartPoint.Y, Single), CType(oP2.X, Single), CType(oP2.Y, Single))
-                    g.DrawArc(pn, CType(StartPoint.X - Width, Single), CType(StartPoint.Y - Width, Single), CType(lDW, Single), CType(lDW, Single), CType(angle + 45, Single), CType(-45, Single))
+                    g.DrawArc(pn, CType(StartPoint.X - Width, Single), CType(StartPoint.Y - Width, Single), lDW, lDW, CType(angle + 45, Single), CType(-45, Single))
                 Else
                     oP2 = getPointPolar(StartPoint, Width, angle - 45)
                     g.DrawLine(pn, CType(StartPoint.X, Single), CType(StartPoint.Y, Single), CType(oP2.X, Single), CType(oP2.Y, Single))
-                    g.DrawArc(pn, CType(StartPoint.X - Width, Single), CType(StartPoint.Y - Width, Single), CType(lDW, Single), CType(lDW, Single), CType(angle - 45, Single), CType(45, Single))
+                    g.DrawArc(pn, CType(StartPoint.X - Width, Single), CType(StartPoint.Y - Width, Single), lDW, lDW, CType(angle - 45, Single), CType(45, Single))
                 End If
 
             Case CsDoorWindowStyle.DoorDouble
