@@ -192,7 +192,7 @@ Public Class CsImageArrayWindow
         ' Resizing happens before placement because the placement math reads each image's Width
         ' and Height. Index 0 sets Width and 1 sets Height, matching the combo's item order.
         For Each Img In jobEntities
-            If csApp.Settings.ImageArrayMaxSizeSide = 0 Then
+            If csApp.Settings.ImageArrayMaxSizeSide = ImageArrayMaxSizeSideType.Width Then
                 Img.Width = convFeetToUnits(csApp.Settings.ImageArrayMaxSize)
             Else
                 Img.Height = convFeetToUnits(csApp.Settings.ImageArrayMaxSize)
