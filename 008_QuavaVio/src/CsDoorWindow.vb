@@ -424,7 +424,7 @@ Public Class CsDoorWindow
         Dim lD As Double
         Dim thick As Double
         Dim ld1 As CsLayer
-        Dim wl As CsDocument = pline.Document
+        Dim doc As CsDocument = pline.Document
         Dim ptxt As Point
         Dim angletxt As Double
 
@@ -435,7 +435,7 @@ Public Class CsDoorWindow
         ' sheet shows master sheets, and its layer is visible. And binds tighter than Or, and VB's
         ' And and Or do not short-circuit. Both Sheets lookups therefore always run, so both sheet
         ' numbers must be valid.
-        If Not (pline.SheetNumber = wl.ActiveSheetNumber Or wl.Sheets.Item(pline.SheetNumber).IsMasterSheet And wl.Sheets.Item(wl.ActiveSheetNumber).ShowMasterSheet) Or Not wl.Layers.Item(pline.Layer).Visible Then Exit Sub
+        If Not (pline.SheetNumber = doc.ActiveSheetNumber Or doc.Sheets.Item(pline.SheetNumber).IsMasterSheet And doc.Sheets.Item(doc.ActiveSheetNumber).ShowMasterSheet) Or Not doc.Layers.Item(pline.Layer).Visible Then Exit Sub
         pen = New Pen
 
         'Retrieving Door/Window style layers
@@ -446,14 +446,14 @@ Public Class CsDoorWindow
                 Try
                     ld1 = Parent.ParentEntity.Document.Layers("Doors")
                 Catch ex As Exception
-                    wl.SetLayer("Doors", CsLayer.CsLayerType.DoorWindow)
+                    doc.SetLayer("Doors", CsLayer.CsLayerType.DoorWindow)
                     ld1 = Parent.ParentEntity.Document.Layers("Doors")
                 End Try
             Case CsDoorWindowType.Window
                 Try
                     ld1 = Parent.ParentEntity.Document.Layers("Windows")
                 Catch ex As Exception
-                    wl.SetLayer("Windows", CsLayer.CsLayerType.DoorWindow)
+                    doc.SetLayer("Windows", CsLayer.CsLayerType.DoorWindow)
                     ld1 = Parent.ParentEntity.Document.Layers("Windows")
                 End Try
         End Select
@@ -799,7 +799,7 @@ Public Class CsDoorWindow
         Dim p, p1, p2 As Point
         Dim angle As Double
         Dim lD As Double
-        Dim wl As CsDocument = pline.Document
+        Dim doc As CsDocument = pline.Document
         Dim ld1 As CsLayer
         Dim txtString As String
 
@@ -829,7 +829,7 @@ Public Class CsDoorWindow
 
         'defining line thickness
         If pline.LineThickness.Inherited Then
-            lThick = wl.Layers.Item(txtString).LineThickness
+            lThick = doc.Layers.Item(txtString).LineThickness
         Else
             lThick = Parent.LineThickness.Thickness
         End If
