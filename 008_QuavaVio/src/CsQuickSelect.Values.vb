@@ -9,119 +9,119 @@ Partial Public Class CsQuickSelect
     ''' scratch on each call.
     ''' </summary>
     Private Sub setDataObjectValues()
-        Dim asd As CsDocument = modMain.csApp.ActiveDocument
-        Dim asc As CsEntity
-        Dim sdfhj As Boolean
-        Dim asdnb As String
-        Dim asdnbcv As New Microsoft.VisualBasic.Collection
+        Dim doc As CsDocument = modMain.csApp.ActiveDocument
+        Dim ent As CsEntity
+        Dim typeMatched As Boolean
+        Dim entityType As String
+        Dim entityTypes As New Microsoft.VisualBasic.Collection
         Dim tp As CsDataObjectType
-        Dim asdnbcvxc As New Collection
+        Dim foundValues As New Collection
 
         OpenProgress()
 
         cmbValue.Items.Clear()
-        Dim asdGF As Integer
-        Dim asdg() As String
-        ' Properties not listed here leave asdnbcv empty, so no entity matches and the "No values
+        Dim i As Integer
+        Dim values() As String
+        ' Properties not listed here leave entityTypes empty, so no entity matches and the "No values
         ' were set." message appears.
         Select Case cmbProperties.SelectedItem
             Case "Sprinkler Manufacturer", "Sprinkler Category", "Nozzle", "Nozzle Body"
-                asdnbcv.Add("CsSymbolReference")
+                entityTypes.Add("CsSymbolReference")
                 tp = CsDataObjectType.CsSprinkler
             Case "Control Valve Manufacturer", "Control Valve Name"
-                asdnbcv.Add("CsSymbolReference")
+                entityTypes.Add("CsSymbolReference")
                 tp = CsDataObjectType.CsValve
             ' All three pipe kinds share CsPipe, so the per-property cases below also filter on
             ' the pipe's Type.
             Case "Mainline Pipe Category", "Mainline Pipe Name", "Lateral Pipe Category", "Lateral Pipe Name", "Sleeving Pipe Category", "Sleeving Pipe Name"
-                asdnbcv.Add("CsPolyline")
+                entityTypes.Add("CsPolyline")
                 tp = CsDataObjectType.CsPipe
             Case "Drip Tubing Manufacturer", "Drip Tubing Name"
-                asdnbcv.Add("CsPolyline")
+                entityTypes.Add("CsPolyline")
                 tp = CsDataObjectType.CsDripTubing
             Case "Backflow Device Manufacturer", "Backflow Device Name"
-                asdnbcv.Add("CsSymbolReference")
+                entityTypes.Add("CsSymbolReference")
                 tp = CsDataObjectType.CsBackflow
             Case "Filter Manufacturer", "Filter Name"
-                asdnbcv.Add("CsSymbolReference")
+                entityTypes.Add("CsSymbolReference")
                 tp = CsDataObjectType.CsFilter
             ' Plants can be either symbols or polylines, so both entity types are accepted.
             Case "Plant Category", "Plant Size"
-                asdnbcv.Add("CsSymbolReference")
-                asdnbcv.Add("CsPolyline")
+                entityTypes.Add("CsSymbolReference")
+                entityTypes.Add("CsPolyline")
                 tp = CsDataObjectType.CsPlant
         End Select
 
 
-        For Each asc In asd.Entities
-            asdGF = asdGF + 1
+        For Each ent In doc.Entities
+            i = i + 1
             ' Entities on other sheets, hidden layers or locked layers are never offered as
             ' values.
-            If asc.SheetNumber = asd.ActiveSheetNumber And asd.Layers(asc.Layer).Visible = True And asd.Layers(asc.Layer).Locked = False Then
-                sdfhj = False
+            If ent.SheetNumber = doc.ActiveSheetNumber And doc.Layers(ent.Layer).Visible = True And doc.Layers(ent.Layer).Locked = False Then
+                typeMatched = False
                 ' The entity type is matched by name against the list built above. A single match
                 ' is enough.
-                For Each asdnb In asdnbcv
-                    If asc.EntityType = asdnb Then sdfhj = True
+                For Each entityType In entityTypes
+                    If ent.EntityType = entityType Then typeMatched = True
                 Next
 
-                If sdfhj = True Then
-                    If asc.DataObject IsNot Nothing Then
-                        If asc.DataObject.ObjectType = tp Then ' The added entity contains a data object of the correct type
+                If typeMatched = True Then
+                    If ent.DataObject IsNot Nothing Then
+                        If ent.DataObject.ObjectType = tp Then ' The added entity contains a data object of the correct type
 
                             Select Case cmbProperties.SelectedItem
                                 Case "Sprinkler Manufacturer"
-                                    With CType(asc.DataObject, CsSprinkler)
+                                    With CType(ent.DataObject, CsSprinkler)
                                         Try
                                             ' The value is also used as the Collection key. A
                                             ' second Add with the same key throws, and the empty
                                             ' Catch swallows it, so each value is kept once.
                                             ' Collection keys ignore case, so "ABC" and "abc"
                                             ' collapse into whichever was met first.
-                                            asdnbcvxc.Add(.ManufacturerName, .ManufacturerName)
+                                            foundValues.Add(.ManufacturerName, .ManufacturerName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Sprinkler Category"
-                                    With CType(asc.DataObject, CsSprinkler)
+                                    With CType(ent.DataObject, CsSprinkler)
                                         Try
-                                            asdnbcvxc.Add(.TypeName, .TypeName)
+                                            foundValues.Add(.TypeName, .TypeName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Nozzle"
-                                    With CType(asc.DataObject, CsSprinkler)
+                                    With CType(ent.DataObject, CsSprinkler)
                                         Try
-                                            asdnbcvxc.Add(.Description, .Description)
+                                            foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
 
                                 Case "Nozzle Body"
-                                    With CType(asc.DataObject, CsSprinkler)
+                                    With CType(ent.DataObject, CsSprinkler)
                                         Try
                                             ' If NozzleBody is Nothing, the exception is swallowed
                                             ' by the same Catch and that entity adds nothing.
-                                            asdnbcvxc.Add(.NozzleBody.Description, .NozzleBody.Description)
+                                            foundValues.Add(.NozzleBody.Description, .NozzleBody.Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Control Valve Manufacturer"
-                                    With CType(asc.DataObject, CsValve)
+                                    With CType(ent.DataObject, CsValve)
                                         Try
-                                            asdnbcvxc.Add(.ManufacturerName, .ManufacturerName)
+                                            foundValues.Add(.ManufacturerName, .ManufacturerName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Control Valve Name"
-                                    With CType(asc.DataObject, CsValve)
+                                    With CType(ent.DataObject, CsValve)
                                         Try
-                                            asdnbcvxc.Add(.Description, .Description)
+                                            foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
@@ -129,115 +129,115 @@ Partial Public Class CsQuickSelect
                                 ' Only mainline pipes contribute here. Lateral and sleeving pipes
                                 ' with the same category are ignored.
                                 Case "Mainline Pipe Category"
-                                    With CType(asc.DataObject, CsPipe)
+                                    With CType(ent.DataObject, CsPipe)
                                         Try
-                                            If .Type = CsPipeType.Mainline Then asdnbcvxc.Add(.CategoryName, .CategoryName)
+                                            If .Type = CsPipeType.Mainline Then foundValues.Add(.CategoryName, .CategoryName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Mainline Pipe Name"
-                                    With CType(asc.DataObject, CsPipe)
+                                    With CType(ent.DataObject, CsPipe)
                                         Try
-                                            If .Type = CsPipeType.Mainline Then asdnbcvxc.Add(.Description, .Description)
+                                            If .Type = CsPipeType.Mainline Then foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Lateral Pipe Category"
-                                    With CType(asc.DataObject, CsPipe)
+                                    With CType(ent.DataObject, CsPipe)
                                         Try
-                                            If .Type = CsPipeType.Lateral Then asdnbcvxc.Add(.CategoryName, .CategoryName)
+                                            If .Type = CsPipeType.Lateral Then foundValues.Add(.CategoryName, .CategoryName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Lateral Pipe Name"
-                                    With CType(asc.DataObject, CsPipe)
+                                    With CType(ent.DataObject, CsPipe)
                                         Try
-                                            If .Type = CsPipeType.Lateral Then asdnbcvxc.Add(.Description, .Description)
+                                            If .Type = CsPipeType.Lateral Then foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Sleeving Pipe Category"
-                                    With CType(asc.DataObject, CsPipe)
+                                    With CType(ent.DataObject, CsPipe)
                                         Try
-                                            If .Type = CsPipeType.Sleeving Then asdnbcvxc.Add(.CategoryName, .CategoryName)
+                                            If .Type = CsPipeType.Sleeving Then foundValues.Add(.CategoryName, .CategoryName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Sleeving Pipe Name"
-                                    With CType(asc.DataObject, CsPipe)
+                                    With CType(ent.DataObject, CsPipe)
                                         Try
-                                            If .Type = CsPipeType.Sleeving Then asdnbcvxc.Add(.Description, .Description)
+                                            If .Type = CsPipeType.Sleeving Then foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Drip Tubing Manufacturer"
-                                    With CType(asc.DataObject, CsDripTubing)
+                                    With CType(ent.DataObject, CsDripTubing)
                                         Try
-                                            asdnbcvxc.Add(.CategoryName, .CategoryName)
+                                            foundValues.Add(.CategoryName, .CategoryName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Drip Tubing Name"
-                                    With CType(asc.DataObject, CsDripTubing)
+                                    With CType(ent.DataObject, CsDripTubing)
                                         Try
-                                            asdnbcvxc.Add(.Description, .Description)
+                                            foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Backflow Device Manufacturer"
-                                    With CType(asc.DataObject, CsBackflow)
+                                    With CType(ent.DataObject, CsBackflow)
                                         Try
-                                            asdnbcvxc.Add(.ManufacturerName, .ManufacturerName)
+                                            foundValues.Add(.ManufacturerName, .ManufacturerName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Backflow Device Name"
-                                    With CType(asc.DataObject, CsBackflow)
+                                    With CType(ent.DataObject, CsBackflow)
                                         Try
-                                            asdnbcvxc.Add(.Description, .Description)
+                                            foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Filter Manufacturer"
-                                    With CType(asc.DataObject, CsFilter)
+                                    With CType(ent.DataObject, CsFilter)
                                         Try
-                                            asdnbcvxc.Add(.ManufacturerName, .ManufacturerName)
+                                            foundValues.Add(.ManufacturerName, .ManufacturerName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Filter Name"
-                                    With CType(asc.DataObject, CsFilter)
+                                    With CType(ent.DataObject, CsFilter)
                                         Try
-                                            asdnbcvxc.Add(.Description, .Description)
+                                            foundValues.Add(.Description, .Description)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Plant Category"
-                                    With CType(asc.DataObject, CsPlant)
+                                    With CType(ent.DataObject, CsPlant)
                                         Try
-                                            asdnbcvxc.Add(.PlantCategoryName, .PlantCategoryName)
+                                            foundValues.Add(.PlantCategoryName, .PlantCategoryName)
                                         Catch ex As Exception
 
                                         End Try
                                     End With
                                 Case "Plant Size"
-                                    With CType(asc.DataObject, CsPlant)
+                                    With CType(ent.DataObject, CsPlant)
                                         Try
                                             ' If CurrentPlantSize is Nothing, the entity is
                                             ' skipped by the Catch.
-                                            asdnbcvxc.Add(.CurrentPlantSize.Name, .CurrentPlantSize.Name)
+                                            foundValues.Add(.CurrentPlantSize.Name, .CurrentPlantSize.Name)
                                         Catch ex As Exception
 
                                         End Try
@@ -256,17 +256,17 @@ Partial Public Class CsQuickSelect
         CloseProgress()
 
         ' With no values, Count - 1 is -1, which gives an empty array. Both loops then do nothing.
-        ReDim asdg(asdnbcvxc.Count - 1)
-        For asdGF = 0 To asdnbcvxc.Count - 1
+        ReDim values(foundValues.Count - 1)
+        For i = 0 To foundValues.Count - 1
             ' Collection items are 1-based, so the array index is offset by one.
-            asdg(asdGF) = CStr(asdnbcvxc.Item(asdGF + 1))
+            values(i) = CStr(foundValues.Item(i + 1))
         Next
         ' Sorting is alphabetical on the string values. Numeric-looking sizes sort as text, so
         ' "10" comes before "2".
-        Array.Sort(asdg)
+        Array.Sort(values)
 
-        For asdGF = 0 To asdg.Length - 1
-            cmbValue.Items.Add(asdg(asdGF))
+        For i = 0 To values.Length - 1
+            cmbValue.Items.Add(values(i))
         Next
 
         ' When the list is non-empty, the first value is preselected so a selection can be applied
@@ -329,15 +329,15 @@ Partial Public Class CsQuickSelect
             valueColor.Color.G = 0
             valueColor.Color.B = 0
         Else
-            Dim asd() As String
+            Dim rgb() As String
             ' Tag is expected as "R,G,B", for example "255,128,0". CByte throws if a part is
             ' missing, is not numeric, or is outside 0-255.
-            asd = CStr(sender.Tag).Split(CChar(","))
+            rgb = CStr(sender.Tag).Split(CChar(","))
             ' Choosing an explicit colour always clears the inherited flag.
             valueColor.Inherited = False
-            valueColor.Color.R = CByte(asd(0))
-            valueColor.Color.G = CByte(asd(1))
-            valueColor.Color.B = CByte(asd(2))
+            valueColor.Color.R = CByte(rgb(0))
+            valueColor.Color.G = CByte(rgb(1))
+            valueColor.Color.B = CByte(rgb(2))
         End If
         ' Refresh the colour indicator after both branches so it matches valueColor.
         updateActiveColorControl()
@@ -345,12 +345,12 @@ Partial Public Class CsQuickSelect
 
     Private Sub tsColorCustom_Click(sender As System.Object, e As System.EventArgs) Handles tsColorCustom.Click
         ' The current colour is passed in as the dialog's starting value.
-        Dim asd As Object = GetColorFromDialog(valueColor.Color) 'This can either be a Windows.Color object or a System.Color object
+        Dim chosenColor As Object = GetColorFromDialog(valueColor.Color) 'This can either be a Windows.Color object or a System.Color object
         ' A Nothing result leaves valueColor and the indicator unchanged.
-        If asd IsNot Nothing Then
-            If asd.GetType().Name = "Color" Then
+        If chosenColor IsNot Nothing Then
+            If chosenColor.GetType().Name = "Color" Then
                 valueColor.Inherited = False
-                valueColor.Color = CType(asd, System.Windows.Media.Color)
+                valueColor.Color = CType(chosenColor, System.Windows.Media.Color)
                 updateActiveColorControl()
             End If
         End If
