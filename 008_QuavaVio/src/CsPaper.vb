@@ -146,23 +146,23 @@ Public Class CsPaper
 
     Public ReadOnly Property BorderBounds() As Rect
         Get
-            Dim BorderbBounds As Rect
-            BorderbBounds.X = 0
-            BorderbBounds.Y = 0
+            Dim borderRect As Rect
+            borderRect.X = 0
+            borderRect.Y = 0
             ' Rect rejects a negative width, so margins wider than the page, e.g. 8.5 wide with
             ' margin 5, fall back to 0 instead of throwing.
             Try
-                BorderbBounds.Width = DrawingWidth - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
+                borderRect.Width = DrawingWidth - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
             Catch ex As Exception
-                BorderbBounds.Width = 0
+                borderRect.Width = 0
             End Try
             Try
-                BorderbBounds.Height = DrawingHeight - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
+                borderRect.Height = DrawingHeight - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
             Catch ex As Exception
-                BorderbBounds.Height = 0
+                borderRect.Height = 0
             End Try
 
-            Return BorderbBounds
+            Return borderRect
         End Get
     End Property
 
@@ -188,8 +188,8 @@ Public Class CsPaper
 
     Public Sub Update()
         'This updates paper size, location and border
-        Dim rickRect = New Rect
-        Dim ribsRect = New Rect
+        Dim paperRect = New Rect
+        Dim borderRect = New Rect
 
         Dim dc As DrawingContext = dv.RenderOpen 'This is the paper
         Dim bdc As DrawingContext = bdv.RenderOpen 'This is the border
@@ -198,12 +198,12 @@ Public Class CsPaper
         If Me.Visible = True Then
 
             'Figures out location and size of paper
-            rickRect.X = -((PaperScaleUnits / PaperScaleOutput) * BorderMargin)
-            rickRect.Y = rickRect.X
-            rickRect.Width = DrawingWidth
-            rickRect.Height = DrawingHeight
+            paperRect.X = -((PaperScaleUnits / PaperScaleOutput) * BorderMargin)
+            paperRect.Y = paperRect.X
+            paperRect.Width = DrawingWidth
+            paperRect.Height = DrawingHeight
 
-            dc.DrawRectangle(Brushes.White, Nothing, rickRect)
+            dc.DrawRectangle(Brushes.White, Nothing, paperRect)
 
             Dim scaledBorderThickness As Double
 
@@ -219,20 +219,20 @@ Public Class CsPaper
 
             End If
 
-            ribsRect.X = 0
-            ribsRect.Y = 0
+            borderRect.X = 0
+            borderRect.Y = 0
             Try
-                ribsRect.Width = DrawingWidth - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
+                borderRect.Width = DrawingWidth - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
             Catch ex As Exception
-                ribsRect.Width = 0
+                borderRect.Width = 0
             End Try
             Try
-                ribsRect.Height = DrawingHeight - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
+                borderRect.Height = DrawingHeight - (((PaperScaleUnits / PaperScaleOutput) * BorderMargin) * 2)
             Catch ex As Exception
-                ribsRect.Height = 0
+                borderRect.Height = 0
             End Try
 
-            bdc.DrawRectangle(Nothing, New Pen(Brushes.Black, scaledBorderThickness), ribsRect)
+            bdc.DrawRectangle(Nothing, New Pen(Brushes.Black, scaledBorderThickness), borderRect)
 
         End If
 
