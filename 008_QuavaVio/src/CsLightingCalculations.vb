@@ -206,28 +206,28 @@ Public Class CsLightingCalculations
 
         With csApp.ActiveDocument
 
-            For Each doh In .Entities
+            For Each ent In .Entities
                 ' Only entities on the active sheet that have a data object are considered. Symbol
                 ' references become fixtures or transformers, and polylines and arcs count only
                 ' when they carry lighting wire. Everything is keyed by entity handle.
-                If doh.SheetNumber = doc.ActiveSheetNumber And doh.DataObject IsNot Nothing Then
-                    Select Case doh.EntityType
+                If ent.SheetNumber = doc.ActiveSheetNumber And ent.DataObject IsNot Nothing Then
+                    Select Case ent.EntityType
                         Case "CsSymbolReference"
-                            Select Case doh.DataObject.ObjectType
+                            Select Case ent.DataObject.ObjectType
                                 Case CsDataObjectType.CsFixture
-                                    allFixtures.Add(doh.DataObject, doh.Handle)
+                                    allFixtures.Add(ent.DataObject, ent.Handle)
                                 Case CsDataObjectType.CsTransformer
-                                    allTransformers.Add(doh.DataObject, doh.Handle)
+                                    allTransformers.Add(ent.DataObject, ent.Handle)
                             End Select
                         Case "CsPolyline"
-                            If doh.DataObject.ObjectType = CsDataObjectType.CsWire Then
-                                Dim currentWire As CsWire = doh.DataObject
-                                If currentWire.Type = CsWireType.Lighting Then allWire.Add(currentWire, doh.Handle)
+                            If ent.DataObject.ObjectType = CsDataObjectType.CsWire Then
+                                Dim currentWire As CsWire = ent.DataObject
+                                If currentWire.Type = CsWireType.Lighting Then allWire.Add(currentWire, ent.Handle)
                             End If
                         Case "CsArc"
-                            If doh.DataObject.ObjectType = CsDataObjectType.CsWire Then
-                                Dim currentWire As CsWire = doh.DataObject
-                                If currentWire.Type = CsWireType.Lighting Then allWire.Add(currentWire, doh.Handle)
+                            If ent.DataObject.ObjectType = CsDataObjectType.CsWire Then
+                                Dim currentWire As CsWire = ent.DataObject
+                                If currentWire.Type = CsWireType.Lighting Then allWire.Add(currentWire, ent.Handle)
                             End If
 
                     End Select

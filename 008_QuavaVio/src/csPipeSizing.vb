@@ -916,10 +916,10 @@ Public Class CsPipeSizing
                     End If
                 End If
                 Try
-                    Dim see As CsEntity = doc.Entities(p.Handle)
-                    Dim pipe As CsPipe = see.DataObject
+                    Dim pipeEntity As CsEntity = doc.Entities(p.Handle)
+                    Dim pipe As CsPipe = pipeEntity.DataObject
                     up = New CsUndoPipeSizingRecord
-                    up.Entity = see
+                    up.Entity = pipeEntity
                     ' The pipe is cloned before SetPipeFromRcPipe changes it, so undo can restore
                     ' the prior state. A handle with no entity throws, and that pipe is skipped.
                     up.Pipe = pipe.Clone
@@ -927,14 +927,14 @@ Public Class CsPipeSizing
                     SetPipeFromRcPipe(pipe, p)
                     pipe.ShowLabel = showLabel
                     doc.SetLayer(pipe.LayerName, CsLayer.CsLayerType.PipeLateral)
-                    see.Layer = pipe.LayerName
+                    pipeEntity.Layer = pipe.LayerName
                     ' Index 0 is left for mainline.
                     If csApp.Settings.AutoColorPipe Then pipe.Color = csApp.Settings(autoColorIndex)
                     ' The entity colour is always set from the pipe colour, whether or not auto
                     ' colouring changed it.
-                    See.Color.Inherited = False
-                    See.Color.Color = pipe.Color
-                    See.Update(CsUpdateType.Redraw)
+                    pipeEntity.Color.Inherited = False
+                    pipeEntity.Color.Color = pipe.Color
+                    pipeEntity.Update(CsUpdateType.Redraw)
                 Catch ex As Exception
                 End Try
 
@@ -987,21 +987,21 @@ Public Class CsPipeSizing
                 End If
 
                 Try
-                    Dim see As CsEntity = doc.Entities(p.Handle)
-                    Dim pipe As CsPipe = see.DataObject
+                    Dim pipeEntity As CsEntity = doc.Entities(p.Handle)
+                    Dim pipe As CsPipe = pipeEntity.DataObject
                     up = New CsUndoPipeSizingRecord
-                    up.Entity = see
+                    up.Entity = pipeEntity
                     up.Pipe = pipe.Clone
                     undo.UndoRecords.Add(up)
                     SetPipeFromRcPipe(pipe, p)
                     pipe.ShowLabel = showLabel
                     doc.SetLayer(pipe.LayerName, CsLayer.CsLayerType.PipeMainline)
-                    see.Layer = pipe.LayerName
+                    pipeEntity.Layer = pipe.LayerName
                     ' Mainline always uses colour index 0, while laterals use 1 to 9.
                     If csApp.Settings.AutoColorPipe Then pipe.Color = csApp.Settings(0)
-                    See.Color.Inherited = False
-                    See.Color.Color = pipe.Color
-                    See.Update(CsUpdateType.Redraw)
+                    pipeEntity.Color.Inherited = False
+                    pipeEntity.Color.Color = pipe.Color
+                    pipeEntity.Update(CsUpdateType.Redraw)
                 Catch ex As Exception
                 End Try
             Next
