@@ -17,7 +17,6 @@ Public Class CsPipeBreak
     ''' </summary>
     Private pipeConnectionDistance As Double = GetPipeConnectionDistance()
 
-    '9/13/17 - TFS 16801 - see also TFS 9303
     Public Function evaluateNetwork(ByVal Type As CsPipeType) As Collection
 
         Dim surfaceConections As Collection
@@ -310,7 +309,7 @@ Public Class CsPipeBreak
         'get document symbols and pipes
         GetDocumentIrrigation(True)
 
-        '5/17/21 - New Ability to break pipes in the main actions only - TFS 15550
+        '5/17/21 - New Ability to break pipes in the main actions only
         'use only mainline pipe
         pipeList = New Collection
         For Each pipe As CsPipe In allPipe
@@ -533,7 +532,7 @@ Public Class CsPipeBreak
         'get document symbols and pipes
         GetDocumentIrrigation(True)
 
-        '5/17/21 - New Ability to break pipes in the main actions only - TFS 15550
+        '5/17/21 - New Ability to break pipes in the main actions only
         'use only lateral pipes
         Dim PipeList = New Collection
         For Each pipe As CsPipe In allPipe
@@ -870,7 +869,6 @@ Public Class CsPipeBreak
 
     End Sub
 
-    '10/3/20 TFS 14763
     'it needs to get the pipe hops for this as when you are creating detail, it may not be a detail level list
     Private Function GetDocumentIrrigation(ByVal GetPipeHops As Boolean)
         ' Appends the irrigation objects on the active sheet to allSymbols, allPipe and allTubing.
@@ -913,7 +911,6 @@ Public Class CsPipeBreak
                             End Select
                         End If
                     Case "CsArc"
-                        '10/3/20 TFS 14763
                         If GetPipeHops Then
                             Dim arc As CsArc
                             arc = myEntity
