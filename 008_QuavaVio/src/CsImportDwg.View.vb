@@ -76,7 +76,6 @@ Partial Public Class CsImportDwg
 
     Dim row As DataGridViewRow
     Dim imageCell As DataGridViewImageCell
-    Dim checkCell As DataGridViewCheckBoxCell
     Dim cell As DataGridViewTextBoxCell
 
     settingLayers = True

@@ -222,10 +222,6 @@ Public Class CsLayerManager
 
         Dim docLayer As CsLayer
         Dim row As DataGridViewRow
-        Dim cell As DataGridViewTextBoxCell
-        Dim layerName As String
-        Dim result As MsgBoxResult
-        Dim oldname As String
 
         row = dgMain.Rows(e.RowIndex)
         docLayer = doc.Layers.Item(CStr(row.Tag))
@@ -286,7 +282,6 @@ Public Class CsLayerManager
         Dim Row2 As DataGridViewRow
         Dim imgCell As DataGridViewImageCell
         Dim stringCell As DataGridViewTextBoxCell
-        Dim comboCell As DataGridViewComboBoxCell
         Dim layer As CsLayer
         Dim entity As CsEntity
         Dim b As Bitmap
@@ -440,11 +435,8 @@ Public Class CsLayerManager
                                       Handles dgMain.CellValidating
 
         Dim row As DataGridViewRow = dgMain.Rows(e.RowIndex)
-        Dim imgCell As DataGridViewImageCell
         Dim strCell As DataGridViewTextBoxCell
-        Dim comboCell As DataGridViewComboBoxCell
         Dim layer As CsLayer = doc.Layers.Item(CStr(row.Tag))
-        Dim entity As CsEntity
 
         Select Case e.ColumnIndex
 
@@ -538,13 +530,9 @@ Public Class CsLayerManager
 
             Dim row As DataGridViewRow = dgMain.Rows(e.RowIndex)
             Dim layer As CsLayer = doc.Layers.Item(CStr(row.Tag))
-            Dim imgCell As DataGridViewImageCell
             Dim strCell As DataGridViewTextBoxCell
-            Dim comboCell As DataGridViewComboBoxCell
-            Dim entity As CsEntity
             Dim layersCollection As Microsoft.VisualBasic.Collection
             Dim loadLayer As CsLayer
-            Dim newName As String
 
             Select Case e.ColumnIndex
 

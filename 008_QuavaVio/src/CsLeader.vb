@@ -1615,14 +1615,10 @@ Public Class CsLeader
         Dim TextEnt As DxfMText
         Dim precontourEnt As DxfLwPolyline
         Dim leaderLineEnt As DxfLwPolyline
-        Dim arrowEnt As DxfLwPolyline
         Dim FilledArrowEnt As DxfHatch
         Dim FilledArrowBoundary As New DxfHatch.BoundaryPath
-        Dim vertex As DxfLwPolyline.Vertex
-        Dim tPoint2D As Point2D
         ' Each font, bold and italic combination gets its own DXF text style name.
         Dim textstyleName As String = Font & "-" & Bold & "-" & Italic
-        Dim textAngle As Double 'nowhere stored in CS
         Dim offset As Double = TextSize / 4 'offset for the horizantal offset of the text
 
         '-----------------------------------------------------------------------------------

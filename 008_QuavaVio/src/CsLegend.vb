@@ -101,7 +101,6 @@ Public Class CsLegend
     ''' </summary>
     Public Sub Calculate(ByVal forcePricing As Boolean, Optional progressMinPercent As Integer = 0, Optional progressMaxPercent As Integer = 100)
 
-        Dim i As Integer
         Dim lay As CsLayer
 
         '  获取图层信息
@@ -177,7 +176,6 @@ Public Class CsLegend
     Private Sub CalculateIrrigation(Optional progressMinPercent As Integer = 0, Optional progressMaxPercent As Integer = 100)
 
         Dim i As Integer
-        Dim intTemp As Double
 
         Dim spr As CsSprinkler
         Dim ws As CsWaterSource
@@ -216,7 +214,6 @@ Public Class CsLegend
         Dim lEndPoint As System.Windows.Point
 
         Dim lPoint As System.Windows.Point
-        Dim tPoint As System.Windows.Point
 
         Dim sym As CsSymbolReference
         Dim i1 As Integer
@@ -401,7 +398,6 @@ Public Class CsLegend
         DrawRectangle(New Windows.Rect(Point.X, y - m, lineWidth, m), GridColor, HeaderBackColor)
 
         'draw headers 
-        Dim x As Double
         Dim yTemp As Double
         yTemp = y
         colRight = Point.X
@@ -1356,7 +1352,6 @@ Public Class CsLegend
     ''' </summary>
     Private Sub CalculateLandscape(Optional progressMinPercent As Integer = 0, Optional progressMaxPercent As Integer = 100)
 
-        Dim i As Integer
 
         Dim p As CsPlant
         Dim a As CsAccessory
@@ -1386,9 +1381,6 @@ Public Class CsLegend
         Dim sectionTextSize As Double = TextSize
         Dim sectionRowHeight As Double = TextSize * 1.5
         Dim gridMargin As Double = TextSize * 0.05
-        Dim lPen As System.Windows.Media.Pen
-        Dim lStartPoint As System.Windows.Point
-        Dim lEndPoint As System.Windows.Point
         Dim lPoint As System.Windows.Point
         Dim sym As CsSymbolReference
         Dim i1 As Integer
@@ -1496,7 +1488,6 @@ Public Class CsLegend
         DrawRectangle(New Windows.Rect(Point.X, y - h, lineWidth, h), GridColor, HeaderBackColor)
 
         'draw headers 
-        Dim x As Double
         Dim yTemp As Double
         yTemp = y
         colRight = Point.X
@@ -1911,10 +1902,8 @@ Public Class CsLegend
     ''' </summary>
     Private Sub CalculateLighting(Optional progressMinPercent As Integer = 0, Optional progressMaxPercent As Integer = 100)
 
-        Dim i As Integer
 
         Dim f As CsFixture
-        Dim t As CsTransformer
         Dim a As CsAccessory
         Dim w As CsWire
 
@@ -1922,7 +1911,6 @@ Public Class CsLegend
         Dim maxSymbolWidth As Double
         Dim maxDescWidth As Double
         Dim maxPartNumberWidth As Double
-        Dim currWidth As Double
 
         Dim h As Double = TextSize * 1.5
         Dim hm As Double = h / 2.0
@@ -1934,11 +1922,9 @@ Public Class CsLegend
         Dim sz As System.Windows.Size
 
         Dim grid As New CsLineThickness
-        Dim r As Double
         Dim sectionTextSize As Double = TextSize
         Dim sectionRowHeight As Double = TextSize * 1.5
         Dim gridMargin As Double = TextSize * 0.05
-        Dim lPen As Windows.Media.Pen
         Dim lStartPoint As System.Windows.Point
         Dim lEndPoint As System.Windows.Point
         Dim lPoint As System.Windows.Point
@@ -2030,7 +2016,6 @@ Public Class CsLegend
         DrawRectangle(New Windows.Rect(Point.X, y - h, lineWidth, h), GridColor, HeaderBackColor)
 
         'draw headers 
-        Dim x As Double
         Dim yTemp As Double
         yTemp = y
         colRight = Point.X
@@ -2423,7 +2408,6 @@ Public Class CsLegend
     ''' </summary>
     Private Sub CalculateDrainage(Optional progressMinPercent As Integer = 0, Optional progressMaxPercent As Integer = 100)
 
-        Dim i As Integer
 
         Dim d As CsDrainageEquipment
         Dim a As CsAccessory
@@ -2447,7 +2431,6 @@ Public Class CsLegend
         Dim lineWidth As Double
         Dim sz As System.Windows.Size
 
-        Dim r As Double
         Dim sectionTextSize As Double = TextSize
         Dim sectionRowHeight As Double = TextSize * 1.5
         Dim gridMargin As Double = TextSize * 0.05
@@ -2541,7 +2524,6 @@ Public Class CsLegend
         DrawRectangle(New Windows.Rect(Point.X, y - h, lineWidth, h), GridColor, HeaderBackColor)
 
         'draw headers 
-        Dim x As Double
         Dim yTemp As Double
         yTemp = y
         colRight = Point.X
@@ -2935,7 +2917,6 @@ Public Class CsLegend
     ''' </summary>
     Private Sub CalculateGeneral(Optional progressMinPercent As Integer = 0, Optional progressMaxPercent As Integer = 100)
 
-        Dim i As Integer
 
         Dim l As CsLayerItem
 
@@ -2960,7 +2941,6 @@ Public Class CsLegend
         Dim lStartPoint As System.Windows.Point
         Dim lEndPoint As System.Windows.Point
         Dim lPoint As System.Windows.Point
-        Dim sym As CsSymbolReference
         Dim i1 As Integer
         Dim i2 As Integer
         Dim progMinPercent As Integer = progressMinPercent
@@ -3019,7 +2999,6 @@ Public Class CsLegend
         DrawRectangle(New Windows.Rect(Point.X, y - h, lineWidth, h), GridColor, HeaderBackColor)
 
         'draw headers 
-        Dim x As Double
         Dim yTemp As Double
         yTemp = y
         colRight = Point.X

@@ -13,7 +13,6 @@ Partial Public Class CsMaterialEstimateForm
         'Create a new report document
         Dim reportDoc As New GalnoVik.ReportDocument()
 
-        Dim strCurrentFile As String
 
         'Create a recordset
         Dim runTimeRecordSet As New ADODB.Recordset

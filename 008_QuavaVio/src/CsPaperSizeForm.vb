@@ -91,7 +91,6 @@ Public Class CsPaperSizeForm
         Dim tempPaperSizes As Collection = New Collection
         Dim sortArray() As String
         Dim i As Integer
-        Dim sTemp As String
         Dim objTempSort As Collection = New Collection
 
         OpenProgress()

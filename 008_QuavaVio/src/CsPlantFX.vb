@@ -113,7 +113,6 @@ Public Class CsPlantFX
         ' points.
         oPath = oPath.GetFlattenedPathGeometry(0.01, ToleranceType.Absolute)
         Dim oPathFigures As PathFigureCollection = oPath.Figures
-        Dim oOPathFigure As PathFigure
         For Each oPathFigure In oPathFigures
             oOPath = New PathGeometry
             oOPath.Figures.Add(oPathFigure)

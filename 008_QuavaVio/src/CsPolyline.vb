@@ -1589,7 +1589,6 @@ Public Class CsPolyline
         Dim hatch As WW.Cad.Model.Entities.DxfHatch = acEnt
         Dim bPath As WW.Cad.Model.Entities.DxfHatch.BoundaryPath
         Dim pc As Windows.Media.PointCollection
-        Dim py As WW.Math.Geometry.Polyline3D
 
         Layer = acEnt.Layer.Name
         getCsColorFromDxfEntity(Me, acEnt)
@@ -1914,19 +1913,12 @@ Public Class CsPolyline
         Dim wwg As New WW.Cad.Drawing.GraphicsConfig
         Dim ed As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.Edge
         Dim ple As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.LineEdge
-        Dim pae As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.ArcEdge
-        Dim pee As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.EllipseEdge
-        Dim pse As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.SplineEdge
-        Dim ppl As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.Polyline
         Dim v1, v2 As WW.Cad.Model.Entities.DxfHatch.BoundaryPath.Polyline.Vertex
 
-        Dim pp3 As WW.Math.Point3D
-        Dim py3 As WW.Math.Geometry.Polyline3D
 
         Dim pc1 As New Windows.Media.PointCollection
         Dim p1 As Windows.Point
         Dim pc2 As Windows.Media.PointCollection
-        Dim py2 As WW.Math.Geometry.Polyline2D
         Dim pyc2 As New WW.Math.Geometry.Polyline2DCollection
         Dim count As Integer
 
