@@ -202,7 +202,7 @@ Class CsReportWorker
                 Select Case e.EntityType
                     Case "CsPolyline"
                         If e.DataObject IsNot Nothing Then
-                            Dim ent As CsEntity = CType(e, CsEntity)
+                            Dim ent As CsEntity = e
                             Dim dobject As CsDataObject = ent.DataObject
                             ' Copies the entity's effective color, line style, thickness and scale
                             ' onto the data object before it is collected.
@@ -246,7 +246,7 @@ Class CsReportWorker
                         End If
                     Case "CsArc"
                         If e.DataObject IsNot Nothing Then
-                            Dim ent As CsEntity = CType(e, CsEntity)
+                            Dim ent As CsEntity = e
                             Dim dobject As CsDataObject = ent.DataObject
                             Me.setEntityProperties(dobject, e)
                             ent.DataObject = dobject
@@ -299,7 +299,7 @@ Class CsReportWorker
                         End If
                     Case "CsSymbolReference"
                         If e.DataObject IsNot Nothing Then
-                            Dim ent As CsEntity = CType(e, CsEntity)
+                            Dim ent As CsEntity = e
                             Dim dobject As CsDataObject = ent.DataObject
                             Me.setEntityProperties(dobject, e)
                             ent.DataObject = dobject

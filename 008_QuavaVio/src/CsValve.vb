@@ -381,7 +381,7 @@ Public Class CsValve
             pt.Y = SymbolReference.InsertionPoint.Y + SymbolReference.Scale + RectF.Height + RectF.Y
             mx.Translate(CSng(pt.X - RectF.X), CSng(pt.Y))
             ' The scale is prepended, so points are flipped first and then translated.
-            mx.Scale(CSng(1), CSng(-1))
+            mx.Scale(1, -1)
             grPath.Transform(mx)
             g.FillPath(brush, grPath)
         End If

@@ -434,10 +434,10 @@ Module modCAD
                         Else
                             ePen.Brush = New SolidColorBrush(entity.Color.Color)
                         End If
-                        If CType(symbolReference, CsSymbolReference).DataObject IsNot Nothing Then
-                            If CType(symbolReference, CsSymbolReference).DataObject.ObjectType = CsDataObjectType.CsSprinkler Then
+                        If symbolReference.DataObject IsNot Nothing Then
+                            If symbolReference.DataObject.ObjectType = CsDataObjectType.CsSprinkler Then
                                 Dim sp As CsSprinkler
-                                sp = CType(symbolReference, CsSymbolReference).DataObject
+                                sp = symbolReference.DataObject
                                 Try
                                     If ZoningForm IsNot Nothing Then
                                         ' A sprinkler in the zone being worked on, while the
@@ -512,7 +512,7 @@ Module modCAD
                                     ' worked on.
                                     If entity.Fill.Type <> CsFillType.Solid Or entity.Fill.SolidColor <> Colors.White Then
                                         Dim sp As CsSprinkler
-                                        sp = CType(symbolReference, CsSymbolReference).DataObject
+                                        sp = symbolReference.DataObject
                                         Try
                                             If ZoningForm IsNot Nothing Then
                                                 If ZoningForm.ZoneId = sp.ZoneId And ZoningForm.tabMain.SelectedIndex = 0 Then
