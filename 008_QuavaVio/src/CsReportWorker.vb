@@ -122,9 +122,7 @@ Class CsReportWorker
 
         Dim ePricing As CsPricing
         Dim e As CsEntity
-        Dim eSymRef As CsSymbolReference
         Dim ePline As CsPolyline
-        Dim genAccessory As CsAccessory
 
         Dim arc As CsArc
         Dim itemCount As Integer

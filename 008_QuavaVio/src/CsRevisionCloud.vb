@@ -102,7 +102,6 @@ Public Class CsRevisionCloud
     Public Function GetOffsetPoints(offsetPoint As System.Windows.Point) As System.Windows.Media.PointCollection
         Dim workingPoints = pPoints.Clone
 
-        Dim nearestPoint As System.Windows.Point
 
         Dim segDigit As Integer
         Dim nearestDigit As Integer
@@ -221,7 +220,6 @@ Public Class CsRevisionCloud
         Dim workingPoints = pPoints.Clone
 
         Dim segDigit As Integer
-        Dim focusedPoint As System.Windows.Point
 
         Dim offsetDistance As Double = Math.Abs(distance)
         Dim perpDirection As Integer
@@ -238,8 +236,6 @@ Public Class CsRevisionCloud
 
         Dim segmentAngle1, segmentAngle2 As Double
         Dim p0, p1, p2, p3 As System.Windows.Point
-        Dim offset1Angle As Double
-        Dim offset2Angle As Double
         Dim p0o1, p1o1, p0o2, p1o2 As System.Windows.Point
 
         For segDigit = 0 To pPoints.Count - 1
@@ -286,7 +282,7 @@ Public Class CsRevisionCloud
         Get
             Dim i As Integer
             Dim totalAngle As Double
-            Dim entAngle, nextAngle, relativeAngle As Double
+            Dim entAngle, nextAngle As Double
             ' This sums the turn at every vertex, including the closing turn back to Points(0). A
             ' simple closed outline totals plus or minus 360 degrees, and a negative total counts
             ' as clockwise.

@@ -100,9 +100,6 @@ Partial Public Class CsSettings
         Dim doc As CsDocument
         Dim paper As CsPaper
         Dim s As String
-        Dim detailSizeMultiplier As Double
-        Dim detailWidthMultiplier As Double
-        Dim baseMultiplier As Double
         Dim value As Double
 
         value = defaultSetting

@@ -43,7 +43,6 @@ Public Class CsShadowForm
         End If
 
         Dim csEnt As CsEntity
-        Dim csSymRef As CsSymbolReference
         Dim csPlant As CsPlant
         If Not csApp.ActiveDocument Is Nothing Then
             ' Only symbol references whose data object is a plant are changed, and other selected
@@ -80,7 +79,6 @@ Public Class CsShadowForm
     ''' </summary>
     Public Sub SetSelection()
         Dim csEnt As CsEntity
-        Dim csSymRef As CsSymbolReference
         Dim csPlant As CsPlant
         If Not csApp.ActiveDocument Is Nothing Then
             For Each csEnt In csApp.ActiveDocument.Selection.Items

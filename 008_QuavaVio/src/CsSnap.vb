@@ -214,7 +214,6 @@ Class CsSnap
         Dim i As Integer 'Holds the Index of the Point that are Processed
         Dim currentD As Double 'Holds the Distance of the Point that are Processed
         Dim nearestD As Double = 99999999999 'Holds the Distance of the Point nearest to wPoint
-        Dim newPoint As Point 'Holds the Snap Result Point
         Dim tolerance As Double = 15 / Document.Scale ' Holds the Tolerance
 
         ' Same selection rule as AddPoint: only selected entities are searched.

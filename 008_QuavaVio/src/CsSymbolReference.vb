@@ -334,7 +334,6 @@ Public Class CsSymbolReference
 
     Public Overrides Sub MoveGripPoint(ByVal toPoint As Point, ByVal index As Integer, ByVal ShiftPressed As Boolean)
         Dim rSprinkler As CsSprinkler
-        Dim ArcPoint As Point
         Dim newDistance As Double
 
         Select Case index
@@ -1315,7 +1314,6 @@ Public Class CsSymbolReference
 
     Public Function Export(ByRef mdl As WW.Cad.Model.DxfModel) As WW.Cad.Model.Entities.DxfEntity
         Dim ent As CsEntity
-        Dim t As CsText
         Dim textStyle As String
 
         ' The block must already exist in mdl.Blocks under the converted name.

@@ -1359,7 +1359,6 @@ Partial Friend Class CsText
         GetCsColorFromDxfEntity(Me, acEnt)
 
         'Do Specific Data
-        Dim p0 As WW.Math.Point3D
 
         Select Case acEnt.EntityType
 

@@ -47,7 +47,6 @@ Public Class CsTotalFlowForm
         Dim sTotal(UBound(sTypes)) As Double
         Dim symDoc As CsDocument
         Dim ent As CsEntity
-        Dim sym As CsSymbolReference
         Dim sprinkler As CsSprinkler
         Dim tubing As CsDripTubing
         Dim waterSource As CsWaterSource

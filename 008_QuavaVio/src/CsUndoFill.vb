@@ -55,7 +55,6 @@ Public Class CsUndoFill
 
     Public Overrides Sub Redo()
         'swap back fills
-        Dim OEntity As CsEntity
         Dim UndoEntityFill As CsUndoEntityFill
         Dim tempFill As CsFill
         Document.Selection.Clear()

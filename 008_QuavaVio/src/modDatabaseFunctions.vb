@@ -536,7 +536,6 @@ Module modDatabaseFunctions
    Public Sub saveImageToField(sImage As BitmapImage, ByRef imageField As ADODB.Field)
       Dim encoder As PngBitmapEncoder = New PngBitmapEncoder()
       Dim memoryStream As MemoryStream = New MemoryStream()
-      Dim bytes As Byte()
 
       Try
          encoder.Frames.Add(BitmapFrame.Create(CType(sImage, BitmapSource)))

@@ -216,7 +216,7 @@ Module modFormulas
     ''' </summary>
     Public Function isAngleInsideCounterClockwiseSweepAngle(checkAngle As Double, sweepStartAngle As Double, sweepEndAngle As Double) As Boolean
 
-        Dim retrievedAngleDistance, restAngle, angleDistance As Double
+        Dim retrievedAngleDistance, angleDistance As Double
 
         'Convert the checkpoint of angle so the sweepStart is at zero, and initalise values
         retrievedAngleDistance = sweepEndAngle - sweepStartAngle
@@ -451,7 +451,6 @@ Module modFormulas
                 Dim fraction As Double
                 Dim pointDistance As Double
                 Dim fraction2 As Double
-                Dim PointOnSegment As Point
 
                 'Find the closest point of the line segment as a fraction of the segment length.
                 fraction = ((segmentStartPoint.Y - point.Y) * (segmentStartPoint.Y - segmentEndPoint.Y) - (segmentStartPoint.X - point.X) * (segmentEndPoint.X - segmentStartPoint.X))

@@ -66,7 +66,6 @@ Module modPrinting
         ' Drawing Y grows upward while WPF Y grows downward, so the drawing is flipped vertically.
         scale.ScaleY = -scale.ScaleX
 
-        Dim index As Integer
 
         If Document.ActiveSheet.Paper.PaperUnits = CsPaperUnits.Inches Then
             offset.X = Document.ActiveSheet.Paper.BorderMargin * 96
