@@ -793,11 +793,11 @@ Partial Friend Class CsText
         fw = cFTF.Baseline
         fw = cFTF.LineHeight
 
-        Dim czp As Geometry
-        czp = cFTF.BuildGeometry(New Point(0, 0))
-        Dim cz2 As Double = czp.Bounds.Top
-        fw = czp.Bounds.Width / 2
-        fh = czp.Bounds.Height / 2
+        Dim textGeometry As Geometry
+        textGeometry = cFTF.BuildGeometry(New Point(0, 0))
+        Dim cz2 As Double = textGeometry.Bounds.Top
+        fw = textGeometry.Bounds.Width / 2
+        fh = textGeometry.Bounds.Height / 2
 
 
         Dim p0 As New Point(0, 0)
@@ -808,43 +808,43 @@ Partial Friend Class CsText
         ' insertion point.
         Select Case TextAlignment
             Case CsTextAlignment.BottomLeft
-                p0.X = p0.X - czp.Bounds.X
-                p0.Y = p0.Y - czp.Bounds.Y - czp.Bounds.Height
+                p0.X = p0.X - textGeometry.Bounds.X
+                p0.Y = p0.Y - textGeometry.Bounds.Y - textGeometry.Bounds.Height
             Case CsTextAlignment.BottomCenter
-                p0.X = p0.X - czp.Bounds.X - fw
-                p0.Y = p0.Y - czp.Bounds.Y - czp.Bounds.Height
+                p0.X = p0.X - textGeometry.Bounds.X - fw
+                p0.Y = p0.Y - textGeometry.Bounds.Y - textGeometry.Bounds.Height
             Case CsTextAlignment.BottomRight
-                p0.X = p0.X - czp.Bounds.X - czp.Bounds.Width
-                p0.Y = p0.Y - czp.Bounds.Y - czp.Bounds.Height
+                p0.X = p0.X - textGeometry.Bounds.X - textGeometry.Bounds.Width
+                p0.Y = p0.Y - textGeometry.Bounds.Y - textGeometry.Bounds.Height
             Case CsTextAlignment.MiddleLeft
-                p0.X = p0.X - czp.Bounds.X
+                p0.X = p0.X - textGeometry.Bounds.X
                 p0.Y = p0.Y - cFTF.Height / 2
             Case CsTextAlignment.MiddleCenter
-                p0.X = p0.X - czp.Bounds.X - fw
+                p0.X = p0.X - textGeometry.Bounds.X - fw
                 p0.Y = p0.Y - cFTF.Height / 2
             Case CsTextAlignment.MiddleRight
-                p0.X = p0.X - czp.Bounds.X - czp.Bounds.Width
+                p0.X = p0.X - textGeometry.Bounds.X - textGeometry.Bounds.Width
                 p0.Y = p0.Y - cFTF.Height / 2
             Case CsTextAlignment.TopLeft
-                p0.X = p0.X - czp.Bounds.X
-                p0.Y = p0.Y - czp.Bounds.Y
+                p0.X = p0.X - textGeometry.Bounds.X
+                p0.Y = p0.Y - textGeometry.Bounds.Y
             Case CsTextAlignment.TopCenter
-                p0.X = p0.X - czp.Bounds.X - fw
-                p0.Y = p0.Y - czp.Bounds.Y
+                p0.X = p0.X - textGeometry.Bounds.X - fw
+                p0.Y = p0.Y - textGeometry.Bounds.Y
             Case CsTextAlignment.TopRight
-                p0.X = p0.X - czp.Bounds.X - czp.Bounds.Width
-                p0.Y = p0.Y - czp.Bounds.Y
+                p0.X = p0.X - textGeometry.Bounds.X - textGeometry.Bounds.Width
+                p0.Y = p0.Y - textGeometry.Bounds.Y
         End Select
 
         Try
-            czp.Transform = New TranslateTransform(p0.X, p0.Y)
+            textGeometry.Transform = New TranslateTransform(p0.X, p0.Y)
         Catch ex As Exception
         End Try
 
 
         '<-- Experimental -->
         Path.Clear()
-        Path.AddGeometry(czp)
+        Path.AddGeometry(textGeometry)
         dc.DrawGeometry(borderBrush, Nothing, Path)
 
 
@@ -950,49 +950,49 @@ Partial Friend Class CsText
         fw = cFTF.LineHeight
 
 
-        Dim czp As Geometry
-        czp = cFTF.BuildGeometry(New Point(0, 0))
-        fw = czp.Bounds.Width / 2
-        fh = czp.Bounds.Height / 2
+        Dim textGeometry As Geometry
+        textGeometry = cFTF.BuildGeometry(New Point(0, 0))
+        fw = textGeometry.Bounds.Width / 2
+        fh = textGeometry.Bounds.Height / 2
 
 
         Dim p0 As New Point(0, 0)
         Select Case TextAlignment
             Case CsTextAlignment.BottomLeft
-                p0.X = p0.X - czp.Bounds.X
-                p0.Y = p0.Y - czp.Bounds.Y - czp.Bounds.Height
+                p0.X = p0.X - textGeometry.Bounds.X
+                p0.Y = p0.Y - textGeometry.Bounds.Y - textGeometry.Bounds.Height
             Case CsTextAlignment.BottomCenter
-                p0.X = p0.X - czp.Bounds.X - fw
-                p0.Y = p0.Y - czp.Bounds.Y - czp.Bounds.Height
+                p0.X = p0.X - textGeometry.Bounds.X - fw
+                p0.Y = p0.Y - textGeometry.Bounds.Y - textGeometry.Bounds.Height
             Case CsTextAlignment.BottomRight
-                p0.X = p0.X - czp.Bounds.X - czp.Bounds.Width
-                p0.Y = p0.Y - czp.Bounds.Y - czp.Bounds.Height
+                p0.X = p0.X - textGeometry.Bounds.X - textGeometry.Bounds.Width
+                p0.Y = p0.Y - textGeometry.Bounds.Y - textGeometry.Bounds.Height
             Case CsTextAlignment.MiddleLeft
-                p0.X = p0.X - czp.Bounds.X
+                p0.X = p0.X - textGeometry.Bounds.X
                 p0.Y = p0.Y - cFTF.Height / 2
             Case CsTextAlignment.MiddleCenter
-                p0.X = p0.X - czp.Bounds.X - fw
+                p0.X = p0.X - textGeometry.Bounds.X - fw
                 p0.Y = p0.Y - cFTF.Height / 2
             Case CsTextAlignment.MiddleRight
-                p0.X = p0.X - czp.Bounds.X - czp.Bounds.Width
+                p0.X = p0.X - textGeometry.Bounds.X - textGeometry.Bounds.Width
                 p0.Y = p0.Y - cFTF.Height / 2
             Case CsTextAlignment.TopLeft
-                p0.X = p0.X - czp.Bounds.X
-                p0.Y = p0.Y - czp.Bounds.Y
+                p0.X = p0.X - textGeometry.Bounds.X
+                p0.Y = p0.Y - textGeometry.Bounds.Y
             Case CsTextAlignment.TopCenter
-                p0.X = p0.X - czp.Bounds.X - fw
-                p0.Y = p0.Y - czp.Bounds.Y
+                p0.X = p0.X - textGeometry.Bounds.X - fw
+                p0.Y = p0.Y - textGeometry.Bounds.Y
             Case CsTextAlignment.TopRight
-                p0.X = p0.X - czp.Bounds.X - czp.Bounds.Width
-                p0.Y = p0.Y - czp.Bounds.Y
+                p0.X = p0.X - textGeometry.Bounds.X - textGeometry.Bounds.Width
+                p0.Y = p0.Y - textGeometry.Bounds.Y
         End Select
 
         Try
-            czp.Transform = New TranslateTransform(p0.X, p0.Y)
+            textGeometry.Transform = New TranslateTransform(p0.X, p0.Y)
         Catch ex As Exception
         End Try
 
-        dc.DrawGeometry(borderBrush, Nothing, czp)
+        dc.DrawGeometry(borderBrush, Nothing, textGeometry)
 
 
         Dim gripContext As DrawingContext = GripVisual.RenderOpen
