@@ -20,11 +20,11 @@ Module modConversions
             convUnitsToFeet = drawingUnits * 3.28084
         End If
     End Function
-    Function convMetersToFeet(meters As Double) As Double
-        convMetersToFeet = meters / 3.28084
+    Function convFeetToMeters(feet As Double) As Double
+        convFeetToMeters = feet / 3.28084
     End Function
-    Function convFeetToFeet(feet As Double) As Double
-        convFeetToFeet = feet * 3.28084
+    Function convMetersToFeet(meters As Double) As Double
+        convMetersToFeet = meters * 3.28084
     End Function
     Function convSquareMetersToSquareFeet(meters As Double) As Double
         convSquareMetersToSquareFeet = meters / 0.092903
