@@ -16,7 +16,6 @@ namespace QuavaVio_Update
 	/// </summary>
 	public partial class MainWindow : Window
 	{
-		private string patchFileName = "";
 		private bool patchError = false;
 		string appPath = AppDomain.CurrentDomain.BaseDirectory;
 		public MainWindow()
