@@ -69,19 +69,20 @@ namespace RainCAD
             {
                 throw new Exception("Build Error:  " + x.Message);
             }
+            bool sized;
             try
             {
-                if (!SizePipe())
-                {
-                    RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0, 0, ""));
-                    return null;
-                }
+                sized = SizePipe();
             }
             catch (Exception x)
             {
                 throw new Exception("Sizing Error:  " + x.Message);
             }
             RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0,0,""));
+            if (!sized)
+            {
+                return null;
+            }
             retCalcs.PipeRuns = zPipeRuns;
             retCalcs.Nodes = zMainNodes;
             return retCalcs;

@@ -49,13 +49,13 @@ namespace RainCAD
 
             SetEquipment();
             setNetwork();
-            if (buildNetwork() < 0 || !SizePipe())
-            {
-                RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0.0, 0.0, ""));
-                return null;
-            }
+            bool sized = buildNetwork() >= 0 && SizePipe();
 
             RcEvents.EndProgress(this, new RcProgressChangedEventArgs(0.0, 0.0, ""));
+            if (!sized)
+            {
+                return null;
+            }
 
             obj.PipeRuns = hPipeRuns;
             obj.Nodes = hMainNodes;
