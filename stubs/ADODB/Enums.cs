@@ -16,5 +16,7 @@ namespace ADODB
 
     public enum ObjectStateEnum { adStateClosed = 0, adStateOpen = 1 }
 
+    public enum EditModeEnum { adEditNone = 0, adEditInProgress = 1, adEditAdd = 2 }
+
     public enum AffectEnum { adAffectCurrent = 1 }
 }

@@ -86,6 +86,10 @@ namespace ADODB
 
         public bool BOF => Rows.Count == 0 || pos < 0;
 
+        public ObjectStateEnum State => rows == null ? ObjectStateEnum.adStateClosed : ObjectStateEnum.adStateOpen;
+
+        public EditModeEnum EditMode => adding ? EditModeEnum.adEditAdd : changed.Count > 0 ? EditModeEnum.adEditInProgress : EditModeEnum.adEditNone;
+
         public Fields Fields => rows == null ? throw new InvalidOperationException(Closed) : fields;
 
         public Field this[object Index] => Fields[Index];
@@ -143,10 +147,25 @@ namespace ADODB
                 using (SqliteCommand cmd = conn.Command("SELECT last_insert_rowid()", null)) rowIds[pos] = Convert.ToInt64(cmd.ExecuteScalar());
             adding = false;
             changed.Clear();
+            Reread();
+        }
+
+        void Reread()
+        {
             string reread = "SELECT " + string.Join(", ", Names.Select(n => "[" + n + "]")) + " FROM [" + table + "] WHERE rowid = ?";
             using (SqliteCommand cmd = conn.Command(reread, new object[] { rowIds[pos] }))
             using (SqliteDataReader r = cmd.ExecuteReader())
                 if (r.Read()) rows[pos] = Read(r, 0);
+        }
+
+        /// <summary>Drops the new row, or reads the changed row back as it stands in the table.</summary>
+        public void CancelUpdate()
+        {
+            if (adding) { rows.RemoveAt(pos); rowIds.RemoveAt(pos); pos = rows.Count; }
+            else if (changed.Count > 0)
+                Reread();
+            adding = false;
+            changed.Clear();
         }
 
         public void Delete(AffectEnum AffectRecords = AffectEnum.adAffectCurrent)

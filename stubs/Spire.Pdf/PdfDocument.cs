@@ -40,7 +40,7 @@ namespace Spire.Pdf
 
     public class PdfDocument
     {
-        readonly byte[] bytes;
+        byte[] bytes;
 
         /// <summary>Reads the whole file; a file PDFium can't open throws here.</summary>
         public PdfDocument(string filename)
@@ -84,5 +84,8 @@ namespace Spire.Pdf
                 }
             }
         }
+
+        /// <summary>Lets go of the file's bytes; the document can't render after this.</summary>
+        public void Close() => bytes = null;
     }
 }
