@@ -72,11 +72,13 @@ Public Class FormSlider
 
         ' Background-Rectangle -------------------------
         e.Graphics.FillRectangle(Brushes.White, sliderMargin, CInt((Me.Height / 2) - 4), Me.Width - sliderMargin * 2, 8)
-        e.Graphics.DrawLine(New Pen(SystemColors.ControlDark, 2), sliderMargin, CInt((Me.Height / 2) - 4), Me.Width - sliderMargin, CInt((Me.Height / 2) - 4))
-        e.Graphics.DrawLine(New Pen(SystemColors.ControlDark, 2), sliderMargin, CInt((Me.Height / 2) - 4), sliderMargin, CInt((Me.Height / 2) + 4))
+        Using darkPen As New Pen(SystemColors.ControlDark, 2), lightPen As New Pen(SystemColors.ControlLight, 2)
+            e.Graphics.DrawLine(darkPen, sliderMargin, CInt((Me.Height / 2) - 4), Me.Width - sliderMargin, CInt((Me.Height / 2) - 4))
+            e.Graphics.DrawLine(darkPen, sliderMargin, CInt((Me.Height / 2) - 4), sliderMargin, CInt((Me.Height / 2) + 4))
 
-        e.Graphics.DrawLine(New Pen(SystemColors.ControlLight, 2), Me.Width - sliderMargin, CInt((Me.Height / 2) - 4), Me.Width - sliderMargin, CInt((Me.Height / 2) + 4))
-        e.Graphics.DrawLine(New Pen(SystemColors.ControlLight, 2), sliderMargin, CInt((Me.Height / 2) + 4), Me.Width - sliderMargin, CInt((Me.Height / 2) + 4))
+            e.Graphics.DrawLine(lightPen, Me.Width - sliderMargin, CInt((Me.Height / 2) - 4), Me.Width - sliderMargin, CInt((Me.Height / 2) + 4))
+            e.Graphics.DrawLine(lightPen, sliderMargin, CInt((Me.Height / 2) + 4), Me.Width - sliderMargin, CInt((Me.Height / 2) + 4))
+        End Using
         e.Graphics.FillRectangle(Brushes.Blue, New Rectangle(sliderX() - 2, CInt((Me.Height / 2) - 6), 4, 12))
     End Sub
 End Class
