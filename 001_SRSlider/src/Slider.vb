@@ -22,6 +22,8 @@ Public Class Slider
         End Get
         Set(ByVal Value As Integer)
             pMinimum = Value
+            ' numValue raises its maximum to a larger minimum; keep pMaximum in step.
+            If pMaximum < Value Then pMaximum = Value
             ' numValue clamps its own value to the new bound, which can call back into Value.
             numValue.Minimum = Value
         End Set
