@@ -45,6 +45,8 @@ Public Class IcApdArea
         Dim a As New IcApdArea
         ' etoData is cloned so the copy and the original do not share one object.
         a.etoData = Me.etoData.Clone
+        a.key = Me.key
+        a.name = Me.name
         a.totalIrrigatedArea = Me.totalIrrigatedArea
         a.totalIrrigatedAreaType = Me.totalIrrigatedAreaType
         a.daysPerWeek = Me.daysPerWeek
