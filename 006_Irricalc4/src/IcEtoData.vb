@@ -48,8 +48,10 @@ Public Class IcEtoData
                 ' The table must have columns Rate0 through Rate11, one for each array index.
                 Rate(i) = rs.Fields("Rate" & i).Value
             Next
+            rs.Close()
             Return True
         Else
+            rs.Close()
             MsgBox("Error Loading Data:  Location record not found.")
             Return False
         End If
@@ -67,7 +69,7 @@ Public Class IcEtoData
         strSql = "UPDATE EtoLocations SET "
 
         For i = 0 To 11
-            strSql = strSql & "Rate" & i & " = " & Rate(i)
+            strSql = strSql & "Rate" & i & " = " & Rate(i).ToString(System.Globalization.CultureInfo.InvariantCulture)
             If i < 11 Then strSql = strSql & ", "
         Next
 
@@ -99,9 +101,11 @@ Public Class IcEtoData
             Next
 
             rs.Update()
+            rs.Close()
             Return True
 
         Else
+            rs.Close()
             MsgBox("Error Saving Data:  Location record not found.")
             Return False
         End If
