@@ -234,8 +234,12 @@ Module modIrricalc
         End Try
 
         ' CreateSubKey also opens the key if it already exists.
-        If RegKey Is Nothing Then _
-            RegKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4")
+        Try
+            If RegKey Is Nothing Then _
+                RegKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4")
+        Catch ex As Exception
+            errorLoc = ex.Message
+        End Try
 
         ' Cancel if Key Not Found or Created
         If RegKey IsNot Nothing Then
@@ -248,6 +252,8 @@ Module modIrricalc
                 MsgBox("Error saving registry setting:  HKEY_LOCAL_MACHINE\SOFTWARE\Northwind Works\Irricalc 4\" & key & vbCrLf & vbCrLf & _
                     "Error Description:  " & ex.Message)
                 Return False
+            Finally
+                RegKey.Close()
             End Try
         Else
             MsgBox("Error retrieving/creating registry key:  HKEY_LOCAL_MACHINE\SOFTWARE\Northwind Works\Irricalc 4" & vbCrLf & vbCrLf & _
@@ -265,10 +271,18 @@ Module modIrricalc
         Try
             RegKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Northwind Works\Irricalc 4", True)
         Catch ex As Exception
+            Try
+                RegKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Northwind Works\Irricalc 4", False)
+            Catch ex2 As Exception
+            End Try
         End Try
 
-        If RegKey Is Nothing Then _
-            RegKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4")
+        Try
+            If RegKey Is Nothing Then _
+                RegKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4")
+        Catch ex As Exception
+            errorLoc = ex.Message
+        End Try
 
         ' Cancel if Key Not Found or Created
         If RegKey IsNot Nothing Then
@@ -294,6 +308,7 @@ Module modIrricalc
                 End Try
 
             End If
+            RegKey.Close()
         Else
             MsgBox("Error retrieving/creating registry key:  HKEY_LOCAL_MACHINE\SOFTWARE\Northwind Works\Irricalc 4" & vbCrLf & vbCrLf & _
                 "Error Description:  " & errorLoc)
@@ -307,7 +322,7 @@ Module modIrricalc
         Try
             ' The key is the form's type name, so all instances of one form class share a single
             ' saved position. Any parse error leaves the current bounds unchanged.
-            Dim fLocSplit() As String = Split(LoadIrricalcSetting(openForm.GetType.Name, "0,0,0,0"), ",")
+            Dim fLocSplit() As String = Split(LoadIrricalcSetting(openForm.GetType.Name, openForm.Left & "," & openForm.Top & "," & openForm.Width & "," & openForm.Height), ",")
             openForm.Left = fLocSplit(0)
             openForm.Top = fLocSplit(1)
             openForm.Width = fLocSplit(2)
