@@ -10,13 +10,17 @@ Partial Public Class CsSettings
         ' Single quotes in the key are doubled so it stays one SQL string literal, e.g. it's
         ' becomes it''s.
         rs.Open("SELECT * FROM Settings WHERE Name = '" & Replace(key, "'", "''") & "'", modMain.sConn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        ' Only the first matching row's value is returned; no row yields the caller's default
-        ' unchanged.
-        If Not rs.EOF And Not rs.BOF Then
-            Return rs.Fields("Value").Value
-        Else
-            Return defaultValue
-        End If
+        Try
+            ' Only the first matching row's value is returned; no row yields the caller's default
+            ' unchanged.
+            If Not rs.EOF And Not rs.BOF Then
+                Return rs.Fields("Value").Value
+            Else
+                Return defaultValue
+            End If
+        Finally
+            rs.Close()
+        End Try
     End Function
 
 End Class
