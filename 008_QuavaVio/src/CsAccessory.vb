@@ -171,11 +171,16 @@ Public Class CsAccessory
                 SupplierCode = Rs.Fields("SupplierCode").Value
                 TiedAssembly = Rs.Fields("TiedAssembly").Value
 
+                Rs2.Close()
+                Rs.Close()
                 Return True
             Else
+                Rs2.Close()
+                Rs.Close()
                 Return False
             End If
         Else
+            Rs.Close()
             Return False
         End If
 
