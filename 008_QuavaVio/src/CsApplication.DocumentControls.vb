@@ -236,9 +236,9 @@ Partial Public Class CsApplication
             Dim file$
             Dim sFiles As New Collections.ObjectModel.Collection(Of String)
             For Each file In files
-                ' The extension test is case-sensitive, so a file ending in ".PNG" is skipped;
+                ' The extension test ignores case, so a file ending in ".PNG" is kept;
                 ' files of other types are dropped without notice.
-                If file.EndsWith(".bmp") Or file.EndsWith(".png") Or file.EndsWith(".jpg") Or file.EndsWith(".jpeg") Or file.EndsWith(".tif") Or file.EndsWith(".tiff") Then
+                If file.EndsWith(".bmp", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".png", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".jpg", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".jpeg", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".tif", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".tiff", System.StringComparison.OrdinalIgnoreCase) Then
                     sFiles.Add(file)
                 End If
             Next
@@ -471,11 +471,11 @@ Partial Public Class CsApplication
                 fg = ft.BuildGeometry(New Point(0, 0))
                 textSize.Width = fg.Bounds.Width
                 textSize.Height = fg.Bounds.Height
-                canvasActiveLayer.Clip = New RectangleGeometry(New Rect(x, 3, 150, canvasActiveLayer.Height - 5))
+                dcLayer.PushClip(New RectangleGeometry(New Rect(x, 3, 150, canvasActiveLayer.Height - 5)))
                 ' CInt rounds half to even, so a text 9 high gives (20 - 9) / 2 = 5.5 and is drawn
                 ' at 6.
                 dcLayer.DrawText(ft, New Point(x + 1, CInt((canvasActiveLayer.Height - textSize.Height) / 2)))
-                canvasActiveLayer.Clip = Nothing
+                dcLayer.Pop()
                 'draw layer color
                 x = 219
                 Dim rectColor As New Rect(x + 3, 3, 15, 15)
@@ -525,6 +525,7 @@ Partial Public Class CsApplication
                 dcLayer.DrawLine(New Media.Pen(Brushes.SteelBlue, 1), New Point(240, 0), New Point(240, canvasActiveLayer.Height))
                 dcLayer.DrawLine(New Media.Pen(Brushes.SteelBlue, 1), New Point(393, 0), New Point(393, canvasActiveLayer.Height))
                 dcLayer.DrawLine(New Media.Pen(Brushes.SteelBlue, 1), New Point(438, 0), New Point(438, canvasActiveLayer.Height))
+                newFont.Dispose()
             End If
         End If
         ' Close commits the new content and runs on every path, including when nothing was drawn.
