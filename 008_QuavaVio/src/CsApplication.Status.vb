@@ -306,8 +306,8 @@ Partial Public Class CsApplication
                 doc.PerformSessionTick()
             Else
                 ' To account for another window starting a session
+                If doc.SessionLive Then doc.SessionAutoStopped = True
                 doc.SessionLive = False
-                doc.SessionAutoStopped = True
             End If
         Next
         UpdateSessionStatus()
@@ -362,7 +362,7 @@ Partial Public Class CsApplication
                 ' "3.5", which contains "." and shows the plain stop icon, while 8 gives "4" and
                 ' shows the highlighted one. The stop icon therefore alternates on each one-second
                 ' change while a session runs.
-                Dim num As String = CStr((ActiveDocument.SessionTime / 2))
+                Dim num As String = (ActiveDocument.SessionTime / 2).ToString(Globalization.CultureInfo.InvariantCulture)
                 If num.Contains(".") Then
                     imgSessionStartStop.Source = New BitmapImage(New Uri("pack://application:,,/resources/session/stop-nohighlight.png"))
                 Else
@@ -427,9 +427,9 @@ Partial Public Class CsApplication
         If ActiveDocument Is Nothing = False Then
             ' Change Icon
             If ActiveDocument.SessionLive Then
-                imgSessionStartStop.Source = New BitmapImage(New Uri("pack://application:,,/resources/session/stop-nohighlight.png"))
-            Else
                 imgSessionStartStop.Source = New BitmapImage(New Uri("pack://application:,,/resources/session/start-nohighlight.png"))
+            Else
+                imgSessionStartStop.Source = New BitmapImage(New Uri("pack://application:,,/resources/session/stop-nohighlight.png"))
             End If
 
             ' Toggle Document Session
