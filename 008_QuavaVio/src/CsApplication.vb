@@ -56,9 +56,9 @@ Partial Public Class CsApplication
 
                 End Try
             End If
-            ' Runs even if the move above failed, and sits outside any Try, so an error here
+            ' Runs only once data\hatch.dat is in place, and sits outside any Try, so an error here
             ' propagates to the caller.
-            IO.Directory.Delete(csApp.Path & "\hatch", True)
+            If IO.File.Exists(csApp.Path & "\data\hatch.dat") Then IO.Directory.Delete(csApp.Path & "\hatch", True)
         End If
 
         'REMOVE IMAGE CONTENTS
