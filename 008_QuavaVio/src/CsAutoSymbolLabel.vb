@@ -444,6 +444,8 @@ Public Class CsAutoSymbolLabel
                 End If
                 rs.Close()
             Catch e As Exception
+            Finally
+                If (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
             End Try
             ' Misses are cached too, even when the label is "". Each key is queried at most once
             ' per run, and Add cannot see a duplicate key because it runs only after a miss.
