@@ -106,11 +106,16 @@ Public Class CsBackflow
                 SupplierCode = rst.Fields("SupplierCode").Value
                 TiedAssembly = rst.Fields("TiedAssembly").Value
 
+                rstManufacturer.Close()
+                rst.Close()
                 Return True
             Else
+                rstManufacturer.Close()
+                rst.Close()
                 Return False
             End If
         Else
+            rst.Close()
             Return False
         End If
     End Function
