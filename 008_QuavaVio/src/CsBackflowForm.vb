@@ -13,12 +13,11 @@ Public Class CsBackflowForm
             Try
                 flForm.Visible = True
                 flForm.Performance = currBackflow.Performance
+                flForm.Show()
+                flForm.SetLocation(Me)
             Catch ex As Exception
                 flForm.Visible = False
             End Try
-            flForm.Performance = currBackflow.Performance
-            flForm.Show()
-            flForm.SetLocation(Me)
         Else
             flForm.Visible = False
         End If
@@ -154,6 +153,7 @@ Public Class CsBackflowForm
                 flForm.Visible = False
             End If
         Else
+            currBackflow = Nothing
             sfPanelProperties.Enabled = False
             flForm.Visible = False
         End If
