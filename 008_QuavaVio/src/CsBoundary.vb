@@ -230,6 +230,10 @@ Public Class CsBoundary
                     OpenProgress()
                     pointCellFactor = 0.5
                     errorType = CsBoundaryErrorType.None
+                    bSegments.Clear()
+                    Loops.Clear()
+                    finishedCells.Clear()
+                    checkCells.Clear()
                     '
                     '   Restore the originally gathered entities
                     '   >>>>>
@@ -241,6 +245,7 @@ Public Class CsBoundary
                     If pl Is Nothing Then
                         showBoundaryErrorForm(errorType)
                     Else
+                        dc.Close()
                         dc = Document.DebugVisual.RenderOpen
                         drawCells(finishedCells)
                         dc.Close()
@@ -396,6 +401,7 @@ Public Class CsBoundary
         '
         '   Expand the initial cell to the largest containing area
         '
+        If entities.Count = 0 Then Return boundaryBounds
         firstPass = True
         ' Sizes the probe cell before the flood fill. The first pass fixes the direction: a cell
         ' that touches an entity sets xFactor to 0.5 (shrink), and an empty one sets it to 2
