@@ -194,7 +194,7 @@ Class CsBreakTrimCombine
                     doorsWindows = pLine2.DataObject
                     ' When pLine1 had openings, dw is already the new line's list and pLine2's
                     ' openings are appended to it.
-                    If pLine3.DataObject Is Nothing Then
+                    If dw Is Nothing Then
                         dw = New CsDoorsWindows
                         dw.ParentEntity = pLine3
                         pLine3.DataObject = dw
