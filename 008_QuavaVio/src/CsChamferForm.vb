@@ -34,9 +34,8 @@ Public Class CsChamferForm
         LoadFormSettings(Me)
 
         Me.Type = csApp.Settings.ChamferType
-        ' Settings hold feet. Converted to display units and rounded to a whole number, so 2.6
-        ' units shows as 3.
-        txtDistance.Text = Math.Round(convFeetToUnits(csApp.Settings.ChamferDistance))
+        ' Settings hold feet. Converted to display units and shown at full precision.
+        txtDistance.Text = convFeetToUnits(csApp.Settings.ChamferDistance)
 
         txtDistance.SelectAll()
         txtDistance.Focus()
