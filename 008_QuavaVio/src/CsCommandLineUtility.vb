@@ -185,7 +185,7 @@ Public Class CsCommandLineUtility
                 Dim bx As CsEllipse = CType(csApp.ActiveDocument.CurrEntity, CsEllipse)
                 shapePt = csApp.ActiveDocument.GetClientPoint(bx.CenterPoint)
                 Me.Left = shapePt.X - (tbox.ActualWidth / 2)
-                Me.Top = shapePt.Y + (tbox.ActualHeight / 2)
+                Me.Top = shapePt.Y - (tbox.ActualHeight / 2)
             Case CsMode.Rectangle
                 Dim bx As CsRectangle = CType(csApp.ActiveDocument.CurrEntity, CsRectangle)
                 shapePt = csApp.ActiveDocument.GetClientPoint(bx.CenterPoint)
