@@ -139,7 +139,7 @@ Public Class CsCurve
             End If
         Next
 
-        If nearestSegment = Me.Points.Count - 1 Then nearestSegment = nearestSegment - 1
+        If nearestSegment = fPathPoints.Count - 1 Then nearestSegment = nearestSegment - 1
         If nearestSegment = 0 Then
             'is first segment
             segmentAngle = getAngle(pathPointsOffset(0), pathPointsOffset(1))
@@ -151,7 +151,7 @@ Public Class CsCurve
                 smallestDistance = -smallestDistance
             End If
 
-        ElseIf nearestSegment = Me.Points.Count - 1 Then
+        ElseIf nearestSegment = fPathPoints.Count - 2 Then
             'is last segment
             segmentAngle = getAngle(pathPointsOffset(pathPointsOffset.Count - 2), pathPointsOffset(pathPointsOffset.Count - 1))
             pointAngle = getAngle(pathPointsOffset(pathPointsOffset.Count - 2), offsetPoint)
@@ -646,6 +646,7 @@ Public Class CsCurve
 
         ' Two points are drawn as a straight line. Fewer than two draw nothing.
         If Me.Points.Count = 2 Then
+            UpdatePath()
             If ParentType = CsParentType.Document Then
                 If DataObject Is Nothing Then
                     ec.DrawLine(pen, Points(0), Points(1))
@@ -660,6 +661,14 @@ Public Class CsCurve
                     ec.DrawLine(pen, Points(0), Points(1))
                 End If
             End If
+            Dim gc As DrawingContext = GripVisual.RenderOpen
+            If (UpdateType = CsUpdateType.Redraw And Selected = True Or UpdateType = CsUpdateType.SelectionWithGrips) And ParentType = CsParentType.Document Then
+                Dim gs As Double = gripSize / Document.Scale
+                For i = 0 To Points.Count - 1
+                    gc.DrawRectangle(selGripFillColor, New Pen(selGripStrokeColor, selGripStrokeThickness / Document.Scale), New Rect(Points(i).X - gs, Points(i).Y - gs, gs * 2, gs * 2))
+                Next
+            End If
+            gc.Close()
         ElseIf Me.Points.Count > 2 Then
             pf.StartPoint = Me.Points(0)
             b = New BezierSegment
