@@ -13,7 +13,7 @@ Public Class CsDatabaseDriverInstallation
     Private lastSecondsLeft As Integer
 
     Private Sub CsDatabaseDriverInstallation_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
-
+        pWebClient.CancelAsync()
     End Sub
     Private Sub CsDatabaseDriverInstallation_Loaded(sender As Object, e As Windows.RoutedEventArgs) Handles Me.Loaded
         panelAuto.Visibility = Windows.Visibility.Visible
@@ -85,12 +85,12 @@ Public Class CsDatabaseDriverInstallation
         pbMain.Value = CInt(e.BytesReceived / e.TotalBytesToReceive * 100)
         If progressCounter = 0 Then
             Dim nowTime As DateTime = DateTime.Now
-            Dim intervalSeconds As Long
+            Dim intervalSeconds As Double
 
             Try
 
                 Dim tspan As TimeSpan = nowTime.Subtract(startDownloadTime)
-                intervalSeconds = (tspan.Seconds + (tspan.Minutes * 60) + (tspan.Hours * 60 * 60))
+                intervalSeconds = tspan.TotalSeconds
                 lblTransferRate.Content = CStr(CInt((e.BytesReceived / 1000) / intervalSeconds)) & " KB / Sec"
             Catch ex As Exception
 
@@ -136,6 +136,11 @@ Public Class CsDatabaseDriverInstallation
 
             installProcess.Start()
             installProcess.WaitForExit()
+            If installProcess.ExitCode <> 0 Then
+                panelAuto.Visibility = Windows.Visibility.Collapsed
+                panelManual.Visibility = Windows.Visibility.Visible
+                Exit Sub
+            End If
 
         Catch ex As Exception
             MsgBox("Error starting installation program:  " & ex.Message)
