@@ -186,6 +186,7 @@ Partial Public Class CsDimension
                         newLayer.Color = csApp.Settings.DimPresetLayerColor
                         Document.Layers.Add(newLayer)
                     End If
+                    Me.Layer = csApp.Settings.DimPresetLayerName
                 Else
                     Me.Layer = Document.ActiveLayer.Name
                 End If
@@ -555,12 +556,12 @@ Partial Public Class CsDimension
         ' An angle of 180 or more is reduced by 180, so axes drawn in either direction compare
         ' equal. For example, 270 becomes 90.
         If mirrorAngle >= 180 Then mirrorAngle -= 180
-        ' The comparison is exact. Any axis other than exactly 0 for Horizontal, or exactly 90
-        ' for Vertical, turns the copy into Aligned, which measures the straight distance
-        ' between points 0 and 1.
+        ' The comparison is exact. Any axis other than exactly 0 or 90 for Horizontal, or
+        ' exactly 90 for Vertical, turns the copy into Aligned, which measures the straight
+        ' distance between points 0 and 1.
         Select Case Type
             Case CsDimensionType.Horizontal
-                If mirrorAngle <> 0 Then newEntity.Type = CsDimensionType.Aligned
+                If mirrorAngle <> 0 And mirrorAngle <> 90 Then newEntity.Type = CsDimensionType.Aligned
             Case CsDimensionType.Vertical
                 If mirrorAngle <> 90 Then newEntity.Type = CsDimensionType.Aligned
         End Select
@@ -1563,7 +1564,6 @@ Partial Public Class CsDimension
                 ' r1 is the tangent direction at the text point and is used to rotate the
                 ' label along the arc.
                 r1 = pointAngle - 90
-                Measurement = r1
 
                 dimText = Math.Round(pointAngle, 2) & Chr(186)
 
@@ -1620,6 +1620,7 @@ Partial Public Class CsDimension
 
                 'get angle data
                 dimText = Math.Round(getSweepAngle(tempStartAngle, tempEndAngle), 2)
+                Measurement = getSweepAngle(tempStartAngle, tempEndAngle)
 
                 'draw first extension
                 ap1 = getPointPolar(Points.Item(0), x, angle1)
@@ -2084,7 +2085,6 @@ Partial Public Class CsDimension
                     g.DrawPath(gPen, gg)
                 Case CsArrowType.ArrowClosedUnfilled
                     gg.CloseFigure()
-                    g.FillPath(gBrush, gg)
                     g.DrawPath(gPen, gg)
                 Case CsArrowType.ArrowOpen
                     g.DrawPath(gPen, gg)
@@ -2274,11 +2274,11 @@ Partial Public Class CsDimension
                     Case CsArrowType.DotFilled, CsArrowType.DotUnfilled
                         ' Full dots have a diameter equal to DimArrowSize, and small dots half
                         ' that.
-                        ep.RadiusX = Document.DocumentSettings.DimArrowSize / 2
-                        ep.RadiusY = Document.DocumentSettings.DimArrowSize / 2
+                        ep.RadiusX = convFeetToUnits(Document.DocumentSettings.DimArrowSize) / 2
+                        ep.RadiusY = convFeetToUnits(Document.DocumentSettings.DimArrowSize) / 2
                     Case CsArrowType.SmallDotFilled, CsArrowType.SmallDotUnfilled
-                        ep.RadiusX = Document.DocumentSettings.DimArrowSize / 4
-                        ep.RadiusY = Document.DocumentSettings.DimArrowSize / 4
+                        ep.RadiusX = convFeetToUnits(Document.DocumentSettings.DimArrowSize) / 4
+                        ep.RadiusY = convFeetToUnits(Document.DocumentSettings.DimArrowSize) / 4
                 End Select
 
                 ArrowPath.AddGeometry(ep)
