@@ -197,7 +197,9 @@ Public Class CsDistribution
                     End If
 
                 Next
-                i.TotalArea = i.ZonePath.GetArea(0.01, ToleranceType.Absolute)
+                If Not i.ZonePath Is Nothing Then
+                    i.TotalArea = i.ZonePath.GetArea(0.01, ToleranceType.Absolute)
+                End If
 
                 If doc.Units = CsUnits.English Then
                     ' Example: flow 10 over area 963 gives 10 * 96.3 / 963 = 1.0. In metric only
@@ -289,7 +291,11 @@ Public Class CsDistribution
                             ' Drip flow uses the low-volume conversion and label, unlike sprinkler
                             ' flow.
                             lvItem.SubItems(2).Text = Math.Round(convLowVolumeFlow(i.Flow), 2) & " " & getLowVolumeFlowLabel(False)
-                            lvItem.SubItems(3).Text = Math.Round(convInchesToInMm(i.PrecipRate), 2) & " " & getPrecipRateLabel(False)
+                            If i.TotalArea > 0 Then
+                                lvItem.SubItems(3).Text = Math.Round(convInchesToInMm(i.PrecipRate), 2) & " " & getPrecipRateLabel(False)
+                            Else
+                                lvItem.SubItems(3).Text = "N/A"
+                            End If
 
                         End If
 
