@@ -21,7 +21,7 @@ Public Class CsDoorWindow
     Public EndPoint As Point
     ''' <summary>
     ''' True when OrientationPoint lies on the 0 to 180 degree side of the StartPoint-to-EndPoint
-    ''' direction. It is recomputed only for Door types.
+    ''' direction. It is recomputed only for door styles, including DoorSliding.
     ''' </summary>
     Public IsLeft As Boolean
     Public Width As Double
@@ -95,17 +95,16 @@ Public Class CsDoorWindow
             Return pStyle
         End Get
         Set(ByVal value As CsDoorWindowStyle)
-            ' Same layer step as the Parent setter, but with the General layer type. With no
-            ' parent yet, the failure is swallowed.
+            ' Same layer step as the Parent setter. With no parent yet, the failure is swallowed.
             pStyle = value
             Dim lDoc As CsDocument
             Try
                 lDoc = Parent.ParentEntity.Document
                 Select Case pStyle
                     Case CsDoorWindowStyle.DoorSingle, CsDoorWindowStyle.DoorDouble
-                        lDoc.SetLayer("Doors", CsLayer.CsLayerType.General)
+                        lDoc.SetLayer("Doors", CsLayer.CsLayerType.DoorWindow)
                     Case CsDoorWindowStyle.DoorSliding, CsDoorWindowStyle.WindowSingle, CsDoorWindowStyle.WindowDoublePane
-                        lDoc.SetLayer("Windows", CsLayer.CsLayerType.General)
+                        lDoc.SetLayer("Windows", CsLayer.CsLayerType.DoorWindow)
                 End Select
             Catch ex As Exception
 
@@ -232,9 +231,8 @@ Public Class CsDoorWindow
         EndPoint = New Point(ptC2.X, ptC2.Y)
 
         'If DW is DOOR check if it opens outside or inside
-        If Type = CsDoorWindowType.Door Then
-            ' Type classes DoorSliding as a Window, so a sliding door's IsLeft is never recomputed
-            ' here and keeps its earlier value.
+        If Type = CsDoorWindowType.Door Or Style = CsDoorWindowStyle.DoorSliding Then
+            ' Type classes DoorSliding as a Window, so it is also tested by Style here.
             angl = getAngle(StartPoint, EndPoint)
             Dim orL As Double = getAngle(StartPoint, OrientationPoint)
             orL -= angl
@@ -374,14 +372,13 @@ Public Class CsDoorWindow
                 ptC2 = i
         End Select
 
-        ' Here the insertion point becomes the start of the opening, not the snapped point i as in
-        ' UpdatePoints. With Center alignment it therefore moves from the middle to one end.
-        InsertionPoint = ptC1
+        ' Here the insertion point becomes the snapped point i, as in UpdatePoints.
+        InsertionPoint = i
         StartPoint = New Point(ptC1.X, ptC1.Y)
         EndPoint = New Point(ptC2.X, ptC2.Y)
 
         'If DW is DOOR check if it opens outside or inside
-        If Type = CsDoorWindowType.Door Then
+        If Type = CsDoorWindowType.Door Or Style = CsDoorWindowStyle.DoorSliding Then
             angl = getAngle(StartPoint, EndPoint)
             Dim orL As Double = getAngle(StartPoint, OrientationPoint)
             orL -= angl
@@ -659,7 +656,7 @@ Public Class CsDoorWindow
         Dim pn As System.Drawing.Pen
         Dim brush As System.Drawing.Brush = Nothing
         Dim pn1 As New System.Drawing.Drawing2D.GraphicsPath
-        If UnableToFit Then Exit Sub
+        If UnableToFit Then pn1.Dispose() : Exit Sub
         Dim pline As CsPolyline = Parent.ParentEntity
         Dim p, p1, p2 As Point
         Dim angle As Double
@@ -789,6 +786,7 @@ Public Class CsDoorWindow
         If Not brush Is Nothing Then brush.Dispose()
         ' System.Drawing.Pen is IDisposable, so it is released after the last draw call.
         If Not pn Is Nothing Then pn.Dispose()
+        pn1.Dispose()
 
 
     End Sub
@@ -828,7 +826,7 @@ Public Class CsDoorWindow
         End Select
 
         'defining line thickness
-        If pline.LineThickness.Inherited Then
+        If Parent.LineThickness.Inherited Then
             lThick = doc.Layers.Item(txtString).LineThickness
         Else
             lThick = Parent.LineThickness.Thickness
