@@ -38,6 +38,7 @@ Public Class CsDoorsWindows
             ' swallowed, such as when there was no previous parent.
             pParent = value
             If pParent IsNot Nothing Then
+                If oldParent IsNot Nothing Then oldParent.EntityVisual.Children.Remove(Me.DataVisual)
                 pParent.EntityVisual.Children.Add(Me.DataVisual)
             Else
                 Try
@@ -137,7 +138,7 @@ Public Class CsDoorsWindows
             If i = pl.Points.Count - 2 Then
                 ' On a closed outline the last run is extended 0.01 past the start point along the
                 ' first segment.
-                If getDistance(pl.Points(0), pl.Points(pl.Points.Count - 1)) < 0.001 Then pc.Add(getPointPolar(pl.Points(0), 0.01, getAngle(pl.Points(0), pl.Points(1))))
+                If firstinsertion Then pc.Add(getPointPolar(pl.Points(0), 0.01, getAngle(pl.Points(0), pl.Points(1))))
                 al.Add(pc)
             End If
         Next
