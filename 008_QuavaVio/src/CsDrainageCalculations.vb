@@ -201,7 +201,7 @@ Public Class CsDrainageCalculations
                 If csApp.ActiveDocument.Units = CsUnits.English Then
                     row.Add(Math.Round(convInchesToInCm(area.GrateOpenSurfaceArea), 2) & " sq " & getInCmLabel(False), csApp.LanguageSettings.DcGrateSurfaceArea)
                 Else
-                    row.Add(Math.Round(convInchesToInCm(area.GrateOpenSurfaceArea * 6.4516), 2) & " sq " & getInCmLabel(False), csApp.LanguageSettings.DcGrateSurfaceArea)
+                    row.Add(Math.Round(area.GrateOpenSurfaceArea * 6.4516, 2) & " sq " & getInCmLabel(False), csApp.LanguageSettings.DcGrateSurfaceArea)
                 End If
                 table.Rows.Add(row)
             Next
