@@ -81,7 +81,10 @@ Public Class CsDrawingBackupManager
 
         filesCollection.Clear()
 
+        Dim groupName As String = drawingName
+
         For Each drawingFile In drawingsDirectory.GetFiles(drawingName & "-*.ixrorio").
+                    Where(Function(f) isInDrawingGroup(f.Name, groupName)).
                     OrderByDescending(Function(f) f.LastWriteTime)
 
             ' The drawingName parameter is reused here to hold the full backup file name,
@@ -95,6 +98,11 @@ Public Class CsDrawingBackupManager
         Next
 
     End Sub
+
+    Private Function isInDrawingGroup(fileName As String, drawingName As String) As Boolean
+        fileName = Path.GetFileName(fileName)
+        Return fileName.Substring(0, fileName.LastIndexOf("-")).Equals(drawingName, StringComparison.OrdinalIgnoreCase)
+    End Function
 
     Private Sub setBackupTotalSize()
 
@@ -170,6 +178,8 @@ Public Class CsDrawingBackupManager
                 For Each drawingItem In drawingItems
 
                     backupFiles = Directory.GetFiles(backupFolder & "\", drawingItem.FileName & "-*.ixrorio")
+                    Dim groupName As String = drawingItem.FileName
+                    backupFiles = backupFiles.Where(Function(f) isInDrawingGroup(f, groupName)).ToArray()
 
                     For i = 0 To backupFiles.Length - 1
                         Try
