@@ -73,6 +73,8 @@ Public Class CsDrawingTimeEditor
                 csSrcDrawing.SessionTime = CInt(txtHours.Text) * 60 * 60 + CInt(txtMinutes.Text) * 60
 
             Catch ex As Exception
+                MsgBox("The time could not be saved: " & ex.Message)
+                Exit Sub
             End Try
 
             Me.Close()
