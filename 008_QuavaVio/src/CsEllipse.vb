@@ -662,7 +662,7 @@ Public Class CsEllipse
         Dim Rbrush As Media.Brush
         Dim RpenGDI As System.Drawing.Pen
         Dim RbrushGDI As System.Drawing.Brush
-        Dim gpPath As New System.Drawing.Drawing2D.GraphicsPath
+        Dim gpPath As System.Drawing.Drawing2D.GraphicsPath
         If ParentType = CsParentType.Document Then
             If IsEntityVisible(SheetNumber, Layer, Document) = False Then Exit Sub
         ElseIf ParentType = CsParentType.IsNothing Then
@@ -686,6 +686,7 @@ Public Class CsEllipse
             rad = Abs(EndPoint.X - StartPoint.X)
             rady = Abs(EndPoint.Y - StartPoint.Y)
         End If
+        gpPath = New System.Drawing.Drawing2D.GraphicsPath
         gpPath.AddEllipse(New RectangleF(np.X - rad, np.Y - rady, rad * 2, rady * 2))
 
         setEntityBrushAndPen(Me, Rbrush, Rpen, CsUpdateType.Redraw)
