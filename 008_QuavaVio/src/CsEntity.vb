@@ -183,7 +183,7 @@ Public MustInherit Class CsEntity
                                 If sr.LineThickness.Inherited = True Then
                                     entity.Fill.HatchThickness = Document.Layers(sr.Layer).LineThickness
                                 Else
-                                    sr.Fill.HatchThickness = pLineThickness.Thickness
+                                    entity.Fill.HatchThickness = pLineThickness.Thickness
                                 End If
                                 entity.Fill.Update()
                             End If
@@ -599,6 +599,11 @@ Public MustInherit Class CsEntity
                     srb = MainVisual.ContentBounds
                 End If
                 If srb.IsEmpty = False Then
+                    If set1 = False Then
+                        ul = srb.TopLeft
+                        lr = srb.BottomRight
+                        set1 = True
+                    End If
                     If srb.X < ul.X Then
                         ul.X = srb.X
                     End If
@@ -621,6 +626,11 @@ Public MustInherit Class CsEntity
                         Dim spr As CsSprinkler = CType(DataObject, CsSprinkler)
                         refb = spr.ArcVisual.ContentBounds
                         If refb.IsEmpty = False Then
+                            If set1 = False Then
+                                ul = refb.TopLeft
+                                lr = refb.BottomRight
+                                set1 = True
+                            End If
                             If refb.X < ul.X Then
                                 ul.X = refb.X
                             End If
