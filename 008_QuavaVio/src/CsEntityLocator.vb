@@ -200,6 +200,7 @@ Public Class CsEntityLocator
         Dim area As CsEntityArea
         Dim i, D, tot As Integer
         Dim ent As CsEntity
+        Dim failed As New System.Collections.Generic.List(Of CsEntityArea)
 
         If lvAreas.SelectedItems.Count > 0 Then
             OpenProgress()
@@ -215,10 +216,11 @@ Public Class CsEntityLocator
                 For Each ent In area.Entities
                     D += 1
                     Try
-                        ' A failed delete is ignored, so the rest are still deleted and the
-                        ' progress still advances.
+                        ' A failed delete does not stop the rest, and the progress still advances.
+                        ' The row of its area is kept.
                         ent.Delete(False)
                     Catch ex As Exception
+                        failed.Add(area)
                     End Try
 
                     SetProgress(D / tot * 100, "")
@@ -226,7 +228,9 @@ Public Class CsEntityLocator
             Next
             ' This runs backwards because removing a row also removes it from SelectedItems.
             For i = lvAreas.SelectedItems.Count - 1 To 0 Step -1
-                lvAreas.Items.Remove(lvAreas.SelectedItems(i))
+                If Not failed.Contains(lvAreas.SelectedItems(i).Tag) Then
+                    lvAreas.Items.Remove(lvAreas.SelectedItems(i))
+                End If
             Next
             CloseProgress()
         End If
