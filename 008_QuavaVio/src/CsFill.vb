@@ -608,9 +608,11 @@ Public Class CsFill
 
             ' Update is not called here, so the brushes still reflect the previous settings until
             ' the caller calls it.
+            rs.Close()
             Return True
         End If
 
+        rs.Close()
         Return False
     End Function
     ''' <summary>
