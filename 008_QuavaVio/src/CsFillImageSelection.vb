@@ -159,11 +159,12 @@ Public Class CsFillImageSelection
 
                 Dim imgCell As New DataGridViewImageCell
                 imgCell.Value = buildThumbnail(fullImage)
+                fullImage.Dispose()
                 imgCell.Tag = filePaths(index)
 
                 imageRow.Cells.Add(imgCell)
             Catch ex As Exception
-
+                Continue For
             End Try
 
             imageColumn += 1
