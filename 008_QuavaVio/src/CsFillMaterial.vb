@@ -122,11 +122,16 @@ Partial Public Class CsFillMaterial
                 Me.EquipmentCode = lrs("EquipmentCode").Value
                 Me.PartNumber = lrs("PartNumber").Value
                 Me.SupplierCode = lrs("SupplierCode").Value
+                lrs2.Close()
+                lrs.Close()
                 Return True
             Else
+                lrs2.Close()
+                lrs.Close()
                 Return False
             End If
         Else
+            lrs.Close()
             Return False
         End If
     End Function
@@ -184,6 +189,8 @@ Partial Public Class CsFillMaterial
     Public Function Clone() As CsFillMaterial
         Dim ReturnValue As New CsFillMaterial
         ReturnValue.Key = Me.Key
+        ReturnValue.CategoryKey = Me.CategoryKey
+        ReturnValue.CategoryName = Me.CategoryName
         ReturnValue.Description = Me.Description
         ReturnValue.PriceType = Me.PriceType
         ReturnValue.Fill = Me.Fill.Clone()
