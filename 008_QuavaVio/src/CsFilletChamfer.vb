@@ -248,6 +248,9 @@ Public Class CsFilletChamfer
                     index2 = line2.Points.Count - 2
                     segment2.StartPoint = line2.Points(line2.Points.Count - 1)
                     segment2.EndPoint = line2.Points(line2.Points.Count - 2)
+                Else
+                    MsgBox("Unable to chamfer line:  The specified end does not meet another segment.")
+                    Return Nothing
                 End If
             Else
                 segment1.StartPoint = line1.Points(index1)
@@ -451,7 +454,7 @@ Public Class CsFilletChamfer
                         End If
                         line1.Update(CsUpdateType.Redraw)
                         If line2.Points.Count = 2 Then
-                            If getDistance(line2.Points(0), segment3.EndPoint) < getDistance(line2.Points(line2.Points.Count - 1), segment3.EndPoint) Then
+                            If getDistance(line2.Points(0), tmpPoint) < getDistance(line2.Points(line2.Points.Count - 1), tmpPoint) Then
                                 line2.Points(0) = New Point(segment3.EndPoint.X, segment3.EndPoint.Y)
                             Else
                                 line2.Points(line2.Points.Count - 1) = New Point(segment3.EndPoint.X, segment3.EndPoint.Y)
