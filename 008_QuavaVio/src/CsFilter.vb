@@ -69,6 +69,7 @@ Public Class CsFilter
             Return Me.pSymRef
         End Get
         Set(ByVal Value As CsSymbolReference)
+            If Me.pSymRef IsNot Nothing Then Me.pSymRef.EntityVisual.Children.Remove(Me.DataVisual)
             Me.pSymRef = Value
             ' Attaching DataVisual to the new symbol's visual can throw, for example when Value is
             ' Nothing or DataVisual already has a parent. Any such failure is ignored, and the
@@ -170,11 +171,16 @@ Public Class CsFilter
                 Me.SupplierCode = rsF.Fields("SupplierCode").Value
                 Me.TiedAssembly = rsF.Fields("TiedAssembly").Value
 
+                rsM.Close()
+                rsF.Close()
                 Return True
             Else
+                rsM.Close()
+                rsF.Close()
                 Return False
             End If
         Else
+            rsF.Close()
             Return False
         End If
 
