@@ -40,9 +40,10 @@ Public Class CsFixture
             SymbolReference = pSymRef
         End Get
         Set(value As CsSymbolReference)
+            If pSymRef IsNot Nothing Then pSymRef.EntityVisual.Children.Remove(DataVisual)
             pSymRef = value
-            ' A Nothing value, or a DataVisual that already has a parent, throws here. The error
-            ' is discarded, so pSymRef is still replaced even when the visual is not attached.
+            ' A Nothing value throws here. The error is discarded, so pSymRef is still replaced
+            ' even when the visual is not attached.
             Try
                 pSymRef.EntityVisual.Children.Add(DataVisual)
             Catch ex As Exception
@@ -95,23 +96,33 @@ Public Class CsFixture
             Me.BasePartNumber = rs.Fields("BasePartNumber").Value
             Me.BaseDescription = rs.Fields("Description").Value
             Me.ManufacturerKey = rs("ManufacturerKey").Value
+            Dim lookup As ADODB.Recordset = Nothing
             Try
                 ' A missing row or a null name raises an error here. Catching it leaves the name
                 ' empty instead of failing the whole load.
-                ManufacturerName = liConn.Execute("SELECT Name FROM LightingManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'").Fields(0).Value
+                lookup = liConn.Execute("SELECT Name FROM LightingManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                ManufacturerName = lookup.Fields(0).Value
             Catch ex As Exception
                 ManufacturerName = ""
+            Finally
+                If lookup IsNot Nothing Then lookup.Close()
+                lookup = Nothing
             End Try
             CategoryKey = rs("CategoryKey").Value
             Try
-                CategoryName = liConn.Execute("SELECT Name FROM FixtureCategories WHERE Key = '" & Replace(CategoryKey, "'", "''") & "'").Fields(0).Value
+                lookup = liConn.Execute("SELECT Name FROM FixtureCategories WHERE Key = '" & Replace(CategoryKey, "'", "''") & "'")
+                CategoryName = lookup.Fields(0).Value
             Catch ex As Exception
                 CategoryName = ""
+            Finally
+                If lookup IsNot Nothing Then lookup.Close()
             End Try
             Me.Symbol = rs.Fields("Symbol").Value
             Me.Color = convStringToMediaColor(rs.Fields("Color").Value)
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
 
@@ -149,8 +160,10 @@ Public Class CsFixture
             Me.SupplierCode = rs("SupplierCode").Value
             Me.TiedAssembly = rs("TiedAssembly").Value
 
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
 
@@ -160,7 +173,7 @@ Public Class CsFixture
         Dim rs As New ADODB.Recordset
         Dim sql As String
 
-        sql = "SELECT * FROM Fixtures WHERE Key = '" & Replace(Me.BaseKey, "'", "''") & "'"
+        sql = "SELECT * FROM FixtureBases WHERE Key = '" & Replace(Me.BaseKey, "'", "''") & "'"
         rs.Open(sql, liConn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
 
         ' Only an existing row is updated; no row is ever inserted.
