@@ -42,8 +42,10 @@ Public Class CsFixtureComponent
             Me.EquipmentCode = rs("EquipmentCode").Value
             Me.PartNumber = rs("PartNumber").Value
             Me.SupplierCode = rs("SupplierCode").Value
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
 
@@ -113,6 +115,7 @@ Public Class CsFixtureComponent
         Clone.ManufacturerKey = Me.ManufacturerKey
         Clone.Description = Me.Description
         Clone.Type = Me.Type
+        Clone.Included = Me.Included
         Clone.ListPrice = Me.ListPrice
         Clone.DiscountRate = Me.DiscountRate
         Clone.LaborRate = Me.LaborRate
