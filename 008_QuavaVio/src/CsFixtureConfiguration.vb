@@ -44,8 +44,10 @@ Public Class CsFixtureConfiguration
             Me.PartNumber = rs("PartNumber").Value
             Me.SupplierCode = rs("SupplierCode").Value
             Me.TiedAssembly = rs("TiedAssembly").Value
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
 
@@ -59,6 +61,7 @@ Public Class CsFixtureConfiguration
         rs.Open(sql, liConn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
 
         If Not rs.EOF And Not rs.BOF Then
+            rs.Fields("Description").Value = Me.Description
             rs.Fields("NumberOfLamps").Value = Me.NumberOfLamps
             ' With no lamp, the stored LampKey is left as it was.
             If Me.Lamp IsNot Nothing Then rs.Fields("LampKey").Value = Me.Lamp.Key
@@ -109,6 +112,8 @@ Public Class CsFixtureConfiguration
         Clone.Key = Me.Key
         Clone.Description = Me.Description
         Clone.NumberOfLamps = Me.NumberOfLamps
+        If Me.Lamp IsNot Nothing Then Clone.Lamp = Me.Lamp.Clone
+        Clone.SymbolLabel = Me.SymbolLabel
         Clone.ListPrice = Me.ListPrice
         Clone.DiscountRate = Me.DiscountRate
         Clone.LaborRate = Me.LaborRate
