@@ -36,6 +36,7 @@ Partial Public Class CsFixtureDatabase
         ' Must be set before the loop, because assigning cell.Value below raises CellValueChanged
         ' again for each copied cell.
         cancelEvents = True
+        Try
         ' An edit is copied to every selected cell in the edited column, so one change can update
         ' several fixtures.
         For Each cell In dgFixtures.SelectedCells
@@ -79,7 +80,7 @@ Partial Public Class CsFixtureDatabase
                 Try
                     ' Fields(0) throws on an empty result, so a part number with no match for the
                     ' current manufacturer lands in the Catch.
-                    lampKey = liConn.Execute("SELECT Key FROM Lamps WHERE PartNumber = '" & sqlText(sCell.Value) & "' AND ManufacturerKey = '" & sqlText(cmbManufacturers.SelectedItem.Value) & "'").Fields(0).Value
+                    lampKey = liConn.Execute("SELECT Key FROM Lamps WHERE PartNumber = '" & sqlText(sCell.Value) & "' AND PartNumber <> '' AND ManufacturerKey = '" & sqlText(cmbManufacturers.SelectedItem.Value) & "'").Fields(0).Value
                     lampPartNumber = CStr(sCell.Value)
                 Catch ex As Exception
                     ' An empty entry clears the lamp without a message.
@@ -97,7 +98,9 @@ Partial Public Class CsFixtureDatabase
                     liConn.Execute("UPDATE Fixtures SET LampKey = '" & sqlText(lampKey) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
                 Next
         End Select
-        cancelEvents = False
+        Finally
+            cancelEvents = False
+        End Try
     End Sub
 
     Private Sub dgFixtures_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgFixtures.CellClick
@@ -116,7 +119,7 @@ Partial Public Class CsFixtureDatabase
                 ' Opens below the row unless it would run past the bottom of the screen, in which
                 ' case it is moved up.
                 If (p1.Y + lampForm.Height) > currentScreen.Bounds.Bottom Then
-                    lampForm.Top = p1.Y + cellRect.Height - lampForm.Height
+                    lampForm.Top = p1.Y - cellRect.Height - lampForm.Height
                 Else
                     lampForm.Top = p1.Y
                 End If
