@@ -15,12 +15,11 @@ Public Class CsHatchComboBox
                 txtHatchPattern.Text = value
             End If
 
-            ' If the lookup or thumbnail throws, the error is dropped and picMain keeps its
-            ' previous image.
+            ' If the lookup or thumbnail throws, the error is dropped and picMain is cleared.
             Try
                 picMain.Image = Hatches(pHatchPattern).GetThumbnail(20)
             Catch ex As Exception
-
+                picMain.Image = Nothing
             End Try
 
             ' This is raised on every assignment, even when the value is unchanged.
