@@ -35,6 +35,7 @@ Public Class CsHatchSelection
 
         Array.Sort(Hatchnames)
 
+        Me.lvMain.Items.Clear()
         Me.ilMain.Images.Clear()
 
         For i = 0 To Hatchnames.Count - 1
