@@ -8,7 +8,7 @@ Public Class CsHydraulicsForm
 
     Private Sub IsHydraulicsForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         saveFormSettings(Me)
-        saveRunsets()
+        If Not doc Is Nothing Then saveRunsets()
         ' The form is only hidden after the settings and run sets are saved.
         Me.Visible = False
     End Sub
