@@ -199,7 +199,11 @@ Inherits CsEntity
                     Document = Parent
                     SheetNumber = Document.ActiveSheetNumber
                     Layer = Parent.ActiveLayer.Name
-                    Document.Drawing.Children.Add(EntityVisual)
+                    If Document.Sheets(SheetNumber).IsMasterSheet Then
+                        Document.MasterDrawing.Children.Add(EntityVisual)
+                    Else
+                        Document.Drawing.Children.Add(EntityVisual)
+                    End If
                 Case CsParentType.Symbol
                     Document = Parent.Document
                 Case CsParentType.SymbolReference
@@ -409,6 +413,8 @@ Inherits CsEntity
             newImage = New CsImage(ParentContainer, Type, FileName)
         End If
         newImage.SheetNumber = SheetNumber
+        newImage.ImageEmbedded = ImageEmbedded
+        newImage.Opacity = Opacity
         newImage.Layer = Layer
         ' Scale and rotation pivot on the insertion point, so they leave it where it is set here.
         newImage.InsertionPoint = InsertionPoint
@@ -681,28 +687,28 @@ Inherits CsEntity
             Case "bmp"
                 Dim fs As IO.Stream = IO.File.Open(FileName, IO.FileMode.Create)
                 Dim encoder As System.Windows.Media.Imaging.BmpBitmapEncoder = New System.Windows.Media.Imaging.BmpBitmapEncoder()
-                encoder.Frames.Add(Image)
+                encoder.Frames.Add(Windows.Media.Imaging.BitmapFrame.Create(Image))
                 encoder.Save(fs)
                 fs.Close()
             Case "jpg"
                 Dim fs As IO.Stream = IO.File.Open(FileName, IO.FileMode.Create)
                 Dim encoder As System.Windows.Media.Imaging.JpegBitmapEncoder = New System.Windows.Media.Imaging.JpegBitmapEncoder()
                 encoder.QualityLevel = 80
-                encoder.Frames.Add(Image)
+                encoder.Frames.Add(Windows.Media.Imaging.BitmapFrame.Create(Image))
                 encoder.Save(fs)
                 fs.Close()
             Case "png"
                 Dim fs As IO.Stream = IO.File.Open(FileName, IO.FileMode.Create)
                 Dim encoder As System.Windows.Media.Imaging.PngBitmapEncoder = New System.Windows.Media.Imaging.PngBitmapEncoder
                 encoder.Interlace = System.Windows.Media.Imaging.PngInterlaceOption.On
-                encoder.Frames.Add(Image)
+                encoder.Frames.Add(Windows.Media.Imaging.BitmapFrame.Create(Image))
                 encoder.Save(fs)
                 fs.Close()
             Case "tif", "tiff"
                 Dim fs As IO.Stream = IO.File.Open(FileName, IO.FileMode.Create)
                 Dim encoder As System.Windows.Media.Imaging.TiffBitmapEncoder = New System.Windows.Media.Imaging.TiffBitmapEncoder
                 encoder.Compression = Windows.Media.Imaging.TiffCompressOption.Default
-                encoder.Frames.Add(Image)
+                encoder.Frames.Add(Windows.Media.Imaging.BitmapFrame.Create(Image))
                 encoder.Save(fs)
                 fs.Close()
             Case Else
@@ -815,8 +821,11 @@ Inherits CsEntity
 
         rotateTransform = New Windows.Media.RotateTransform(Angle, BasePoint.X, BasePoint.Y)
         ' The visuals spin about the insertion point, while the insertion point itself is rotated
-        ' about BasePoint. With any other base point the picture's centre moves as well.
+        ' about BasePoint and the visuals follow it. With any other base point the picture's
+        ' centre moves as well.
         pInsertionPoint = rotateTransform.Transform(pInsertionPoint)
+        translateTransform.X = pInsertionPoint.X
+        translateTransform.Y = pInsertionPoint.Y
         pRotation = newRotation
     End Sub
 
@@ -926,11 +935,13 @@ Inherits CsEntity
             If Not (SheetNumber = Document.ActiveSheetNumber Or (Document.Sheets(SheetNumber).IsMasterSheet And Document.Sheets(Document.ActiveSheetNumber).ShowMasterSheet)) Or Document.Layers(Layer).Visible = False Then
                 drawingContext.Close()
                 drawingContextTrans.Close()
+                drawingContextGrips.Close()
                 Exit Sub
             End If
         ElseIf ParentType = CsParentType.IsNothing Then
             drawingContext.Close()
             drawingContextTrans.Close()
+            drawingContextGrips.Close()
             Exit Sub
         ElseIf ParentType = CsParentType.Symbol Then
             'do nothing
@@ -939,6 +950,7 @@ Inherits CsEntity
             If Not (Parent.SheetNumber = Document.ActiveSheetNumber Or (Document.Sheets(Parent.SheetNumber).IsMasterSheet And Document.Sheets(Document.ActiveSheetNumber).ShowMasterSheet)) Or Document.Layers(Parent.Layer).Visible = False Then
                 drawingContext.Close()
                 drawingContextTrans.Close()
+                drawingContextGrips.Close()
                 Exit Sub
             End If
         End If
@@ -998,10 +1010,19 @@ Inherits CsEntity
         If ParentType = CsParentType.Document Then
             ' Visibility is checked after conversion, so a conversion failure exits silently even
             ' for hidden images.
-            If IsEntityVisible(SheetNumber, Layer, Document) = False Then Exit Sub
+            If IsEntityVisible(SheetNumber, Layer, Document) = False Then
+                gdiImage.Dispose()
+                Exit Sub
+            End If
         Else
-            If ParentType = CsParentType.IsNothing Then Exit Sub
-            If IsEntityVisible(Parent.SheetNumber, Parent.Layer, Document) = False Then Exit Sub
+            If ParentType = CsParentType.IsNothing Then
+                gdiImage.Dispose()
+                Exit Sub
+            End If
+            If IsEntityVisible(Parent.SheetNumber, Parent.Layer, Document) = False Then
+                gdiImage.Dispose()
+                Exit Sub
+            End If
         End If
         Try
             ' Only exactly 90 and 270 use the flipped bitmap and this corner set. Any other angle,
@@ -1026,6 +1047,8 @@ Inherits CsEntity
             g.DrawImage(gdiImage, dp)
         Catch ex As Exception
             MsgBox("Error printing GDI image:  " & ex.Message)
+        Finally
+            gdiImage.Dispose()
         End Try
     End Sub
 
