@@ -66,11 +66,15 @@ Partial Public Class CsImageForm2
                 End If
             Case Keys.Left
                 'move view left
-                returnVal = True
-                offset.X += 50
-                setTransform()
+                If modInterface.ModifierKeyPressed() Then
+                    returnVal = True
+                    offset.X += 50
+                    setTransform()
+                End If
 
         End Select
+
+        e.SuppressKeyPress = returnVal
 
     End Sub
 
@@ -229,6 +233,7 @@ Partial Public Class CsImageForm2
                 Else
                     MsgBox("Invalid width value:  The image width value cannot exeed the original value of (" & imageHold.PixelHeight & ")")
                 End If
+                e.Cancel = True
             End If
         End If
     End Sub

@@ -894,6 +894,7 @@ Partial Class CsImageForm2
         'btnResizeCancel
         '
         Me.btnResizeCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnResizeCancel.CausesValidation = False
         Me.btnResizeCancel.Location = New System.Drawing.Point(1141, 140)
         Me.btnResizeCancel.Margin = New System.Windows.Forms.Padding(4)
         Me.btnResizeCancel.Name = "btnResizeCancel"
