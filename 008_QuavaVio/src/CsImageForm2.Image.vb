@@ -111,7 +111,7 @@ Partial Public Class CsImageForm2
 
 
             Me.tsStatusMegapixels.Text = Math.Round(Mpixels, rounder)
-            Me.txtMegaPixels.Text = Math.Round((Mpixels * scaleFactor), rounder)
+            Me.txtMegaPixels.Text = Math.Round((Mpixels * scaleFactor * scaleFactor), rounder)
 
         Else
 
@@ -411,6 +411,16 @@ Partial Public Class CsImageForm2
                 rect.Height = lHeight * scale
                 rect.X = 10
                 rect.Y = (Me.canvas.ActualHeight - rect.Height) / 2
+
+                Select Case Me.Rotation
+                    Case Rotation.Rotate90
+                        rect.X += rect.Width
+                    Case Rotation.Rotate180
+                        rect.X += rect.Width
+                        rect.Y += rect.Height
+                    Case Rotation.Rotate270
+                        rect.Y += rect.Height
+                End Select
             Else
                 'Height Locks
                 Me.scale = (Me.canvas.ActualHeight - 20) / lHeight
@@ -654,7 +664,7 @@ Partial Public Class CsImageForm2
             Try
 
                 ' Clearing pdfDoc makes setImageFromPdfPage do nothing for later page selections.
-                Me.pdfDoc = Nothing
+                Me.closePdfDoc()
                 Me.imageLoadType = CsImageLoadTypeEnum.File
 
                 Me.FileName = eImage.FileName
@@ -688,6 +698,7 @@ Partial Public Class CsImageForm2
             Try
                 ' This .jpg path next to the PDF is the base for each page's default save name.
                 Me.pdfFileName = System.IO.Path.GetDirectoryName(ePdf.FileName) & "\" & IO.Path.GetFileNameWithoutExtension(ePdf.FileName) & ".jpg"
+                Me.closePdfDoc()
                 Me.pdfDoc = New PdfDocument(ePdf.FileName)
 
 
@@ -728,6 +739,12 @@ Partial Public Class CsImageForm2
             End Try
 
             CloseProgress()
+        End If
+    End Sub
+    Private Sub closePdfDoc()
+        If Me.pdfDoc Is Nothing = False Then
+            Me.pdfDoc.Close()
+            Me.pdfDoc = Nothing
         End If
     End Sub
     Private Sub setImageFromPdfPage(ByVal page As Int32)
@@ -772,6 +789,7 @@ Partial Public Class CsImageForm2
                 Dim _Image As Bitmap = Me.pdfDoc.SaveAsImage(page, CInt(dpi), CInt(dpi))
 
                 Me.Image = convBitmap2BitmapSource(_Image)
+                _Image.Dispose()
 
                 If Me.cmbSaveType.SelectedIndex = 0 Then
                     Me.ImageNeedsSaving = True
@@ -810,7 +828,7 @@ Partial Public Class CsImageForm2
 
         If System.Windows.Forms.Clipboard.ContainsImage Then
             'A Bitmap found
-            Me.pdfDoc = Nothing
+            Me.closePdfDoc()
             ' This name becomes the save dialog default, so JPEG is listed first.
             Me.FileName = "Clipboard_Image.jpg"
             Me.Image = System.Windows.Clipboard.GetImage()
@@ -824,7 +842,7 @@ Partial Public Class CsImageForm2
 
             Dim eFiles As System.Collections.Specialized.StringCollection = System.Windows.Forms.Clipboard.GetFileDropList()
 
-            Me.pdfDoc = Nothing
+            Me.closePdfDoc()
 
             For Each s As String In eFiles
                 Try
