@@ -50,6 +50,9 @@ Partial Public Class CsImportDwg
     ''' call.
     ''' </summary>
     Private Sub dgLayers_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLayers.CellContentClick
+        If e.RowIndex < 0 Then
+            Exit Sub
+        End If
         Select Case dgLayers.Columns(e.ColumnIndex).Name
             Case "ColVisible"
                 layerTimer.Stop()
