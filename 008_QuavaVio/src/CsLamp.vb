@@ -51,8 +51,10 @@ Public Class CsLamp
             EquipmentCode = rs.Fields("EquipmentCode").Value
             PartNumber = rs.Fields("PartNumber").Value
             SupplierCode = rs.Fields("SupplierCode").Value
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
 
