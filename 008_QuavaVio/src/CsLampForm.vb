@@ -86,6 +86,7 @@ Public Class CsLampForm
                 MsgBox("Error loading lamp:  Record not found.")
             End If
         Catch ex As Exception
+            MsgBox("Error loading lamp:  " & ex.Message)
 
         End Try
 
