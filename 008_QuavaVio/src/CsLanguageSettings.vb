@@ -392,6 +392,9 @@ Public Class CsLanguageSettings
             Catch ex As Exception
                 ' The error is shown and swallowed; Save carries on with the next key.
                 MsgBox("Error Saving LanguageSettings (" & key & "):  " & ex.Message)
+            Finally
+                If mainConnection.EditMode <> EditModeEnum.adEditNone Then mainConnection.CancelUpdate()
+                mainConnection.Close()
             End Try
             ' The key leaves the queue whether or not the write succeeded, so a caption whose
             ' Update failed is not retried by a later Save unless the property is set again.
