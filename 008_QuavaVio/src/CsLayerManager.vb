@@ -349,7 +349,7 @@ Public Class CsLayerManager
 
                 layer.Locked = Not (layer.Locked)
 
-                If layer.Locked = False Then
+                If layer.Locked = True Then
 
                     For i As Integer = doc.Selection.Items.Count - 1 To 0 Step -1
 
@@ -452,8 +452,8 @@ Public Class CsLayerManager
 
                         cancelLostFocus = True
                         dgMain.CancelEdit()
-                        cancelLostFocus = False
                         MsgBox("Door and Window layers cannot be renamed.")
+                        cancelLostFocus = False
 
                         Exit Sub
 
@@ -541,6 +541,7 @@ Public Class CsLayerManager
                     layersCollection = New Microsoft.VisualBasic.Collection
 
                     strCell = row.Cells(3)
+                    Dim oldName As String = layer.Name
 
                     Try
 
@@ -570,6 +571,13 @@ Public Class CsLayerManager
                         ' Any failure during the rename is reported as a duplicate name. The cell
                         ' is restored with events suppressed, so the restore does not re-enter
                         ' this handler.
+                        layer.Name = oldName
+                        If doc.Layers.Count < layersCollection.Count Then
+                            doc.Layers = New CsLayers
+                            For Each loadLayer In layersCollection
+                                doc.Layers.Add(loadLayer)
+                            Next
+                        End If
                         cancelLostFocus = True
                         MsgBox("Layer names must be unique.")
                         cancelEvents = True
@@ -694,22 +702,26 @@ Public Class CsLayerManager
             layer = doc.Layers(row.Tag)
         Else
             MsgBox("No layer has been selected for deletion.  Click on any part of the layer row to select it.  Selected layers will highlight with a blue background.")
+            cancelLostFocus = False
             Exit Sub
         End If
 
         If doc.Layers.Count <= 1 Then
             MsgBox("The selected layer cannot be deleted.  At least 1 layer must exist on the drawing.")
+            cancelLostFocus = False
             Exit Sub
         End If
 
         If layer.Name = "0" Then
             MsgBox("Layer 0 cannot be delete.")
+            cancelLostFocus = False
             Exit Sub
         End If
 
         Select Case layer.Type
             Case CsLayer.CsLayerType.DoorWindow
                 MsgBox("Doors or Windows layers cannot be deleted.")
+                cancelLostFocus = False
                 Exit Sub
         End Select
 
@@ -734,10 +746,10 @@ Public Class CsLayerManager
                 For Each row2 In dgMain.Rows
                     If CStr(row2.Tag) = "0" Then
                         imgCell = row2.Cells(0)
-                        imgCell.Value = My.Resources.LayerImages.Layer_On
+                        imgCell.Value = layerOn
                     Else
                         imgCell = row2.Cells(0)
-                        imgCell.Value = My.Resources.LayerImages.Layer_Off
+                        imgCell.Value = layerOff
                     End If
                 Next
             End If
@@ -807,8 +819,9 @@ Public Class CsLayerManager
 
         If IsNumeric(percent) Then
             ' CInt rounds half to even, so "24.5" becomes 24 and is refused, while "24.6" becomes
-            ' 25 and passes. Rejection only refocuses the box; e.Cancel is not set.
+            ' 25 and passes. Rejection refocuses the box and sets e.Cancel.
             If CInt(percent) < 25 Or CInt(percent) > 400 Then
+                e.Cancel = True
                 MsgBox("Layer line thickness scaling percent field must be a numeric value between 25% and 400%.")
                 cmbLineThicknessPercent.Focus()
                 cmbLineThicknessPercent.SelectAll()
