@@ -216,8 +216,7 @@ Public Class CsLeader
 
             'get path bounds
             Dim BoundingPath As System.Windows.Media.PathGeometry = getBoundingPath()
-            ' When there is no text box, min and max keep their default of (0,0) before the
-            ' content bounds are merged in.
+            ' When there is no text box, min and max start from the content bounds below.
             If Not BoundingPath.Bounds.IsEmpty Then
 
                 tBounds = BoundingPath.Bounds
@@ -233,6 +232,11 @@ Public Class CsLeader
                 tBounds = SelectionVisual.ContentBounds
             Else
                 tBounds = MainVisual.ContentBounds
+            End If
+
+            If BoundingPath.Bounds.IsEmpty AndAlso Not tBounds.IsEmpty Then
+                min = tBounds.TopLeft
+                max = tBounds.BottomRight
             End If
 
             If tBounds.X < min.X Then min.X = tBounds.X
@@ -1013,7 +1017,7 @@ Public Class CsLeader
                 End If
 
                 'Add the corner points
-                If ((angle >= 0 And angle) <= 90 Or (angle >= 270 And angle < 360)) Then
+                If ((angle >= 0 And angle <= 90) Or (angle >= 270 And angle < 360)) Then
                     ' Subtracting Bounds.X puts the ink edge, not the glyph origin, at the offset.
                     ' For example, with last X 10, TextSize 1 (offset 0.25), Bounds.X 0.05 and
                     ' width 3, tPoint.X becomes 10.2. The ink starts at 10.25 and the extension
@@ -1506,11 +1510,15 @@ Public Class CsLeader
                 matrix.Translate(ptF.X, -ptF.Y) 'translate negative from bottom
                 matrix.Scale(1, -1)
                 'change the path so the mirroring don't mirror the text
+                gp.Dispose()
                 gp = New System.Drawing.Drawing2D.GraphicsPath
-                gp.AddString(Text, gFontFamily, textstyle, CSng(TextSize), New System.Drawing.PointF(0, 0), System.Drawing.StringFormat.GenericDefault)
+                gp.AddString(Text, gFontFamily, textstyle, CSng(TextSize) * widenFactor, New System.Drawing.PointF(0, 0), System.Drawing.StringFormat.GenericDefault)
                 gp.Transform(matrix)
 
                 g.FillPath(GDIBrush, gp)
+                gp.Dispose()
+                matrix.Dispose()
+                gFontFamily.Dispose()
 
             End If
 
@@ -1533,6 +1541,7 @@ Public Class CsLeader
 
             gp2.AddLines(pts)
             g.DrawPath(GDIpen, gp2)
+            gp2.Dispose()
 
             ' =============================================
             ' data for the arrow
@@ -1578,6 +1587,10 @@ Public Class CsLeader
                     g.DrawPath(GDIpen, gp3)
 
             End Select
+
+            gp3.Dispose()
+            GDIpen.Dispose()
+            GDIBrush.Dispose()
 
         End If
 
