@@ -124,7 +124,7 @@ Public Class CsLegend
         y = Point.Y
 
         '  defined progress variables
-        Dim currProgress As Integer
+        Dim currProgress As Integer = progressMinPercent
         Dim progMaxPercent As Integer = progressMaxPercent
         currProgress = CInt((progMaxPercent - currProgress) * 0.6 + currProgress)
 
@@ -296,7 +296,7 @@ Public Class CsLegend
             If sz.Width > maxQuantityWidth Then maxQuantityWidth = sz.Width
             If ws.Type = CsWaterSourceType.Meter Then
                 If Not ws.Meter Is Nothing Then
-                    sz = GetTextSize(ws.Description, TextSize, False)
+                    sz = GetTextSize(ws.Meter.Description, TextSize, False)
                     If sz.Width > maxDescWidth Then maxDescWidth = sz.Width
                     sz = GetTextSize(ws.Meter.PartNumber, TextSize, False)
                     If sz.Width > maxPartNumberWidth Then maxPartNumberWidth = sz.Width
@@ -1609,7 +1609,7 @@ Public Class CsLegend
                         If ShowQuantity Then
                             lPoint.X = colRight + rowMargin
                             lPoint.Y = y - hq
-                            DrawText(Math.Round(p.ReportQuantity, 3), TextSize, TextColor, False, lPoint, CsTextAlignment.MiddleLeft)
+                            DrawText(Math.Round(p.ReportQuantity, 2), TextSize, TextColor, False, lPoint, CsTextAlignment.MiddleLeft)
                             colRight = colRight + maxQuantityWidth
                         End If
 
@@ -1708,7 +1708,7 @@ Public Class CsLegend
             Next
         End If
 
-        ' Accessory and fill material rows span only the four shared columns.
+        ' Accessory rows span only the four shared columns.
         lineWidth = maxQuantityWidth + maxSymbolWidth + maxDescWidth + maxPartNumberWidth
 
         ' Landscape accessories legend
@@ -1802,6 +1802,7 @@ Public Class CsLegend
 
         ' Fill material legend
         If report.FillMaterials.Count > 0 Then
+            lineWidth = maxQuantityWidth + maxSymbolWidth + maxDescWidth + maxPartNumberWidth + maxAbbreviationWidth
 
             colRight = Point.X
 
@@ -2481,7 +2482,7 @@ Public Class CsLegend
             If sz.Width > maxPartNumberWidth Then maxPartNumberWidth = sz.Width
         Next
         For Each l In report.LinearDrains
-            sz = GetTextSize(l.ReportQuantity, TextSize, False)
+            sz = GetTextSize(CStr(Math.Ceiling(l.ReportQuantity)) & " " & getUnitLabel(False), TextSize, False)
             If sz.Width > maxQuantityWidth Then maxQuantityWidth = sz.Width
             sz = GetTextSize(l.Description, TextSize, False)
             If sz.Width > maxDescWidth Then maxDescWidth = sz.Width
