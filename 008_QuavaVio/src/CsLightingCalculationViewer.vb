@@ -62,6 +62,7 @@ Public Class CsLightingCalculationViewer
             doc = csApp.ActiveDocument
         Else
             Me.Close()
+            Return
         End If
         ' This blocks the SelectedIndexChanged handlers while the combos are set from settings, so
         ' loading writes nothing back and does not redraw twice.
