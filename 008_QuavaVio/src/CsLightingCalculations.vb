@@ -139,12 +139,12 @@ Public Class CsLightingCalculations
         Next
 
         For Each transformer As CsTransformer In allTransformers
-            ' A failing transformer calculation is swallowed so the others still run. Every
-            ' transformer is passed to the viewer either way.
+            ' A failing transformer calculation is recorded in its FailureMessage so the others
+            ' still run. Every transformer is passed to the viewer either way.
             Try
                 transformer.Calculate(wireSizes)
             Catch ex As Exception
-
+                transformer.FailureMessage = ex.Message
             End Try
             transformer.Warnings = transformer.Warnings
         Next
@@ -166,6 +166,7 @@ Public Class CsLightingCalculations
         LightingCalculationViewer.AllFixtures = allFixtures
         OpenForm(LightingCalculationViewer)
         CloseProgress()
+        Return True
     End Function
 
     Private Sub sizeWire()
