@@ -36,6 +36,7 @@ Public Class CsLinearDrain
             Dim OldParent As CsEntity = pParent
             pParent = value
             If pParent IsNot Nothing Then
+                If OldParent IsNot Nothing Then OldParent.EntityVisual.Children.Remove(DataVisual)
                 pParent.EntityVisual.Children.Add(DataVisual)
                 If pParent.Document IsNot Nothing Then
                     pParent.Document.SetLayer("Drainage Linear Drains", CsLayer.CsLayerType.PipeDrainage)
@@ -96,12 +97,16 @@ Public Class CsLinearDrain
             Key = Rs.Fields("Key").Value
             Description = Rs.Fields("Description").Value
             ManufacturerKey = Rs.Fields("ManufacturerKey").Value
+            Dim MRs As ADODB.Recordset = Nothing
             Try
                 ' A missing manufacturer row makes Fields(0) fail. The name becomes "" and the
                 ' load still succeeds.
-                ManufacturerName = dConn.Execute("SELECT Name FROM LinearDrainManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'").Fields(0).Value
+                MRs = dConn.Execute("SELECT Name FROM LinearDrainManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                ManufacturerName = MRs.Fields(0).Value
             Catch ex As Exception
                 ManufacturerName = ""
+            Finally
+                If MRs IsNot Nothing Then MRs.Close()
             End Try
             SymbolLabel = Rs.Fields("SymbolLabel").Value
             LineStyle = Rs.Fields("LineStyle").Value
@@ -114,9 +119,11 @@ Public Class CsLinearDrain
             PartNumber = Rs.Fields("PartNumber").Value
             SupplierCode = Rs.Fields("SupplierCode").Value
             TiedAssembly = Rs.Fields("TiedAssembly").Value
+            Rs.Close()
             Return True
         Else
             ' With no matching row, every field keeps its previous value.
+            Rs.Close()
             Return False
         End If
 
@@ -217,6 +224,7 @@ Public Class CsLinearDrain
         LD.EquipmentCode = EquipmentCode
         LD.PartNumber = PartNumber
         LD.SupplierCode = SupplierCode
+        LD.TiedAssembly = TiedAssembly
         LD.ReportQuantity = ReportQuantity
         LD.ReportKey = ReportKey
         LD.LegendColor = LegendColor
