@@ -40,6 +40,7 @@ Partial Public Class CsMaterialEstimateForm
 
             If fieldExists = False Then
                 MsgBox("No report fields have been checked.")
+                Me.Visible = True
                 Exit Sub
             End If
         End If
