@@ -104,6 +104,7 @@ Public Class CsMeasure
 
 
         '*** Measurement text ***
+        Measurement = 0
         If Points.Count >= 2 Then
             Dim radians As Double
             Dim textRotate As Double
@@ -128,6 +129,7 @@ Public Class CsMeasure
                 sAngle = Math.Round(lineLength, 2)
 
                 totallineLength += lineLength
+                Measurement = totallineLength
 
                 ' getAngle is compared against 90/270/360, so it is in degrees. Segments pointing
                 ' leftward (90 to 270) are turned 180 and offset to the other side so labels never
