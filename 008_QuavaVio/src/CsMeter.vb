@@ -77,9 +77,11 @@ Public Class CsMeter
                 rsD.MoveNext()
             End While
             rsD.Close()
+            rs.Close()
 
             Return True
         Else
+            rs.Close()
             Return False
         End If
     End Function
