@@ -246,10 +246,12 @@ Public Class CsPipeBreak
                     Case CsDataObjectType.CsBackflow
                         error1.Type = CsEvalError.CsEvalErrorType.Backflow
                     Case CsDataObjectType.CsValve
-                        error1.Type = CsEvalError.CsEvalErrorType.Valve
-                        error1.WsZoneId = obj.ZoneId
-                    Case CsDataObjectType.CsValve
-                        error1.Type = CsEvalError.CsEvalErrorType.MasterValve
+                        If obj.MasterValve = False Then
+                            error1.Type = CsEvalError.CsEvalErrorType.Valve
+                            error1.WsZoneId = obj.ZoneId
+                        Else
+                            error1.Type = CsEvalError.CsEvalErrorType.MasterValve
+                        End If
                     Case CsDataObjectType.CsFilter
                         error1.Type = CsEvalError.CsEvalErrorType.Filter
                 End Select
@@ -366,6 +368,9 @@ Public Class CsPipeBreak
                         Case CsDataObjectType.CsValve
                             valve = obj
                             point = valve.Point
+                        Case CsDataObjectType.CsSprinkler
+                            sprinkler = obj
+                            point = sprinkler.Point
                     End Select
                     For pointCount = 0 To pipe1.Points.Count - 1
                         'see if this point is within the connection distance
@@ -1007,6 +1012,7 @@ Public Class CsPipeBreak
                                 pipes.Remove(pipeCount)
                                 pipes.Add(poly2.DataObject)
                                 pipes.Add(poly3.DataObject)
+                                foundBreak = False
                                 Exit For
                             End If
                         Next
@@ -1059,6 +1065,7 @@ Public Class CsPipeBreak
                                         pipes.Remove(pipeCount)
                                         pipes.Add(poly2.DataObject)
                                         pipes.Add(poly3.DataObject)
+                                        foundBreak = False
                                         Exit For
                                     End If
                                 End If
