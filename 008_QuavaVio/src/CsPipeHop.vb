@@ -305,7 +305,7 @@ Public Class CsPipeHop
         For i = 0 To si
             mNewPoints.Add(mPolyline.Points(i))
         Next
-        If getDistance(sPoint, mPolyline.Points(si)) > 0.01 And getDistance(ePoint, mPolyline.Points(si)) <> 0.01 Then
+        If getDistance(sPoint, mPolyline.Points(si)) > 0.01 And getDistance(ePoint, mPolyline.Points(si)) > 0.01 Then
             If getDistance(mPolyline.Points(si), sPoint) < getDistance(mPolyline.Points(si), ePoint) Then
                 mNewPoints.Add(sPoint)
             Else
@@ -321,7 +321,7 @@ Public Class CsPipeHop
         mPolyline2 = mPolyline.Clone(Document)
         mNewPoints = New PointCollection
         ' The second piece starts at the arc end nearer ei and keeps vertices ei to the last.
-        If getDistance(sPoint, mPolyline.Points(ei)) > 0.01 And getDistance(ePoint, mPolyline.Points(ei)) <> 0.01 Then
+        If getDistance(sPoint, mPolyline.Points(ei)) > 0.01 And getDistance(ePoint, mPolyline.Points(ei)) > 0.01 Then
             If getDistance(mPolyline.Points(ei), sPoint) < getDistance(mPolyline.Points(ei), ePoint) Then
                 mNewPoints.Add(sPoint)
             Else
