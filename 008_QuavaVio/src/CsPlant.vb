@@ -58,6 +58,7 @@ Public Class CsPlant
             Return pParent
         End Get
         Set
+            Dim oldParent As CsEntity = pParent
             pParent = Value
             If Not pParent Is Nothing Then
                 pParent.EntityVisual.Children.Add(DataVisual)
@@ -84,7 +85,7 @@ Public Class CsPlant
                 End If
             Else
                 Try
-                    pParent.EntityVisual.Children.Remove(DataVisual)
+                    oldParent.EntityVisual.Children.Remove(DataVisual)
                 Catch ex As Exception
 
                 End Try
@@ -217,7 +218,9 @@ Public Class CsPlant
             FireResistance = rs.Fields("FireResistance").Value
             Exposure = rs.Fields("Exposure").Value
             WaterRequirement = rs.Fields("WaterRequirement").Value
+            rs.Close()
         Else
+            rs.Close()
             Return False
         End If
 
@@ -254,7 +257,7 @@ Public Class CsPlant
                 Try
                     CurrentPlantSize = PlantSizes.Item(LastPlantSize)
                 Catch
-                    CurrentPlantSize = PlantSizes.Item(0)
+                    If PlantSizes.Count > 0 Then CurrentPlantSize = PlantSizes.Item(0) Else CurrentPlantSize = Nothing
                 End Try
             End Try
         Else
@@ -515,6 +518,7 @@ Public Class CsPlant
         Result.PlantType = PlantType
         Result.SoilPreference = SoilPreference
         Result.FlowerSeason = FlowerSeason
+        Result.LengthSeason = LengthSeason
         Result.MatureHeight = MatureHeight
         Result.MatureDiameter = MatureDiameter
         Result.FlowerSize = FlowerSize
@@ -613,13 +617,16 @@ Public Class CsPlant
                                 i += 1
                             Next
 
+                            GDIPath.Dispose()
                             GDIPath = New System.Drawing.Drawing2D.GraphicsPath
                             GDIPath.AddLines(gdiPtsArray)
                             g.FillPath(ShadowBrush, GDIPath)
                         Next
+                        ShadowBrush.Dispose()
                     End If
                 End If
             End If
         End If
+        GDIPath.Dispose()
     End Sub
 End Class
