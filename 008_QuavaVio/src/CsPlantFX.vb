@@ -19,6 +19,7 @@ Public Class CsPlantFX
         End If
 
         Dim oPlant As CsPlant = Nothing
+        Dim oCombinedPlant As CsPlant = Nothing
         Dim plantName As String = Nothing
         Dim MinPlantArea As Double
         Dim oPt As System.Windows.Point
@@ -36,6 +37,7 @@ Public Class CsPlantFX
                         If oSymbolReference.DataObject.ObjectType = CsDataObjectType.CsPlant Then
                             If oPlant Is Nothing Then
                                 oPlant = oSymbolReference.DataObject
+                                oCombinedPlant = oPlant.Clone
                                 oSelections.Add(oSymbolReference)
                                 plantName = oSymbolReference.Name
                                 ' Minimum kept figure area is 2% of a circle whose radius is the
@@ -45,11 +47,11 @@ Public Class CsPlantFX
                             Else
                                 'check if plant and plantsize are the same in all selected symbolreferences.  If not, return from sub without taking action.
                                 Dim oCurrentPlant As CsPlant = oSymbolReference.DataObject
-                                ' Quantities are summed into the first selected plant's data
-                                ' object, and the clone made later carries that total into the
+                                ' Quantities are summed into a clone of the first selected plant's
+                                ' data object, and that clone carries the total into the
                                 ' combined symbol.
                                 If oCurrentPlant.Key = oPlant.Key And oCurrentPlant.CurrentPlantSize.Key = oPlant.CurrentPlantSize.Key Then
-                                    oPlant.Quantity += oCurrentPlant.Quantity
+                                    oCombinedPlant.Quantity += oCurrentPlant.Quantity
                                     oSelections.Add(oSymbolReference)
                                 Else
                                     MsgBox("Invalid plant selection.  The selected plant symbols must be the same plant and same plant size for combining.")
@@ -146,6 +148,14 @@ Public Class CsPlantFX
                 ' Any non-empty detail, whether intersecting, inside or containing, counts as a
                 ' hole; only figures fully apart from the largest become separate outer areas.
                 Dim oIntersection As IntersectionDetail = oPath.FillContainsWithDetail(oInnerFigure, 0.01, ToleranceType.Absolute)
+                If oIntersection = IntersectionDetail.Empty Then
+                    For Each oOtherFigure In oInnerFigures
+                        If Not oOtherFigure.Equals(oInnerFigure) AndAlso oOtherFigure.FillContainsWithDetail(oInnerFigure, 0.01, ToleranceType.Absolute) = IntersectionDetail.FullyContains Then
+                            oIntersection = IntersectionDetail.FullyContains
+                            Exit For
+                        End If
+                    Next
+                End If
                 If Not oIntersection = IntersectionDetail.Empty Then
                     'check if it is a real hole.  This may be wrong if the paths are tangent.
                 Else
@@ -209,7 +219,7 @@ Public Class CsPlantFX
 
         ' The combined reference gets its own plant object and is not tied to the first selected
         ' reference, which is deleted below.
-        oPlant = oPlant.Clone
+        oPlant = oCombinedPlant
         oPlant.ParentEntity = oSymRef
         oPlant.SymbolReference = oSymRef
         oSymRef.DataObject = oPlant
