@@ -88,8 +88,10 @@ Public Class CsPlantSize
             Me.SupplierCode = oRs.Fields("SupplierCode").Value
             Me.TiedAssembly = oRs.Fields("TiedAssembly").Value
 
+            oRs.Close()
             Return True
         Else
+            oRs.Close()
             Return False
         End If
 
