@@ -324,6 +324,8 @@ Partial Public Class CsPlantsForm
         tvMain.SelectedNode = newNode
         newNode.EnsureVisible()
 
+        rs.Close()
+
     End Sub
 
     Private Sub btnDeletePlant_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeletePlant.Click
