@@ -249,6 +249,7 @@ Public Class CsPolyline
             ' Keeps the difference within -180..180. A point at 270 relative to a segment at 0
             ' gives 270, which becomes -90 and so a negative offset.
             If pointAngle > 180 Then pointAngle -= 360
+            If pointAngle < -180 Then pointAngle += 360
             If pointAngle >= 0 Then
                 minDistance = minDistance
             Else
@@ -332,7 +333,7 @@ Public Class CsPolyline
                 newNextPoint = getPointPolar(lastPoint, absoluteDistance, prevAngle + sign)
                 newCurrentPoint = getPointPolar(currentPoint, absoluteDistance, prevAngle + sign)
                 pointX = lineIntersectionPointExt(newPrevPoint, newPoint, newNextPoint, newCurrentPoint)
-                If pointX Is Nothing Then pointX = New Windows.Point(poc(count).X, poc(count).Y)
+                If pointX Is Nothing Then pointX = newCurrentPoint
                 poc(count) = CType(pointX, Windows.Point)
             End If
         Next
@@ -569,7 +570,7 @@ Public Class CsPolyline
                 count3 = Points.Count
 
                 For Each area As CsPolylineArea In PolylineAreas
-                    If index <= count3 + area.Points.Count Then
+                    If index < count3 + area.Points.Count Then
                         area.Points(index - count3) = toPoint
                         area.UpdatePath()
                         movingPolygonArea = True
@@ -580,7 +581,7 @@ Public Class CsPolyline
 
                 If Not movingPolygonArea Then
                     For Each area As CsPolylineArea In PolylineHoles
-                        If index <= count3 + area.Points.Count Then
+                        If index < count3 + area.Points.Count Then
                             area.Points(index - count3) = toPoint
                             area.UpdatePath()
                             movingPolygonArea = True
@@ -838,6 +839,7 @@ Public Class CsPolyline
         Next
 
         pline.Fill = Fill.Clone
+        pline.Elevation = Elevation
 
         'Clone Object
         If Not DataObject Is Nothing Then
@@ -1547,13 +1549,14 @@ Public Class CsPolyline
                 Points.Add(convDxfPoint(line.End))
             Case "LWPOLYLINE"
                 Dim lwPolyline As WW.Cad.Model.Entities.DxfLWPolyline = acEnt
-                ' The closing copy of the first point is added before the vertices, so it applies
-                ' only when Points already holds points on entry.
+                ' A closed outline ends on a copy of its first point: here when Points was filled
+                ' before the call (skipPoints), after the vertices otherwise.
                 If lwPolyline.Closed = True And Points.Count > 0 Then Points.Add(Points(0))
                 If skipPoints Then Exit Sub
                 For Each vertex As WW.Cad.Model.Entities.DxfLWPolyline.Vertex In lwPolyline.Vertices
                     Points.Add(convDxfPoint(vertex))
                 Next
+                If lwPolyline.Closed = True And Points.Count > 0 Then Points.Add(Points(0))
             Case "POLYLINE"
                 Select Case acEnt.GetType.Name.ToLower
                     Case "dxfpolyline2d"
@@ -1625,10 +1628,14 @@ Public Class CsPolyline
                         pPolylineAreas.Add(cpoly)
                     End If
                 Case WW.Cad.Model.Entities.BoundaryPathType.Outermost
-                    Dim cpoly As New CsPolylineArea
-                    cpoly.Points = pc
-                    cpoly.UpdatePath()
-                    pPolylineHoles.Add(cpoly)
+                    If Points.Count = 0 Then
+                        Points = pc
+                    Else
+                        Dim cpoly As New CsPolylineArea
+                        cpoly.Points = pc
+                        cpoly.UpdatePath()
+                        pPolylineAreas.Add(cpoly)
+                    End If
 
                 Case WW.Cad.Model.Entities.BoundaryPathType.Polyline
                     Dim cpoly As New CsPolylineArea
@@ -1945,7 +1952,7 @@ Public Class CsPolyline
                     v1 = bPath.PolylineData.Vertices(count)
 
                     ' A vertex with no bulge adds itself. A bulged vertex is replaced by its arc
-                    ' points, which begin at this vertex when the bulge is positive.
+                    ' points, which begin at this vertex.
                     If v1.Bulge = 0 Then
                         pc1.Add(New Windows.Point(v1.X, v1.Y))
                     Else
@@ -1983,12 +1990,12 @@ Public Class CsPolyline
         Dim actualAngle As Double = getAngle(point1, point2)
 
         angle = Math.Atan(buldge) * 4
-        polyBulge = convRadianToDegree(angle)
+        polyBulge = Math.Abs(convRadianToDegree(angle))
         Dim distance As Double = getDistance(point1, point2)
         Dim halfDistance As Double = distance / 2
         ' Height is the arc's rise above the chord midpoint. For points 10 apart with bulge 1,
         ' half distance is 5 and height is 5.
-        Dim height As Double = halfDistance * buldge
+        Dim height As Double = halfDistance * Math.Abs(buldge)
         Dim radius As Double
 
         ' Radius from half chord and rise: (5*5 + 5*5) / (5*2) = 5 for the example above.
@@ -2007,23 +2014,23 @@ Public Class CsPolyline
         End If
 
         Dim center As Windows.Point = getPointPolar(point1, radius, arcCenterAngle)
-        ' For a negative bulge the arc is walked from point2, so the returned list starts there
-        ' instead of at point1.
+        ' For a negative bulge the arc is walked clockwise from point1, so the returned list
+        ' also starts at point1.
         If buldge >= 0 Then
             arcStartAngle = getAngle(center, point1)
             arcEndAngle = getAngle(center, point2)
             pc1.Add(point1)
         Else
-            arcStartAngle = getAngle(center, point2)
-            arcEndAngle = getAngle(center, point1)
-            pc1.Add(point2)
+            arcStartAngle = getAngle(center, point1)
+            arcEndAngle = getAngle(center, point2)
+            pc1.Add(point1)
         End If
 
         ' One division per 5 degrees of arc, so 180 degrees gives 36 divisions. Under 5 degrees
         ' this is 0, the loop below does not run, and only the start point is returned.
         Dim baseDivisions As Integer = Math.Floor(polyBulge / 5)
 
-        Dim divisionAngle As Double = polyBulge / baseDivisions
+        Dim divisionAngle As Double = polyBulge / baseDivisions * Math.Sign(buldge)
         Dim count As Double
         ' Only interior points are added. The arc's far end is left out, so the caller's next
         ' vertex supplies it without a duplicate.
