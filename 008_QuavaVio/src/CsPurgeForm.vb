@@ -7,7 +7,7 @@ Public Class CsPurgeForm
     Private doc As CsDocument
     
     Private Sub CsPurgeForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        SaveFormSettings(Me)
+        If Not doc Is Nothing Then SaveFormSettings(Me)
     End Sub
 
     Private Sub CsPurgeForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
