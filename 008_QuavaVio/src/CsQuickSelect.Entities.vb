@@ -458,6 +458,9 @@ Partial Public Class CsQuickSelect
         If cmbOperator.Items.Count > 2 Then
             cmbOperator.Items.RemoveAt(2)
             cmbOperator.Items.RemoveAt(2)
+            If cmbOperator.SelectedIndex < 0 Then
+                cmbOperator.SelectedIndex = 0
+            End If
         End If
 
         ' txtValue, cmbValue and tsProperties sit at the same spot, so all three are hidden first
