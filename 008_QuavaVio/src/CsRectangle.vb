@@ -75,7 +75,7 @@ Public Class CsRectangle
                     Else
                         SideLength = Abs(StartPoint.X - EndPoint.X)
                     End If
-                    len = SideLength * 2 * PI
+                    len = SideLength * 8
                 Else
                     'Two different side lengths
                     Dim sideA As Double
@@ -87,9 +87,9 @@ Public Class CsRectangle
                         sideA = Abs(StartPoint.X - EndPoint.X)
                         sideB = Abs(StartPoint.Y - EndPoint.Y)
                     End If
-                    'length of perimeter = 2*pi * radius of equivalent circle
-                    'Radius of the equivalent Circle = Sqr(a^2 + b^2)
-                    len = 2 * PI * Sqrt(sideA ^ 2 + sideB ^ 2)
+                    'length of perimeter = 2 * (full width + full height)
+                    'sideA and sideB are the half extents
+                    len = 4 * (sideA + sideB)
                 End If
 
             Catch ex As Exception
@@ -635,7 +635,6 @@ Public Class CsRectangle
         Dim newPolyline As CsPolyline
         Dim ptCol2 As New PointCollection
         Dim ptBefore, ptAfter As Point
-        ptCol2 = getFlattenedPathPoints(Path, 0.01)
 
         If newParent Is Nothing Then
             newPolyline = New CsPolyline(Parent)
@@ -652,6 +651,7 @@ Public Class CsRectangle
         If ParentType = CsParentType.Symbol Then
             Update(CsUpdateType.Redraw)
         End If
+        ptCol2 = getFlattenedPathPoints(Path, 0.01)
 
         For Each ptBefore In ptCol2
             ptAfter = mirrorPoint(ptBefore, MirrorPoint1, MirrorPoint2)
@@ -838,7 +838,7 @@ Public Class CsRectangle
         Dim fPen As System.Drawing.Pen
         Dim fBrush As System.Drawing.Brush
 
-        Dim gPath As New System.Drawing.Drawing2D.GraphicsPath
+        Dim gPath As System.Drawing.Drawing2D.GraphicsPath
         Dim pointF As System.Drawing.PointF
         Dim eW, eH As Double
 
@@ -865,6 +865,7 @@ Public Class CsRectangle
             eH = System.Math.Abs(EndPoint.Y - StartPoint.Y)
         End If
 
+        gPath = New System.Drawing.Drawing2D.GraphicsPath
         gPath.AddRectangle(New RectangleF(pointF.X - eW, pointF.Y - eH, eW * 2, eH * 2))
 
         setEntityBrushAndPen(Me, entBrush, entPen, CsUpdateType.Redraw)
