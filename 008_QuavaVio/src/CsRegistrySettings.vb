@@ -470,9 +470,9 @@ Public Class CsRegistrySettings
         LegendHeaderBackColor = Color.FromRgb(LoadSetting("LegendHeaderBackColor-R", 200), _
                                               LoadSetting("LegendHeaderBackColor-G", 225), _
                                               LoadSetting("LegendHeaderBackColor-B", 225))
-        LegendHeaderTextColor = Color.FromRgb(LoadSetting("LegendTextColor-R", 0), _
-                                              LoadSetting("LegendTextColor-G", 0), _
-                                              LoadSetting("LegendTextColor-B", 0))
+        LegendHeaderTextColor = Color.FromRgb(LoadSetting("LegendHeaderTextColor-R", 0), _
+                                              LoadSetting("LegendHeaderTextColor-G", 0), _
+                                              LoadSetting("LegendHeaderTextColor-B", 0))
         LegendGrid = LoadSetting("LegendGrid", CsTableGridType.AllLines)
         LegendGridColor = Color.FromRgb(LoadSetting("LegendGridColor-R", 0), _
                                         LoadSetting("LegendGridColor-G", 0), _
