@@ -155,7 +155,9 @@ Class CsReportWorker
         Me.Transformers = New Collection
         Me.LightingAccessories = New Collection
         Me.LightingWires = New Collection
+        Me.LightingSupplies = New Collection
         Me.DrainageEquipment = New Collection
+        Me.DrainageSupplies = New Collection
         Me.LinearDrains = New Collection
         Me.DrainagePipe = New Collection
         Me.DrainageAccessories = New Collection
@@ -167,6 +169,7 @@ Class CsReportWorker
         dbRs = New ADODB.Recordset
         sql = "SELECT * FROM Layers ORDER BY Name ASC"
         dbRs.Open(sql, iConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Try
         Do While Not dbRs.EOF
             Dim thisItem As New CsLayerItem
             ' Only enabled layers become layer items. Their prices come from the Layers table, and
@@ -189,7 +192,9 @@ Class CsReportWorker
             End If
             dbRs.MoveNext()
         Loop
-        dbRs.Close()
+        Finally
+            dbRs.Close()
+        End Try
 
         ' Gather Report Items from Document
 
@@ -349,7 +354,10 @@ Class CsReportWorker
         progressAt += drawnWaterSources.Count
         progressAt += drawnBackflows.Count
         progressAt += drawnValves.Count
+        progressAt += drawnFilters.Count
         progressAt += drawnIrrAccessories.Count
+        progressAt += drawnIrrWires.Count
+        progressAt += drawnLightWires.Count
         progressAt += drawnPipes.Count
         progressAt += drawnTubings.Count
         progressAt += drawnPlants.Count
@@ -439,10 +447,13 @@ Class CsReportWorker
                     drawnObj.ListPrice = ePricing.ListPrice
                     If (drawnObj.Type = CsSprinklerType.TurfRotor Or drawnObj.Type = CsSprinklerType.ShrubRotor Or drawnObj.Type = CsSprinklerType.Golf) Then
                         If Not nozzBody.Key = "" Then
-                            ' This relies on the nozzle body having been priced in the block
-                            ' above. In a material estimate the rotor row then costs sprinkler
-                            ' plus nozzle body, e.g. 40.00 + 6.50 = 46.50, and the nozzle body
-                            ' gets no row of its own.
+                            ' A material estimate priced the nozzle body in the block above,
+                            ' and other reports look its price up here. In a material estimate
+                            ' the rotor row then costs sprinkler plus nozzle body, e.g. 40.00 +
+                            ' 6.50 = 46.50, and the nozzle body gets no row of its own.
+                            If Me.ReportType <> CsReportType.MaterialEstimate Then
+                                nozzBody.ListPrice = getPricingFromTable(nozzBody.Key, "SprayNozzleBodies", CsDatabaseType.Irrigation).ListPrice
+                            End If
                             drawnObj.ListPrice += nozzBody.ListPrice
                         End If
                     End If
