@@ -166,6 +166,8 @@ Public Class CsRevisionCloud
             evaluatedAngle = evaluatedAngle - segmentAngle
             If evaluatedAngle > 180 Then
                 evaluatedAngle = evaluatedAngle - 360
+            ElseIf evaluatedAngle < -180 Then
+                evaluatedAngle = evaluatedAngle + 360
             End If
 
             If evaluatedAngle >= 0 Then
@@ -267,10 +269,10 @@ Public Class CsRevisionCloud
                 ' extended, so corners keep their sharp shape at any distance.
                 temp = lineIntersectionPointExt(p0o1, p1o1, p0o2, p1o2)
 
-                ' Parallel neighbouring edges have no intersection; the vertex then keeps its
-                ' working-copy position.
+                ' Parallel neighbouring edges have no intersection; the vertex then moves straight
+                ' out from the outgoing edge.
                 If temp Is Nothing Then
-                    temp = New System.Windows.Point(workingPoints(segDigit).X, workingPoints(segDigit).Y)
+                    temp = getPointPolar(pPoints(segDigit), offsetDistance, segmentAngle1 + perpDirection)
                 End If
                 workingPoints(segDigit) = temp
             End If
@@ -604,9 +606,9 @@ Public Class CsRevisionCloud
 
         ' This uses the arcPoints built by the last Update; before any Update the list is empty
         ' and no arcs are exported.
-        For i = 0 To arcPoints.Count - 2
+        For i = 0 To arcPoints.Count - 1
             p0 = arcPoints.Item(i)
-            p1 = arcPoints.Item(i + 1)
+            p1 = arcPoints.Item((i + 1) Mod arcPoints.Count)
             midPoint.X = ((p1.X - p0.X) / 2) + p0.X
             midPoint.Y = ((p1.Y - p0.Y) / 2) + p0.Y
 
@@ -772,9 +774,9 @@ updatecontinue:
             Dim perimeterDistance As Double = Length
             Dim l = Document.Layers(Layer).LineScale
             ' The outline is split into steps of the layer's LineScale along the closed perimeter.
-            ' Example: perimeter 100 and LineScale 3 give CInt(33.3) = 33, so there are 34 points
+            ' Example: perimeter 100 and LineScale 3 give Math.Floor(33.3) = 33, so there are 34 points
             ' 3 apart, and the closing arc from the point at 99 back to the start is only 1 long.
-            Dim pts As Integer = CInt(Length / l)
+            Dim pts As Integer = CInt(Math.Floor(Length / l))
             Dim p0, p1 As System.Windows.Point
             Dim fraction As Double
 
@@ -937,7 +939,7 @@ updatecontinue:
                 ' Each scallop is an arc on a square whose side equals the chord, centred on the
                 ' chord midpoint, so its radius is half the chord.
                 arcRectangle = New Drawing.RectangleF(CSng(midPoint.X - midDistance), CSng(midPoint.Y - midDistance), CSng(arcDistance), CSng(arcDistance))
-                tempStreamGeometry.AddArc(arcRectangle, CSng(sAngle), CSng(sAngle - 180))
+                tempStreamGeometry.AddArc(arcRectangle, CSng(sAngle), CSng(-180))
             Next
         End If
 
