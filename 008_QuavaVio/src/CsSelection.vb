@@ -385,7 +385,7 @@ Public Class CsSelection
                        Dim ar As CsPolylineArea
                        For Each ar In Pline.PolylineAreas
                            'if the grip index fits in this polylinearea, use it
-                           If GripIndex <= pnts + ar.Points.Count Then
+                           If GripIndex < pnts + ar.Points.Count Then
                                GripPoint = ar.Points((GripIndex - pnts))
                                selected = True
                                Exit For
@@ -399,7 +399,7 @@ Public Class CsSelection
                        If selected = False Then
                            For Each ar In Pline.PolylineHoles
                                'if the grip index fits in this polylinehole, use it
-                               If GripIndex <= pnts + ar.Points.Count Then
+                               If GripIndex < pnts + ar.Points.Count Then
                                    GripPoint = ar.Points((GripIndex - pnts))
                                    selected = True
                                    Exit For
@@ -961,19 +961,20 @@ Public Class CsSelection
                If isBkg = False Then
                    Try
                        Dim currEntInd As Integer = Document.Entities.IndexOf(ent)
-                       Dim currVisInd As Integer = Document.Drawing.Children.IndexOf(ent.EntityVisual)
+                       Dim host As VisualCollection = If(Document.Sheets(ent.SheetNumber).IsMasterSheet, Document.MasterDrawing.Children, Document.Drawing.Children)
+                       Dim currVisInd As Integer = host.IndexOf(ent.EntityVisual)
 
                        currEntInd = currEntInd + 1
                        If currEntInd > Document.Entities.Count - 1 Then currEntInd = Document.Entities.Count - 1
 
                        currVisInd = currVisInd + 1
-                       If currVisInd > Document.Drawing.Children.Count - 1 Then currVisInd = Document.Drawing.Children.Count - 1
+                       If currVisInd > host.Count - 1 Then currVisInd = host.Count - 1
 
                        Document.Entities.Remove(ent)
-                       Document.Drawing.Children.Remove(ent.EntityVisual)
+                       host.Remove(ent.EntityVisual)
 
                        Document.Entities.Insert(currEntInd, ent)
-                       Document.Drawing.Children.Insert(currVisInd, ent.EntityVisual)
+                       host.Insert(currVisInd, ent.EntityVisual)
                    Catch ex As Exception
                    End Try
                Else
