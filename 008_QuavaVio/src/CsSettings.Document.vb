@@ -666,6 +666,7 @@ Partial Public Class CsSettings
         End Get
         Set(value As Integer)
             _ImageArrayHorizontalAlignment = value
+            If cancelChangedPropertiesEvent = False Then changedProperties.Add("ImageArrayHorizontalAlignment")
         End Set
     End Property
 
@@ -675,6 +676,7 @@ Partial Public Class CsSettings
         End Get
         Set(value As Integer)
             _ImageArrayVerticalAlignment = value
+            If cancelChangedPropertiesEvent = False Then changedProperties.Add("ImageArrayVerticalAlignment")
         End Set
     End Property
 
