@@ -24,6 +24,9 @@ Partial Public Class CsSettings
                 lastRegistrySetting = key
             Catch ex As Exception
                 MsgBox("Error Saving IXRORIO Setting (" + key + "):  " + ex.Message)
+            Finally
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
             End Try
 
             'reset modified flag
@@ -174,6 +177,11 @@ Partial Public Class CsSettings
             lastRegistrySetting = key
         Catch ex As Exception
             MsgBox("Error Saving ScaleSettings (" & s & "):  " & ex.Message)
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
         End Try
 
     End Sub
