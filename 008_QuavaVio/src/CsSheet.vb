@@ -108,7 +108,7 @@ Public Class CsSheet
             Return pOffset
         End Get
         Set(value As Windows.Point)
-            ' Everything is shifted by the change in offset, so pOffset must be assigned last. For
+            ' Everything is shifted by the change in offset, so pOffset must be assigned after the shifts. For
             ' example, old (10,0) and new (25,5) move the region and each title block by (15,5).
             pClippingRegion.X += (value.X - pOffset.X)
             pClippingRegion.Y += (value.Y - pOffset.Y)
@@ -124,6 +124,7 @@ Public Class CsSheet
                     Catch ex As Exception
                     End Try
                 Next
+                pOffset = value
                 UpdateDocument()
             End If
             pOffset = value
