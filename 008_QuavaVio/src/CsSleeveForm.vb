@@ -101,7 +101,11 @@ Public Class CsSleeveForm
     End Sub
 
     Private Sub txtWidth_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtWidth.Validating
-        csApp.Settings.SleevingWidth = convUnitsToFeet(CDbl(txtWidth.Text))
+        If validateNumTextBox(txtWidth) Then
+            csApp.Settings.SleevingWidth = convUnitsToFeet(CDbl(txtWidth.Text))
+        Else
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub fillBuilder_FillChanged() Handles fillBuilder.FillChanged
