@@ -16,6 +16,7 @@ Public Class CsSliderNumBox
             ' Blocks both change handlers, so copying the value across doesn't raise ValueChanged
             ' again. If numValue rejects the value, neither control changes; if only tbValue
             ' rejects it, the two differ.
+            Dim wasCancelled As Boolean = cancelEvents
             cancelEvents = True
             Try
                 numValue.Value = value
@@ -23,7 +24,7 @@ Public Class CsSliderNumBox
             Catch ex As Exception
 
             End Try
-            cancelEvents = False
+            cancelEvents = wasCancelled
         End Set
     End Property
 
@@ -41,8 +42,9 @@ Public Class CsSliderNumBox
             Return tbValue.Maximum
         End Get
         Set(ByVal value As Integer)
-            ' Only the trackbar range changes; numValue keeps its own Minimum and Maximum.
+            ' Both controls take the new Maximum; numValue keeps its own Minimum.
             tbValue.Maximum = value
+            numValue.Maximum = value
         End Set
     End Property
 
