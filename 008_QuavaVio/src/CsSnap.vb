@@ -70,7 +70,7 @@ Class CsSnap
 
         ' With useSelection True only selected entities are searched, so vertices can be added
         ' only to something already selected. When SetNearestEntity returns early, snapEntity
-        ' keeps whatever it held before.
+        ' is cleared and nothing is changed.
         SetNearestEntity(wPoint, True)
 
 
@@ -1066,7 +1066,7 @@ Class CsSnap
                                 prevPoint = currentPolySegment.Points(currentPolySegment.Points.Count - 1)
                             ElseIf TypeOf currentPath.Segments.Item(i) Is LineSegment Then
                                 currentSegment = currentPath.Segments.Item(i)
-                                For j = 0 To currentPolySegment.Points.Count - 2
+                                For j = 0 To 0
                                     currentD = nearestPointDistance(wPoint, prevPoint, currentSegment.Point)
                                     If Not nearestPointFound Then
                                         nearestPoint = nearestPointToSegment(wPoint, prevPoint, currentSegment.Point)
@@ -1173,16 +1173,17 @@ Class CsSnap
                 End If
                 ' Corner order for the perpendicular loop below. Each pass pairs an entry with the
                 ' next one.
-                Dim arrPoint(3) As Point
+                Dim arrPoint(4) As Point
 
                 arrPoint(0) = topLeft
                 arrPoint(1) = topRight
                 arrPoint(2) = bottomRight
                 arrPoint(3) = bottomLeft
+                arrPoint(4) = topLeft
 
                 If Not currentPolyline Is Nothing Then
                     If currentPolyline.Points.Count > 0 Then
-                        For i = 0 To 2
+                        For i = 0 To 3
                             Dim nearestPerpendicularPointCounter As Object = nearestPointToSegment(currentPolyline.Points(currentPolyline.Points.Count - 2), arrPoint(i), arrPoint(i + 1))
                             If nearestPerpendicularPointCounter IsNot Nothing Then
                                 currentD = getDistance(wPoint, nearestPerpendicularPointCounter)
@@ -1642,6 +1643,8 @@ Class CsSnap
             If Not nearestGrip Is Nothing Then
                 If nearestGrip.GetType.Name = "CsSelection" Then
                     'we search for selected entities, maybe the user has dragged a selection...
+                    CloseProgress()
+                    snapEntity = Nothing
                     Exit Sub
                 End If
             End If
@@ -1719,19 +1722,21 @@ Class CsSnap
                         rectanglePoints.Add(Rectangle.BottomLeft)
                         rectanglePoints.Add(Rectangle.TopLeft)
 
-                        For j As Integer = 0 To rectanglePoints.Count - 2
-                            currentD = nearestPointDistance(wPoint, rectanglePoints.Item(j), rectanglePoints.Item(j + 1))
-                            If Not nearestPointFound Then
-                                nearestEntity = e
-                                nearestD = currentD
-                                nearestPointFound = True
-                            Else
-                                If currentD < nearestD Then
+                        If Not nearestGrip Is e Then
+                            For j As Integer = 0 To rectanglePoints.Count - 2
+                                currentD = nearestPointDistance(wPoint, rectanglePoints.Item(j), rectanglePoints.Item(j + 1))
+                                If Not nearestPointFound Then
                                     nearestEntity = e
                                     nearestD = currentD
+                                    nearestPointFound = True
+                                Else
+                                    If currentD < nearestD Then
+                                        nearestEntity = e
+                                        nearestD = currentD
+                                    End If
                                 End If
-                            End If
-                        Next
+                            Next
+                        End If
                     Case "CsRevisionCloud"
                         Dim RevisionCloud As CsRevisionCloud = e
 
@@ -2498,7 +2503,7 @@ Class CsSnap
                     Case "CsSymbolReference"
                         Dim SymbolReference As CsSymbolReference = e
 
-                        If Not nearestGrip Is e Or Not nearestGripIndex = i Then
+                        If Not nearestGrip Is e Then
                             currentD = getDistance(wPoint, SymbolReference.InsertionPoint)
                             If Not nearestPointFound Then
                                 nearestPoint = SymbolReference.InsertionPoint
