@@ -44,8 +44,10 @@ Public Class CsSprayNozzleBody
             EquipmentCode = rs.Fields.Item("EquipmentCode").Value
             PartNumber = rs.Fields.Item("PartNumber").Value
             SupplierCode = rs.Fields.Item("SupplierCode").Value
+            rs.Close()
             Return True
         Else
+            rs.Close()
             Return False
         End If
 
