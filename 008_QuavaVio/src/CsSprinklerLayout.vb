@@ -92,10 +92,10 @@ Public Class CsSprinklerLayout
         End Get
     End Property
     Public Sub MoveToFront()
-        ' Removing and re-adding puts dv last in Drawing.Children, so it renders over the children
-        ' added before it.
-        Document.Drawing.Children.Remove(dv)
-        Document.Drawing.Children.Add(dv)
+        ' Removing and re-adding puts dv last in UtilityVisual.Children, so it renders over the
+        ' children added before it.
+        Document.UtilityVisual.Children.Remove(dv)
+        Document.UtilityVisual.Children.Add(dv)
     End Sub
     Public Sub Clear()
         Dim dc As System.Windows.Media.DrawingContext
@@ -433,6 +433,7 @@ Public Class CsSprinklerLayout
                 End If
                 ' pc(0) needs one of the six listed codes. Any other non-numeric pattern leaves pc
                 ' empty.
+                If pc.Count = 0 Then Exit Sub
                 pf.StartPoint = pc(0)
                 For i As Integer = 1 To pc.Count - 1
                     ppc.Add(pc(i))
