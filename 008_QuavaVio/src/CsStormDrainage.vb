@@ -239,10 +239,12 @@ Public Class CsDrainageEquipment
             Return pSymRef
         End Get
         Set(ByVal value As CsSymbolReference)
+            Dim oldSymRef As CsSymbolReference = pSymRef
             pSymRef = value
             ' A failure to attach the visual, such as a Nothing reference, is swallowed; the
             ' reference is still stored.
             Try
+                If oldSymRef IsNot Nothing Then oldSymRef.EntityVisual.Children.Remove(MyBase.DataVisual)
                 pSymRef.EntityVisual.Children.Add(MyBase.DataVisual)
             Catch ex As Exception
             End Try
@@ -253,6 +255,7 @@ Public Class CsDrainageEquipment
         ' Single quotes are doubled to keep the key inside the SQL literal, so A'B becomes 'A''B'.
         sSQL = "SELECT * FROM Equipment WHERE Key = '" & Replace(FixtureKey, "'", "''") & "'"
         rs.Open(sSQL, dConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Try
         With rs
             ' With no matching row this returns False and leaves every field unchanged.
             If Not .EOF And Not .BOF Then
@@ -260,12 +263,15 @@ Public Class CsDrainageEquipment
                 Key = tmpKey
                 Description = .Fields("Description").Value
                 ManufacturerKey = .Fields("ManufacturerKey").Value
+                Dim mrs As ADODB.Recordset = Nothing
                 Try
                     ' A missing manufacturer row makes Fields(0) fail, which leaves the name
                     ' empty.
-                    ManufacturerName = dConn.Execute("SELECT Name FROM EquipmentManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'").Fields(0).Value
+                    mrs = dConn.Execute("SELECT Name FROM EquipmentManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                    ManufacturerName = mrs.Fields(0).Value
                 Catch : ManufacturerName = ""
                 End Try
+                If mrs IsNot Nothing Then mrs.Close()
                 ' The columns below are assigned directly, so a Null in any of them fails the
                 ' conversion and the exception leaves the method.
                 SymbolLabel = .Fields("SymbolLabel").Value
@@ -283,6 +289,9 @@ Public Class CsDrainageEquipment
                 Return False
             End If
         End With
+        Finally
+            rs.Close()
+        End Try
     End Function
     ''' <summary>
     ''' Updates only a row that already exists for Key; an unknown key writes nothing and inserts
@@ -400,6 +409,7 @@ Public Class CsDrainagePipe
             Dim oldParent As CsEntity = pParent
             pParent = value
             If pParent IsNot Nothing Then
+                If oldParent IsNot Nothing Then oldParent.EntityVisual.Children.Remove(DataVisual)
                 pParent.EntityVisual.Children.Add(DataVisual)
                 If pParent.Document IsNot Nothing Then
                     pParent.Document.SetLayer("Drainage Pipe", CsLayer.CsLayerType.PipeDrainage)
@@ -443,16 +453,20 @@ Public Class CsDrainagePipe
         ' rules apply.
         sSQL = "SELECT * FROM Pipe WHERE Key = '" & Replace(EquipmentKey, "'", "''") & "'"
         rs.Open(sSQL, dConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Try
         With rs
             If Not .EOF And Not .BOF Then
                 Dim tmpKey As String = .Fields("Key").Value
                 Key = tmpKey
                 Description = .Fields("Description").Value
                 ManufacturerKey = .Fields("ManufacturerKey").Value
+                Dim mrs As ADODB.Recordset = Nothing
                 Try
-                    ManufacturerName = dConn.Execute("SELECT Name FROM PipeManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'").Fields(0).Value
+                    mrs = dConn.Execute("SELECT Name FROM PipeManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                    ManufacturerName = mrs.Fields(0).Value
                 Catch : ManufacturerName = ""
                 End Try
+                If mrs IsNot Nothing Then mrs.Close()
                 SymbolLabel = .Fields("SymbolLabel").Value
                 Color = convStringToMediaColor(.Fields("Color").Value)
                 InsideDiameter = .Fields("InsideDiameter").Value
@@ -468,6 +482,9 @@ Public Class CsDrainagePipe
                 Return False
             End If
         End With
+        Finally
+            rs.Close()
+        End Try
     End Function
     ''' <summary>
     ''' Only an existing row is updated. Description and ManufacturerKey are not written back.
