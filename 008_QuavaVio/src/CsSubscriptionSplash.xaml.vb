@@ -26,7 +26,7 @@ Partial Public Class CsApplication
 			' Version.
 			If updateValue = "No update" Then
 				If userInitiated Then
-					CsMessageBox.Show("QuavaVio is up to date.", "Check for Updates", CsMessageBox.CsMessageBoxTypeEnum.Warning)
+					CsMessageBox.Show("QuavaVio is up to date.", "Check for Updates")
 				End If
 			Else
 				Dim values = updateValue.Split(".")
