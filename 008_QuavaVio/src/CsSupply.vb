@@ -66,5 +66,6 @@ Public Class CsSupply
         Clone.equipmentCode = Me.equipmentCode
         Clone.partNumber = Me.partNumber
         Clone.supplierCode = Me.supplierCode
+        Clone.[Type] = Me.[Type]
     End Function
 End Class
