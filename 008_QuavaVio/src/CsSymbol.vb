@@ -150,6 +150,8 @@ Public Class CsSymbol
 
         brush.ImageSource = thumbnailRenderTargetBitmap
 
+        Return thumbnailRenderTargetBitmap
+
     End Function
 
     Public Function Export(ByRef mdl As WW.Cad.Model.DxfModel) As WW.Cad.Model.Tables.DxfBlock
@@ -196,7 +198,7 @@ Public Class CsSymbol
                         dxfEntities.Add(dxfEnt)
                     End If
 
-                    If ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch And noFill = False Then
+                    If (ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch) And noFill = False Then
                         Dim solidEnt As WW.Cad.Model.Entities.DxfHatch = poly.ExportHatch(poly.Points, mdl)
                         solidEntities.Add(solidEnt)
                     End If
@@ -210,7 +212,7 @@ Public Class CsSymbol
                         dxfEntities.Add(dxfEnt)
                     End If
 
-                    If ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch And noFill = False Then
+                    If (ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch) And noFill = False Then
                         Dim solidEnt As WW.Cad.Model.Entities.DxfHatch = curve.ExportHatch(mdl)
                         solidEntities.Add(solidEnt)
                     End If
@@ -225,7 +227,7 @@ Public Class CsSymbol
                         dxfEntities.Add(dxfEnt)
                     End If
 
-                    If ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch And noFill = False Then
+                    If (ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch) And noFill = False Then
                         Dim solidEnt As WW.Cad.Model.Entities.DxfHatch = arc.ExportHatch(mdl)
                         solidEntities.Add(solidEnt)
                     End If
@@ -240,7 +242,7 @@ Public Class CsSymbol
 
                     End If
 
-                    If ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch And noFill = False Then
+                    If (ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch) And noFill = False Then
                         Dim solidEnt As WW.Cad.Model.Entities.DxfHatch = ellipse.ExportHatch(mdl)
                         solidEntities.Add(solidEnt)
                     End If
@@ -254,7 +256,7 @@ Public Class CsSymbol
                         dxfEntities.Add(dxfEnt)
                     End If
 
-                    If ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch And noFill = False Then
+                    If (ent.Fill.Type = CsFillType.Solid Or ent.Fill.Type = CsFillType.Hatch) And noFill = False Then
                         Dim solidEnt As WW.Cad.Model.Entities.DxfHatch = rect.ExportHatch(mdl)
                         solidEntities.Add(solidEnt)
                     End If
