@@ -33,6 +33,7 @@ Public Class CsSymbolBrowser
             Try
                 ' Symbols are files named <Symbol>.ixrorio inside SymbolPath; a missing file shows the
                 ' not-found image instead of failing.
+                Dim oldImage As Image = picMain.Image
                 If System.IO.File.Exists(SymbolPath & "\" & Symbol & ".ixrorio") Then
 
                     'Load Thumbnail Image
@@ -43,6 +44,7 @@ Public Class CsSymbolBrowser
                     picMain.Image = My.Resources.IXRORIO_Main.File_not_found
 
                 End If
+                If oldImage IsNot Nothing Then oldImage.Dispose()
 
             Catch ex As Exception
                 MsgBox("Error loading symbol thumbnail:  " & ex.Message)
