@@ -70,9 +70,10 @@ Public Class CsSymbolBrowserSelection
                 'create thumbnail for new symbol and add to imagelist
                 Try
                     bmp = GetDrawingThumbnailFromFile(strDrawing, 60, 40)
+                    ilMain.Images.Add(strSymbol, bmp)
                 Catch ex As Exception
+                    System.Diagnostics.Debug.WriteLine("Thumbnail not created for " & strDrawing & ": " & ex.Message)
                 End Try
-                ilMain.Images.Add(strSymbol, bmp)
             End If
         Next
 
