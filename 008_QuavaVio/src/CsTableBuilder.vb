@@ -110,7 +110,7 @@ Public Class CsTableBuilder
         ' Widens columns so the grid is at least as wide as the widest title. From here on, z is
         ' the full table width.
         If widest > z Then
-            Dim l As Double = (widest - z) / t.Columns.Count
+            Dim l As Double = (widest - z) / widths.Length
             For rowCount = 0 To widths.Length - 1
                 widths(rowCount) += l
             Next
