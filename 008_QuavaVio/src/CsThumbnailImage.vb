@@ -47,7 +47,7 @@ Public Class CsThumbnailImage
         g.Clear(backgroundColor)
         Try
             t = GetThumbnailFromFileImage(path, size)
-            s = New System.Drawing.Rectangle(1, 1, t.Width, t.Height)
+            s = New System.Drawing.Rectangle(0, 0, t.Width, t.Height)
             ' Compares aspect ratios. Example: 100x200 into 100x100 fits the height: width 50,
             ' height 98, X 25. 200x100 fits the width: height 50, Y 25.
             If t.Width / bk.Width < t.Height / bk.Height Then
@@ -58,7 +58,7 @@ Public Class CsThumbnailImage
                 d.Y = 1
             Else
                 'need to fit to width
-                d.Width = bk.Width
+                d.Width = bk.Width - 2
                 d.Height = bk.Width / t.Width * t.Height
                 d.X = 1
                 d.Y = (bk.Height - d.Height) / 2
@@ -66,7 +66,9 @@ Public Class CsThumbnailImage
             g.DrawImage(t, d, s, Drawing.GraphicsUnit.Pixel)
             If borderSize > 0 Then
                 ' The border traces the fitted image, not the canvas edge.
-                g.DrawRectangle(New System.Drawing.Pen(System.Drawing.Brushes.Black, borderSize), d)
+                Using p As New System.Drawing.Pen(System.Drawing.Brushes.Black, borderSize)
+                    g.DrawRectangle(p, d)
+                End Using
             End If
             g.Dispose()
             t.Dispose()
