@@ -519,7 +519,9 @@ Public Class CsTiedAssembliesForm
             txtEquipmentCode.Text = s.Fields("EquipmentCode").Value
             txtPartNumber.Text = s.Fields("PartNumber").Value
             cancelEvents = False
+            s.Close()
         Else
+            s.Close()
             enableSupply(False)
             Exit Sub
         End If
@@ -561,6 +563,8 @@ Public Class CsTiedAssembliesForm
             MsgBox("Error Saving Supply:  Record not found.")
             enableSupply(False)
         End If
+
+        s.Close()
     End Sub
 
     ''' <summary>
