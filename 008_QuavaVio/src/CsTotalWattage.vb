@@ -69,7 +69,7 @@ Public Class CsTotalWattage
             If (docObjCol.Contains(fix.ManufacturerName & "||" & fix.CategoryName) = False) Then
                 Try
                     ' Add throws on a repeated key; the empty Catch keeps the first entry.
-                    docObjCol.Add(fix.ManufacturerName & "||" & fix.CategoryName, fix.ManufacturerName & "-" & fix.CategoryName)
+                    docObjCol.Add(fix.ManufacturerName & "||" & fix.CategoryName, fix.ManufacturerName & "||" & fix.CategoryName)
                 Catch ex As Exception
                 End Try
             End If
