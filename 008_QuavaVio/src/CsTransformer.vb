@@ -91,8 +91,10 @@ Public Class CsTransformer
             PartNumber = TransformerRecordSet.Fields("PartNumber").Value
             SupplierCode = TransformerRecordSet.Fields("SupplierCode").Value
             TiedAssembly = TransformerRecordSet.Fields("TiedAssembly").Value
+            TransformerRecordSet.Close()
             Return True
         Else
+            TransformerRecordSet.Close()
             Return False
         End If
     End Function
@@ -176,7 +178,8 @@ Public Class CsTransformer
         lastassignedwirenumber += 1
 
         ' Nodes holds clones keyed by the ID as text, so flags set later go on these entries, not
-        ' on the wire ends. If Nodes already holds key "1", this Add throws.
+        ' on the wire ends. Nodes is emptied first so a repeated run starts fresh.
+        Nodes.Clear()
         Nodes.Add(Node.Clone, Node.ID)
 
         For Each tmpwire In ConnectingWire
@@ -684,7 +687,7 @@ Public Class CsTransformer
 
                 ' Only the resized wire's drop is refreshed, at its current wattage, before the
                 ' total is summed again.
-                WireToSizeChangeTo.VoltageDrop = 2 * WireToSizeChangeTo.Length * WireToSizeChangeTo.Resistance * (WireToSizeChangeTo.Wattage / Voltage) / 1000
+                WireToSizeChangeTo.VoltageDrop = 2 * convUnitsToFeet(WireToSizeChangeTo.Length) * WireToSizeChangeTo.Resistance * (WireToSizeChangeTo.Wattage / Voltage) / 1000
             End If
             If Not WireChanged Then Exit Sub
         Loop
