@@ -660,7 +660,7 @@ Public Class CsTranslateDwg
                     Case "LWPOLYLINE"
                         '// Check to see if there is a bulge
                         Dim lwPLine As DxfLwPolyline = acadEnt
-                        Dim withBulge As Boolean
+                        Dim withBulge As Boolean = False
                         Dim vTemp As DxfLwPolyline.Vertex
                         '// Loop through collection of vertices, checking to see if any bulge is present
                         For Each vTemp In lwPLine.Vertices
@@ -711,7 +711,7 @@ Public Class CsTranslateDwg
                         Select Case plinetype
                             Case "dxfpolyline2d"
                                 Dim pline2D As DxfPolyline2D = CType(acadEnt, DxfPolyline2D)
-                                Dim withBulge As Boolean
+                                Dim withBulge As Boolean = False
                                 Dim vTemp As DxfVertex2D
                                 '// Loop through collection of vertices, checking to see if any bulge is present
                                 For Each vTemp In pline2D.Vertices
@@ -795,7 +795,7 @@ Public Class CsTranslateDwg
                         ' entities are copied into this symbol. The symbol ends up holding plain
                         ' entities rather than a reference. Only an insert of the symbol into
                         ' itself is skipped.
-                        If newSymbol.Name <> insEnt.Block.Name Then
+                        If insEnt.Block IsNot Nothing AndAlso newSymbol.Name <> insEnt.Block.Name Then
                             Dim blck As DxfBlock = insEnt.Block
                             importBlockDefinition(blck)
                             insEnt.Block = blck
@@ -804,6 +804,7 @@ Public Class CsTranslateDwg
                             csSR.Layer = insEnt.Layer.Name
                             ' The insert's rotation is in radians, and the symbol reference takes
                             ' degrees.
+                            csSR.OffsetEntity(convDxfPoint(insEnt.InsertionPoint))
                             csSR.ScaleEntity2(convDxfPoint(insEnt.InsertionPoint), insEnt.ScaleFactor.X, insEnt.ScaleFactor.Y)
                             csSR.Rotation = convRadianToDegree(insEnt.Rotation)
                             csSR.Update(CsUpdateType.Redraw)
@@ -864,7 +865,7 @@ Public Class CsTranslateDwg
                     Case "LWPOLYLINE"
                         '// Check to see if there is a bulge
                         Dim lwPLine As DxfLwPolyline = acadEnt
-                        Dim withBulge As Boolean
+                        Dim withBulge As Boolean = False
                         Dim vTemp As DxfLwPolyline.Vertex
                         '// Loop through collection of vertices, checking to see if any bulge is present
                         For Each vTemp In lwPLine.Vertices
@@ -901,7 +902,7 @@ Public Class CsTranslateDwg
                             Case "dxfpolyline2d"
                                 ' Can have a bulge if produced in Visio
                                 Dim pline2D As DxfPolyline2D = CType(acadEnt, DxfPolyline2D)
-                                Dim withBulge As Boolean
+                                Dim withBulge As Boolean = False
                                 Dim vTemp As DxfVertex2D
                                 '// Loop through collection of vertices, checking to see if any bulge is present
                                 For Each vTemp In pline2D.Vertices
