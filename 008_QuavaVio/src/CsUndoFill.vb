@@ -36,10 +36,10 @@ Public Class CsUndoFill
             ' stored fill for the next swap.
             tempFill = UndoEntityFill.Entity.Fill.Clone
             UndoEntityFill.Entity.Fill = UndoEntityFill.Fill.Clone
-            ' Undo keeps the selection state on the active sheet, while Redo selects every entity
+            ' Undo selects the entities on the active sheet, while Redo selects every entity
             ' regardless of its sheet.
             If UndoEntityFill.Entity.SheetNumber = Document.ActiveSheetNumber Then
-                UndoEntityFill.Entity.Selected = UndoEntityFill.Entity.Selected
+                UndoEntityFill.Entity.Selected = True
             Else
                 UndoEntityFill.Entity.Selected = False
             End If
