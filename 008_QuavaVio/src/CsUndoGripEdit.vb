@@ -58,7 +58,7 @@ Public Class CsUndoGripEdit
             ' Moves the grip to StartPoint. The swap below makes the next call move it to the
             ' other end.
             GripEntity.MoveGripPoint(StartPoint, GripIndex, ShiftPressed)
-            ent.Update(CsUpdateType.Redraw)
+            GripEntity.Update(CsUpdateType.Redraw)
         Catch ex As Exception
 
         End Try
@@ -93,7 +93,7 @@ Public Class CsUndoGripEdit
         Document.Selection.Update()
         Try
             GripEntity.MoveGripPoint(StartPoint, GripIndex, ShiftPressed)
-            ent.Update(CsUpdateType.Redraw)
+            GripEntity.Update(CsUpdateType.Redraw)
         Catch ex As Exception
 
         End Try
