@@ -57,28 +57,32 @@ Public Class CsUndoPipeHop
         ' fails, the others are still added.
         OldPolyline.Delete(False)
         Try
-            Document.Entities.Add(NewPolyline1)
-            Document.Drawing.Children.Add(NewPolyline1.EntityVisual)
+            If Not NewPolyline1 Is Nothing Then
+                Document.Entities.Add(NewPolyline1)
+                Document.Drawing.Children.Add(NewPolyline1.EntityVisual)
 
-            If NewPolyline1.SheetNumber = Document.ActiveSheetNumber Then
-                NewPolyline1.Selected = NewPolyline1.Selected
-            Else
-                NewPolyline1.Selected = False
+                If NewPolyline1.SheetNumber = Document.ActiveSheetNumber Then
+                    NewPolyline1.Selected = NewPolyline1.Selected
+                Else
+                    NewPolyline1.Selected = False
+                End If
+                NewPolyline1.Update(CsUpdateType.Redraw)
             End If
-            NewPolyline1.Update(CsUpdateType.Redraw)
         Catch ex As Exception
 
         End Try
         Try
-            Document.Entities.Add(NewPolyline2)
-            Document.Drawing.Children.Add(NewPolyline2.EntityVisual)
+            If Not NewPolyline2 Is Nothing Then
+                Document.Entities.Add(NewPolyline2)
+                Document.Drawing.Children.Add(NewPolyline2.EntityVisual)
 
-            If NewPolyline2.SheetNumber = Document.ActiveSheetNumber Then
-                NewPolyline2.Selected = NewPolyline2.Selected
-            Else
-                NewPolyline2.Selected = False
+                If NewPolyline2.SheetNumber = Document.ActiveSheetNumber Then
+                    NewPolyline2.Selected = NewPolyline2.Selected
+                Else
+                    NewPolyline2.Selected = False
+                End If
+                NewPolyline2.Update(CsUpdateType.Redraw)
             End If
-            NewPolyline2.Update(CsUpdateType.Redraw)
         Catch ex As Exception
 
         End Try
