@@ -69,6 +69,7 @@ Public Class CsUpdateWindow
     Private Sub client_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles client.DownloadFileCompleted
         If Not e.Cancelled Then
             If e.Error Is Nothing Then
+                IO.File.Move(downloadFolder & "\" & downloadFileName & ".part", downloadFolder & "\" & downloadFileName)
                 panelDownloadProgress.Visibility = Visibility.Collapsed
                 panelRestart.Visibility = Visibility.Visible
                 needsRestart = True
@@ -80,7 +81,7 @@ Public Class CsUpdateWindow
                 btnDownloadInstall.Visibility = Visibility.Collapsed
 
                 Try
-                    IO.File.Delete(downloadFolder & "\" & downloadFileName)
+                    IO.File.Delete(downloadFolder & "\" & downloadFileName & ".part")
                 Catch ex As Exception
                 End Try
             End If
@@ -95,6 +96,8 @@ Public Class CsUpdateWindow
     End Sub
 
     Private Sub Window_Closed(sender As Object, e As EventArgs)
+        client.CancelAsync()
+        client.Dispose()
         UpdateWindow = Nothing
     End Sub
 
@@ -128,7 +131,7 @@ Public Class CsUpdateWindow
             btnDownloadInstall.Content = "Shutdown IXRORIO and Install Update"
         Else
             ' Start the download and save to path
-            client.DownloadFileAsync(New Uri(downloadURL), downloadFolder & "\" & downloadFileName)
+            client.DownloadFileAsync(New Uri(downloadURL), downloadFolder & "\" & downloadFileName & ".part")
         End If
 
     End Sub
