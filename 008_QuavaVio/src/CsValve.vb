@@ -145,11 +145,16 @@ Public Class CsValve
                 PartNumber = iRecordset.Fields("PartNumber").Value
                 SupplierCode = iRecordset.Fields("SupplierCode").Value
                 TiedAssembly = iRecordset.Fields("TiedAssembly").Value
+                mfrRecordset.Close()
+                iRecordset.Close()
                 Return True
             Else
+                mfrRecordset.Close()
+                iRecordset.Close()
                 Return False
             End If
         Else
+            iRecordset.Close()
             Return False
         End If
 
@@ -349,7 +354,7 @@ Public Class CsValve
     End Function
 
     ''' <summary>
-    ''' Unlike Update, this has no master-sheet case and no check for a positive zone text size.
+    ''' Unlike Update, this has no master-sheet case.
     ''' </summary>
     Public Overrides Sub PrintGDIPlus(ByRef g As System.Drawing.Graphics)
         Dim grPath As New System.Drawing.Drawing2D.GraphicsPath
@@ -363,11 +368,13 @@ Public Class CsValve
 
         'exit sub if sheet does not equal active sheet or if the valve layer is not visible
         If SymbolReference.SheetNumber <> SymbolReference.Document.ActiveSheetNumber Or Not SymbolReference.Document.Layers(SymbolReference.Layer).Visible Then
+            grPath.Dispose()
+            mx.Dispose()
             Exit Sub
         End If
 
         'draw control valve zone label
-        If ZoneId <> 0 And SymbolReference.Document.ShowValveZoneLabels Then
+        If ZoneId <> 0 And SymbolReference.Document.ShowValveZoneLabels And SymbolReference.Document.DocumentSettings.ZoneTextSize > 0 Then
             brush = New System.Drawing.SolidBrush(convColor(SymbolReference.Document.DocumentSettings.ZoneTextColor))
             font = New System.Drawing.Font(New System.Drawing.FontFamily("Arial"), CType(convFeetToUnits(SymbolReference.Document.DocumentSettings.ZoneTextSize), Single), System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.World)
             ' Style 1 is Bold. The text is built at the origin so its bounds can be measured
@@ -384,7 +391,11 @@ Public Class CsValve
             mx.Scale(1, -1)
             grPath.Transform(mx)
             g.FillPath(brush, grPath)
+            brush.Dispose()
+            font.Dispose()
         End If
+        grPath.Dispose()
+        mx.Dispose()
 
     End Sub
 
