@@ -127,8 +127,8 @@ Public Class CsVanPlacement
     ''' </summary>
     Public Sub MoveToFront()
         'this method brings the van placement visual to the front of the drawing
-        Document.Drawing.Children.Remove(dv)
-        Document.Drawing.Children.Add(dv)
+        Document.UtilityVisual.Children.Remove(dv)
+        Document.UtilityVisual.Children.Add(dv)
     End Sub
 
     ''' <summary>
