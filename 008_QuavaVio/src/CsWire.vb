@@ -44,6 +44,7 @@ Public Class CsWire
             Dim oldParent As CsEntity = pParent
             pParent = value
             If pParent IsNot Nothing Then
+                If oldParent IsNot Nothing Then oldParent.EntityVisual.Children.Remove(DataVisual)
                 pParent.EntityVisual.Children.Add(DataVisual)
             Else
                 Try
@@ -241,6 +242,7 @@ Public Class CsWire
 
         If Not rs.EOF And Not rs.BOF Then
             ' A Null column fails to convert to String and raises an error here.
+            Try
             Key = rs.Fields("Key").Value
             Description = rs.Fields("Description").Value
             Label = rs.Fields("WireLabel").Value
@@ -252,6 +254,10 @@ Public Class CsWire
             EquipmentCode = rs.Fields("EquipmentCode").Value
             PartNumber = rs.Fields("PartNumber").Value
             SupplierCode = rs.Fields("SupplierCode").Value
+            Catch
+                rs.Close()
+                Throw
+            End Try
         Else
             ' On no match, only Key is cleared; every other field keeps its previous value.
             Key = ""
@@ -522,6 +528,8 @@ Public Class CsWireNode
         dst.IsInput = IsInput
         dst.IsOutput = IsOutput
         dst.IsSymbolNode = IsSymbolNode
+        dst.Assigned = Assigned
+        dst.Connected = Connected
         dst.OutputWattage = OutputWattage
         For Each s As String In ConnectingWireKeys
             ' Each key is stored under itself, so the copy can be looked up by wire key.
