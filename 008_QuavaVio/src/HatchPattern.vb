@@ -172,6 +172,7 @@ Public Class CsHatchPattern
 
 
         graphic.Dispose()
+        g.Dispose()
 
         Return bmp
     End Function
