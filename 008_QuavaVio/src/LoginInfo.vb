@@ -28,7 +28,7 @@ Public Class CsSessionLog
     End Sub
 
     Public Sub StopSession()
-        If ActiveSession IsNot Nothing Then
+        If ActiveSession IsNot Nothing AndAlso ActiveSession.Live Then
             ActiveSession.StopSession()
         End If
     End Sub
