@@ -255,7 +255,7 @@ Public Class CsGrid
                 g = dv.RenderOpen()
 
                 gridStroke.Brush = New Media.SolidColorBrush(csApp.Settings.GridMajorLineColor)
-                gridMinorStroke.Brush = New Media.SolidColorBrush(csApp.Settings.GridMajorLineColor)
+                gridMinorStroke.Brush = New Media.SolidColorBrush(csApp.Settings.GridMinorLineColor)
 
                 ' Below Document.Scale 15, lines step by 10 units with thinner strokes. From
                 ' 15 up, every unit gets a line.
