@@ -479,7 +479,7 @@ Public Class CsDripTubing
         Else
             ' A label is drawn only for an assigned zone, when zone labels are on and the text
             ' size is positive.
-            If ZoneId <> 0 And ParentEntity.Document.ShowSprinklerZoneLabels And ParentEntity.Document.DocumentSettings.ZoneTextSize > 0 Then
+            If ZoneId <> 0 And ParentEntity.Document.ShowSprinklerZoneLabels And ParentEntity.Document.DocumentSettings.ZoneTextSize > 0 And ParentEntity.Document.DocumentSettings.ZoneSprinklerTextSize > 0 Then
                 tmpPoint = Me.Points(0)
                 If ParentEntity.Selected Then
                     tmpBrush = selColor
