@@ -12,7 +12,7 @@ Public Class CsPipeSizing
     ''' </summary>
     Private Sub FormCalcPipeSizing_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         SaveFormSettings(Me)
-        saveRunsets()
+        If doc IsNot Nothing Then saveRunsets()
     End Sub
 
     Private Sub FormCalcPipeSizing_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
