@@ -7,6 +7,7 @@ Module modAcadDatabaseConversion
 
         strSQL = "SELECT * FROM Sprinklers"
         rs.Open(strSQL, iConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Try
 
         Do Until rs.EOF
 
@@ -167,7 +168,9 @@ Module modAcadDatabaseConversion
             rs.MoveNext()
         Loop
 
-        rs.Close()
+        Finally
+            rs.Close()
+        End Try
 
     End Sub
 
@@ -178,14 +181,14 @@ Module modAcadDatabaseConversion
 
         strSQL = "SELECT Color FROM Sprinklers"
         rs.Open(strSQL, iConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Try
 
         Do Until rs.EOF
 
             Dim data As String = rs.Fields("Color").Value
 
-            ' Only text beginning exactly "ACI," is converted. Any other value, including colours
-            ' already in "R,G,B" form, is overwritten with "0,0,0", so running this a second time
-            ' blanks every colour converted the first time.
+            ' Only text beginning exactly "ACI," is converted. An empty value is set to "0,0,0";
+            ' any other value, including colours already in "R,G,B" form, is kept as it is.
             If data.StartsWith("ACI,") Then
                 ' Only the second comma field is read as the index. "ACI,5" and "ACI,5,x" both
                 ' give 5, while "ACI," or a non-numeric index throws and stops the pass.
@@ -193,7 +196,7 @@ Module modAcadDatabaseConversion
                 Dim col = GetColorFromAcadColorIndex(ind)
                 ' Written as plain "R,G,B" text with no spaces, for example "255,0,0".
                 data = col.R & "," & col.G & "," & col.B
-            Else
+            ElseIf data = "" Then
                 data = "0,0,0"
 
             End If
@@ -202,7 +205,9 @@ Module modAcadDatabaseConversion
             rs.Update()
             rs.MoveNext()
         Loop
-        rs.Close()
+        Finally
+            rs.Close()
+        End Try
 
     End Sub
 
