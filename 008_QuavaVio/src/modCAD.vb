@@ -107,12 +107,14 @@ Module modCAD
         Dim flattenedPoints As PointCollection
         flattenedPoints = New PointCollection
 
-        ' This figure is not flattened here; its segments are read as given, and only line and
-        ' polyline segments add points.
-        flattenedPoints.Add(figure.StartPoint)
+        ' The figure is flattened first, so curves become line and polyline segments, which are
+        ' the only types that add points.
+        Dim flatFigure As PathFigure
+        flatFigure = figure.GetFlattenedPathFigure(tolerance, ToleranceType.Absolute)
+        flattenedPoints.Add(flatFigure.StartPoint)
 
         Dim segments As PathSegmentCollection
-        segments = figure.Segments
+        segments = flatFigure.Segments
 
         For j = 0 To segments.Count - 1
             Dim currSegment As PathSegment
