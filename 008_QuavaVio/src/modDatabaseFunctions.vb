@@ -63,6 +63,7 @@ Module modDatabaseFunctions
          Else
             ' We found the key, assume we have the 64 bit drivers
             bHas64bitDriver = True
+            driverKey.Close()
          End If
       End If
       Return bHas64bitDriver
@@ -649,6 +650,8 @@ Module modDatabaseFunctions
       Catch ex As Exception
       End Try
 
+      If rSet.State <> 0 Then rSet.Close()
+
       Return priceSet
    End Function
 
@@ -901,6 +904,8 @@ Module modDatabaseFunctions
 
          recSet.Fields("Value").Value = value
          recSet.Update()
+         recSet.Close()
+         SaveIrricalcSetting = True
       Catch ex As Exception
          MsgBox("Error Saving Irricalc Setting (" & key & "):  " & ex.Message)
       End Try
