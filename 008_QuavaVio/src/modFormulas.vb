@@ -763,6 +763,9 @@ Module modFormulas
         Dim mPoint2 As Point = mirrorPoint2
         Dim destinationPoint As Point
 
+        ' Coincident line points define no line to reflect across, so the point stays where it is.
+        If getDistance(mPoint1, mPoint2) = 0 Then Return pointToMirror
+
         Do While nearPoint Is Nothing
             nearPoint = nearestPointOnSegment(pointToMirror, mPoint1, mPoint2)
             If nearPoint IsNot Nothing Then
