@@ -70,7 +70,7 @@ Module modPrinting
         If Document.ActiveSheet.Paper.PaperUnits = CsPaperUnits.Inches Then
             offset.X = Document.ActiveSheet.Paper.BorderMargin * 96
         Else
-            offset.X = Document.ActiveSheet.Paper.BorderMargin * 96
+            offset.X = convMmToInches(Document.ActiveSheet.Paper.BorderMargin) * 96
         End If
 
         ' Puts the drawing origin at the bottom margin, e.g. an 11 in portrait sheet with a 0.5 in
@@ -80,13 +80,13 @@ Module modPrinting
             If Document.ActiveSheet.Paper.PaperUnits = CsPaperUnits.Inches Then
                 offset.Y = Document.ActiveSheet.Paper.PaperSize.Height * 96 - Document.ActiveSheet.Paper.BorderMargin * 96
             Else
-                offset.Y = Document.ActiveSheet.Paper.PaperSize.Height * 96 - convMmToInches(Document.ActiveSheet.Paper.BorderMargin) * 96
+                offset.Y = paperSize.Height * 96 - convMmToInches(Document.ActiveSheet.Paper.BorderMargin) * 96
             End If
         Else
             If Document.ActiveSheet.Paper.PaperUnits = CsPaperUnits.Inches Then
                 offset.Y = Document.ActiveSheet.Paper.PaperSize.Width * 96 - Document.ActiveSheet.Paper.BorderMargin * 96
             Else
-                offset.Y = Document.ActiveSheet.Paper.PaperSize.Width * 96 - convMmToInches(Document.ActiveSheet.Paper.BorderMargin) * 96
+                offset.Y = paperSize.Width * 96 - convMmToInches(Document.ActiveSheet.Paper.BorderMargin) * 96
             End If
         End If
 
@@ -105,11 +105,11 @@ Module modPrinting
 
             If Document.ActiveSheet.Paper.PaperOrientation = CsPaperOrientation.Portrait Then
                 ' Page size is in WPF units (96 per inch); landscape swaps width and height.
-                fPage.Width = Document.ActiveSheet.Paper.PaperSize.Width * 96
-                fPage.Height = Document.ActiveSheet.Paper.PaperSize.Height * 96
+                fPage.Width = paperSize.Width * 96
+                fPage.Height = paperSize.Height * 96
             Else
-                fPage.Width = Document.ActiveSheet.Paper.PaperSize.Height * 96
-                fPage.Height = Document.ActiveSheet.Paper.PaperSize.Width * 96
+                fPage.Width = paperSize.Height * 96
+                fPage.Height = paperSize.Width * 96
             End If
 
             ' Write the active drawing to the XPS document.
@@ -118,23 +118,27 @@ Module modPrinting
             ' joining the page.
             fPage.Children.Add(Document.DrawingHost)
 
-            Dim fpDocument As New XpsDocument(Document.Path & "\" & Document.FileName & ".xps", FileAccess.Write)
+            Dim fpDocument As XpsDocument = Nothing
+            Try
+                fpDocument = New XpsDocument(Document.Path & "\" & Document.FileName & ".xps", FileAccess.Write)
 
-            Dim xpsdWriter As XpsDocumentWriter = XpsDocument.CreateXpsDocumentWriter(fpDocument)
-            xpsdWriter.Write(fPage)
-            fpDocument.Close()
-            ' Detach the host from the page so it can be added back to the canvas.
-            fPage.Children.Clear()
+                Dim xpsdWriter As XpsDocumentWriter = XpsDocument.CreateXpsDocumentWriter(fpDocument)
+                xpsdWriter.Write(fPage)
+            Finally
+                If fpDocument IsNot Nothing Then fpDocument.Close()
+                ' Detach the host from the page so it can be added back to the canvas.
+                fPage.Children.Clear()
+
+                csApp.SetCanvasBackground()
+                csApp.canvasActiveDocument.Children.Add(Document.DrawingHost)
+
+                Document.DrawingHost.RenderTransform = oldTransform
+                Document.Anchor.Visible = anchorVisible
+                Document.Grid.Visible = gridVisible
+                Document.Grid.Update(False)
+            End Try
 
         End With
-
-        csApp.SetCanvasBackground()
-        csApp.canvasActiveDocument.Children.Add(Document.DrawingHost)
-
-        Document.DrawingHost.RenderTransform = oldTransform
-        Document.Anchor.Visible = anchorVisible
-        Document.Grid.Visible = gridVisible
-        Document.Grid.Update(False)
 
     End Sub
 
@@ -169,10 +173,14 @@ Module modPrinting
         g.SetClip(newPath, System.Drawing.Drawing2D.CombineMode.Exclude)
 
         'Fill the path outside the stencil with a solid brush of the surround color.
-        g.FillPath(New System.Drawing.SolidBrush(surroundColor), path)
+        Using surroundBrush As New System.Drawing.SolidBrush(surroundColor)
+            g.FillPath(surroundBrush, path)
+        End Using
 
         ' Any clip the caller had set before this call is lost as well.
         g.ResetClip()
+        region.Dispose()
+        newPath.Dispose()
 
     End Sub
 
@@ -200,9 +208,13 @@ Module modPrinting
         g.ResetClip()
         g.SetClip(newPath, System.Drawing.Drawing2D.CombineMode.Exclude)
 
-        g.FillPath(New System.Drawing.SolidBrush(surroundColor), path)
+        Using surroundBrush As New System.Drawing.SolidBrush(surroundColor)
+            g.FillPath(surroundBrush, path)
+        End Using
 
         g.ResetClip()
+        region.Dispose()
+        newPath.Dispose()
 
     End Sub
 
