@@ -50,4 +50,12 @@ Public Class SliderTests
         Assert.Equal(expected, events.Last())
     End Sub
 
+    <Fact>
+    Public Sub MinimumAboveMaximumRaisesMaximumAndValue()
+        Dim s As New Slider
+        s.Minimum = 20
+        Assert.Equal(20, s.Maximum)
+        Assert.Equal(20, s.Value)
+    End Sub
+
 End Class
