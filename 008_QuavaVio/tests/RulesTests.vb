@@ -66,6 +66,14 @@ Public Class RulesTests
         Next
     End Sub
 
+    ''' <summary>A mirror line picked at one spot twice leaves the point where it is.</summary>
+    <Fact>
+    Public Sub MirrorPoint_CoincidentLinePoints_Returns()
+        Dim mirror = System.Threading.Tasks.Task.Run(Function() CType(mirrorPoint(New Point(3, 4), New Point(1, 1), New Point(1, 1)), Point))
+        Assert.True(mirror.Wait(5000), "mirrorPoint did not return")
+        Assert.Equal(New Point(3, 4), mirror.Result)
+    End Sub
+
     <Theory>
     <InlineData(30, "2' 6""")>
     <InlineData(24, "2'")>
