@@ -274,6 +274,7 @@ Partial Public Class CsImageForm2
                 Else
                     MsgBox("Invalid height value:  The image height value cannot exeed the original value of (" & imageHold.PixelWidth & ")")
                 End If
+                e.Cancel = True
             End If
         End If
     End Sub
