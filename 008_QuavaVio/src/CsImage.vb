@@ -1077,9 +1077,9 @@ Inherits CsEntity
         Try
             loadedImage = System.Drawing.Bitmap.FromFile(fileName)
             'setup the source and destination rectanges appropriately
-            rectSize = New System.Drawing.Rectangle(1, 1, loadedImage.Width, loadedImage.Height)
+            rectSize = New System.Drawing.Rectangle(0, 0, loadedImage.Width, loadedImage.Height)
             ' Fits the picture inside the thumbnail with its aspect ratio kept and centred, on
-            ' white. Example, 100x100 thumbnail: 400x200 gives 100x50 at y 25; 200x400 gives 50x98
+            ' white. Example, 100x100 thumbnail: 400x200 gives 98x50 at y 25; 200x400 gives 50x98
             ' at x 25.
             If loadedImage.Width / bmThumb.Width < loadedImage.Height / bmThumb.Height Then
                 rectDestination.Width = CInt(bmThumb.Height / loadedImage.Height * loadedImage.Width)
@@ -1087,14 +1087,16 @@ Inherits CsEntity
                 rectDestination.X = CInt((bmThumb.Width - rectDestination.Width) / 2)
                 rectDestination.Y = 1
             Else
-                rectDestination.Width = bmThumb.Width
+                rectDestination.Width = bmThumb.Width - 2
                 rectDestination.Height = CInt(bmThumb.Width / loadedImage.Width * loadedImage.Height)
                 rectDestination.X = 1
                 rectDestination.Y = CInt((bmThumb.Height - rectDestination.Height) / 2)
             End If
             graphThumb.DrawImage(loadedImage, rectDestination, rectSize, System.Drawing.GraphicsUnit.Pixel)
             If borderSize > 0 Then
-                graphThumb.DrawRectangle(New System.Drawing.Pen(borderColor, borderSize), rectDestination)
+                Using p As New System.Drawing.Pen(borderColor, borderSize)
+                    graphThumb.DrawRectangle(p, rectDestination)
+                End Using
             End If
             graphThumb.Dispose()
             ' Bitmap.FromFile holds the file until the image is disposed. The returned thumbnail
