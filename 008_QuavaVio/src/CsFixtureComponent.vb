@@ -30,10 +30,14 @@ Public Class CsFixtureComponent
             Me.Description = rs.Fields("Description").Value
             Me.ManufacturerKey = rs("ManufacturerKey").Value
             Me.Type = rs.Fields("Type").Value
+            Dim lookup As ADODB.Recordset = Nothing
             Try
-                ManufacturerName = iConn.Execute("SELECT Name FROM LightingManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'").Fields(0).Value
+                lookup = iConn.Execute("SELECT Name FROM LightingManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                ManufacturerName = lookup.Fields(0).Value
             Catch ex As Exception
                 ManufacturerName = ""
+            Finally
+                If lookup IsNot Nothing Then lookup.Close()
             End Try
 
             Me.ListPrice = rs("ListPrice").Value
