@@ -73,11 +73,15 @@ Public Class CsTransformer
             Key = TransformerRecordSet.Fields("Key").Value
             Description = TransformerRecordSet.Fields("Description").Value
             ManufacturerKey = TransformerRecordSet.Fields("ManufacturerKey").Value
+            Dim lookup As ADODB.Recordset = Nothing
             Try
                 ' A missing manufacturer row makes Fields(0) fail, and the name is left empty.
-                ManufacturerName = liConn.Execute("SELECT Name FROM TransformerManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'").Fields(0).Value
+                lookup = liConn.Execute("SELECT Name FROM TransformerManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                ManufacturerName = lookup.Fields(0).Value
             Catch ex As Exception
                 ManufacturerName = ""
+            Finally
+                If lookup IsNot Nothing Then lookup.Close()
             End Try
             SymbolLabel = TransformerRecordSet.Fields("SymbolLabel").Value
             Symbol = TransformerRecordSet.Fields("Symbol").Value
