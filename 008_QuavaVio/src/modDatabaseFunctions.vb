@@ -896,7 +896,9 @@ Module modDatabaseFunctions
 
       Call recSet.Open(sSQL, sConn, 1, 3)
       Try
-         Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4").SetValue(key, value)
+         Using irricalcKey As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Northwind Works\Irricalc 4")
+            irricalcKey.SetValue(key, value)
+         End Using
          If recSet.EOF And recSet.BOF Then
             recSet.AddNew()
             recSet.Fields("Name").Value = key
