@@ -1566,6 +1566,7 @@ Public Class CsPolyline
                         For Each vertex As WW.Cad.Model.Entities.DxfVertex2D In polyline2d.Vertices
                             Points.Add(convDxfPoint(vertex))
                         Next
+                        If polyline2d.Closed = True And Points.Count > 0 Then Points.Add(Points(0))
                     Case "dxfpolyline3d"
                         Dim polyline3d As WW.Cad.Model.Entities.DxfPolyline3D = acEnt
                         If polyline3d.Closed = True And Points.Count > 0 Then Points.Add(Points(0))
@@ -1573,6 +1574,7 @@ Public Class CsPolyline
                         For Each vertex As WW.Cad.Model.Entities.DxfVertex3D In polyline3d.Vertices
                             Points.Add(convDxfPoint(vertex))
                         Next
+                        If polyline3d.Closed = True And Points.Count > 0 Then Points.Add(Points(0))
                     ' This type adds no points but still reaches Update.
                     Case "dxfpolyline2dspline"
                 End Select
