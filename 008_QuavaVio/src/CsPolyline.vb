@@ -1455,7 +1455,7 @@ Public Class CsPolyline
         Dim printPen As Drawing.Pen
         Dim printBrush As Drawing.Brush
 
-        Dim gdiPath As New Drawing.Drawing2D.GraphicsPath
+        Dim gdiPath As Drawing.Drawing2D.GraphicsPath
         Dim pointGDI, pointGDI2 As Drawing.PointF
         Dim hideOutline As Boolean
 
@@ -1469,6 +1469,7 @@ Public Class CsPolyline
                 If Not IsEntityVisible(Parent.SheetNumber, CType(Parent.Layer, String), Document) Then Exit Sub
         End Select
 
+        gdiPath = New Drawing.Drawing2D.GraphicsPath
         If Points.Count >= 2 Then
             For count As Integer = 0 To Points.Count - 2
                 pointGDI = convPoint(Points(count))
