@@ -753,7 +753,7 @@ Public Class CsCurve
     End Sub
 
     Public Overrides Sub PrintGDIPlus(ByRef g As System.Drawing.Graphics)
-        Dim egp As New System.Drawing.Drawing2D.GraphicsPath, lep, lep2 As Point
+        Dim egp As System.Drawing.Drawing2D.GraphicsPath, lep, lep2 As Point
 
         If ParentType = CsParentType.Document Then
             If IsEntityVisible(SheetNumber, Layer, Document) = False Then Exit Sub
@@ -762,6 +762,7 @@ Public Class CsCurve
         Else
             If IsEntityVisible(Parent.SheetNumber, Parent.Layer, Document) = False Then Exit Sub
         End If
+        egp = New System.Drawing.Drawing2D.GraphicsPath
 
         ' Each gap gets one Bezier, with end controls taken the same way as in the on-screen path.
         ' A curve of two points or fewer adds no figure to the print path.
