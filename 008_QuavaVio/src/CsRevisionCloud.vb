@@ -899,7 +899,7 @@ updatecontinue:
 #End Region
 #Region "PRINTING"
     Public Overrides Sub PrintGDIPlus(ByRef g As Drawing.Graphics)
-        Dim tempStreamGeometry As New Drawing.Drawing2D.GraphicsPath
+        Dim tempStreamGeometry As Drawing.Drawing2D.GraphicsPath
         Dim startPoint, endPoint, midPoint As System.Drawing.PointF
         Dim arcDistance As Double
         Dim midDistance As Double
@@ -914,6 +914,7 @@ updatecontinue:
             If Not IsEntityVisible(Parent.SheetNumber, Parent.Layer, Document) Then Exit Sub
         End If
 
+        tempStreamGeometry = New Drawing.Drawing2D.GraphicsPath
         If Not (Me.Points.Count < 2) Then
             ' The loop runs one past the last point so the closing arc returns to arcPoints(0).
             ' arcPoints comes from the last Update.
