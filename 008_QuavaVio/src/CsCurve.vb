@@ -145,6 +145,8 @@ Public Class CsCurve
             segmentAngle = getAngle(pathPointsOffset(0), pathPointsOffset(1))
             pointAngle = getAngle(pathPointsOffset(0), offsetPoint)
             pointAngle -= segmentAngle
+            If pointAngle > 180 Then pointAngle -= 360
+            If pointAngle < -180 Then pointAngle += 360
             If pointAngle >= 0 Then
                 smallestDistance = smallestDistance
             Else
@@ -156,6 +158,8 @@ Public Class CsCurve
             segmentAngle = getAngle(pathPointsOffset(pathPointsOffset.Count - 2), pathPointsOffset(pathPointsOffset.Count - 1))
             pointAngle = getAngle(pathPointsOffset(pathPointsOffset.Count - 2), offsetPoint)
             pointAngle -= segmentAngle
+            If pointAngle > 180 Then pointAngle -= 360
+            If pointAngle < -180 Then pointAngle += 360
             If pointAngle >= 0 Then
                 smallestDistance = smallestDistance
             Else
