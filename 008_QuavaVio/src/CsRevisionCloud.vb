@@ -510,6 +510,7 @@ Public Class CsRevisionCloud
             copiedEntity.Points.Add(New System.Windows.Point(Points(i).X, Points(i).Y))
         Next
         copiedEntity.Fill = Fill.Clone
+        copiedEntity.Elevation = Elevation
         Return copiedEntity
     End Function
     Public Overrides Sub OffsetEntity(Delta As Windows.Point)
