@@ -428,7 +428,7 @@ Public Class CsLeader
             Dim transTextScaleCenter As New TranslateTransform(TextPoint.X, TextPoint.Y)
 
             'give the offset depending on the text angle
-            If ((TextAngle >= 0 And TextAngle) <= 90 Or (TextAngle >= 270 And TextAngle < 360)) Then
+            If ((TextAngle >= 0 And TextAngle <= 90) Or (TextAngle >= 270 And TextAngle < 360)) Then
                 transTextScaleCenter.X = transTextScaleCenter.X + offset
             Else
                 transTextScaleCenter.X = transTextScaleCenter.X - (tText.Width) - offset
@@ -1485,7 +1485,7 @@ Public Class CsLeader
                     tAngle = getAngle(Points(Points.Count - 2), Points(Points.Count - 1))
                 End If
 
-                If ((tAngle >= 0 And tAngle) <= 90 Or (tAngle >= 270 And tAngle < 360)) Then
+                If ((tAngle >= 0 And tAngle <= 90) Or (tAngle >= 270 And tAngle < 360)) Then
                     ' The ink edge is aligned as in Update, and tZ becomes the extension end at
                     ' the far ink edge.
                     ptF.X = ptF.X - textBounds.X + tOffset
