@@ -547,6 +547,9 @@ Public Class CsFilletChamfer
                     index2 = line2.Points.Count - 2
                     segment2.StartPoint = line2.Points(line2.Points.Count - 1)
                     segment2.EndPoint = line2.Points(line2.Points.Count - 2)
+                Else
+                    MsgBox("Unable to fillet line:  The specified end does not meet another segment.")
+                    Return Nothing
                 End If
             Else
                 segment1.StartPoint = line1.Points(index1)
