@@ -556,14 +556,14 @@ Partial Public Class CsDimension
         ' An angle of 180 or more is reduced by 180, so axes drawn in either direction compare
         ' equal. For example, 270 becomes 90.
         If mirrorAngle >= 180 Then mirrorAngle -= 180
-        ' The comparison is exact. Any axis other than exactly 0 or 90 for Horizontal, or
-        ' exactly 90 for Vertical, turns the copy into Aligned, which measures the straight
-        ' distance between points 0 and 1.
+        ' The comparison is exact. Any axis other than exactly 0 or 90 turns a Horizontal or
+        ' Vertical copy into Aligned, which measures the straight distance between points 0
+        ' and 1.
         Select Case Type
             Case CsDimensionType.Horizontal
                 If mirrorAngle <> 0 And mirrorAngle <> 90 Then newEntity.Type = CsDimensionType.Aligned
             Case CsDimensionType.Vertical
-                If mirrorAngle <> 90 Then newEntity.Type = CsDimensionType.Aligned
+                If mirrorAngle <> 0 And mirrorAngle <> 90 Then newEntity.Type = CsDimensionType.Aligned
         End Select
 
         ' The clone is registered in Document.Entities only when this original's parent is the
