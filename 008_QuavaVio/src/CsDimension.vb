@@ -1873,7 +1873,7 @@ Partial Public Class CsDimension
             End Select
         End If
 
-        addExportText(tp1, r1, dimText, Document.DocumentSettings.DimFont, Document.DocumentSettings.DimFontBold, Document.DocumentSettings.DimFontItalic, Document.DocumentSettings.DimTextSize, aType)
+        addExportText(tp1, r1, dimText, Document.DocumentSettings.DimFont, Document.DocumentSettings.DimFontBold, Document.DocumentSettings.DimFontItalic, convFeetToUnits(Document.DocumentSettings.DimTextSize), aType)
 
         xform = New TransformGroup
 
