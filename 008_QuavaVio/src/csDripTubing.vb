@@ -53,6 +53,7 @@ Public Class CsDripTubing
             Return pParent
         End Get
         Set(value As Object)
+            If pParent IsNot Nothing Then pParent.EntityVisual.Children.Remove(DataVisual)
             pParent = value
 
             pParent.EntityVisual.Children.Add(DataVisual)
