@@ -74,6 +74,7 @@ Public Class CsBackflow
             ' Fields are assigned only when both the backflow row and its manufacturer row exist.
             ' Otherwise the method returns False and leaves the object unchanged.
             If rstManufacturer.EOF = False And rstManufacturer.BOF = False Then
+                Try
                 Key = rst.Fields("Key").Value
                 Description = rst.Fields("Description").Value
                 ManufacturerName = rstManufacturer.Fields("Name").Value
@@ -105,6 +106,11 @@ Public Class CsBackflow
                 PartNumber = rst.Fields("PartNumber").Value
                 SupplierCode = rst.Fields("SupplierCode").Value
                 TiedAssembly = rst.Fields("TiedAssembly").Value
+                Catch
+                    rstManufacturer.Close()
+                    rst.Close()
+                    Throw
+                End Try
 
                 rstManufacturer.Close()
                 rst.Close()
