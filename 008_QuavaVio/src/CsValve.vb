@@ -112,6 +112,7 @@ Public Class CsValve
             ' A valve with no matching manufacturer row is treated as not found.
             If mfrRecordset.EOF = False And mfrRecordset.BOF = False Then
                 'build valve type object
+                Try
                 Key = iRecordset.Fields("Key").Value
                 Description = iRecordset.Fields("Description").Value
                 ManufacturerName = mfrRecordset.Fields("Name").Value
@@ -145,6 +146,11 @@ Public Class CsValve
                 PartNumber = iRecordset.Fields("PartNumber").Value
                 SupplierCode = iRecordset.Fields("SupplierCode").Value
                 TiedAssembly = iRecordset.Fields("TiedAssembly").Value
+                Catch
+                    mfrRecordset.Close()
+                    iRecordset.Close()
+                    Throw
+                End Try
                 mfrRecordset.Close()
                 iRecordset.Close()
                 Return True
