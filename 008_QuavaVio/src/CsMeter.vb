@@ -54,6 +54,7 @@ Public Class CsMeter
         If (rs.EOF = False And rs.BOF = False) Then
             ' Key takes the argument as passed, not the stored column value.
             Me.Key = MeterKey
+            Try
             Me.Description = rs.Fields("Description").Value
             Me.TiedAssembly = rs.Fields("TiedAssembly").Value
             Me.ListPrice = rs.Fields("ListPrice").Value
@@ -62,6 +63,10 @@ Public Class CsMeter
             Me.EquipmentCode = rs.Fields("EquipmentCode").Value
             Me.PartNumber = rs.Fields("PartNumber").Value
             Me.SupplierCode = rs.Fields("SupplierCode").Value
+            Catch
+                rs.Close()
+                Throw
+            End Try
 
             'Get the performance
             Dim rsD As New ADODB.Recordset
