@@ -31,6 +31,7 @@ Public Class CsSprayNozzleBody
         ' field types. When no row matches, the fields keep their previous values.
         If rs.EOF = False And rs.BOF = False Then
             'empty recordset not allowed
+            Try
             Key = rs.Fields.Item("Key").Value
             ManufacturerKey = rs.Fields.Item("ManufacturerKey").Value
             Description = rs.Fields.Item("Description").Value
@@ -44,6 +45,10 @@ Public Class CsSprayNozzleBody
             EquipmentCode = rs.Fields.Item("EquipmentCode").Value
             PartNumber = rs.Fields.Item("PartNumber").Value
             SupplierCode = rs.Fields.Item("SupplierCode").Value
+            Catch
+                rs.Close()
+                Throw
+            End Try
             rs.Close()
             Return True
         Else
