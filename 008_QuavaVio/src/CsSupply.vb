@@ -34,6 +34,7 @@ Public Class CsSupply
         ' EOF and BOF both false means a row exists. Only the first is read.
         If rsSupply.EOF = False And rsSupply.BOF = False Then
             ' A NULL in a string field cannot convert from DBNull and raises an error.
+            Try
             key = rsSupply.Fields("Key").Value
             description = rsSupply.Fields("Description").Value
             ' quantity is not loaded here. Callers such as CsTiedAssembly set it afterwards.
@@ -43,6 +44,10 @@ Public Class CsSupply
             equipmentCode = rsSupply.Fields("EquipmentCode").Value
             partNumber = rsSupply.Fields("PartNumber").Value
             supplierCode = rsSupply.Fields("SupplierCode").Value
+            Catch
+                rsSupply.Close()
+                Throw
+            End Try
             rsSupply.Close()
 
             Return True
