@@ -94,6 +94,7 @@ Public Class CsLinearDrain
         Rs.Open(SQL, dConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not Rs.EOF And Not Rs.BOF Then
+            Try
             Key = Rs.Fields("Key").Value
             Description = Rs.Fields("Description").Value
             ManufacturerKey = Rs.Fields("ManufacturerKey").Value
@@ -119,6 +120,10 @@ Public Class CsLinearDrain
             PartNumber = Rs.Fields("PartNumber").Value
             SupplierCode = Rs.Fields("SupplierCode").Value
             TiedAssembly = Rs.Fields("TiedAssembly").Value
+            Catch
+                Rs.Close()
+                Throw
+            End Try
             Rs.Close()
             Return True
         Else
