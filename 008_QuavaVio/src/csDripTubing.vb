@@ -252,6 +252,7 @@ Public Class CsDripTubing
         tmpRs.Open(strSQL, iConn, 0, 1)
 
         If tmpRs.EOF = False And tmpRs.BOF = False Then
+            Try
             Key = tmpRs.Fields("Key").Value
             CategoryKey = tmpRs.Fields("TubingCategoryKey").Value
             Description = tmpRs.Fields("Description").Value
@@ -272,6 +273,10 @@ Public Class CsDripTubing
             PartNumber = tmpRs.Fields("PartNumber").Value
             SupplierCode = tmpRs.Fields("SupplierCode").Value
             PSI = tmpRs.Fields("DefaultPerformanceKey").Value
+            Catch
+                tmpRs.Close()
+                Throw
+            End Try
 
         Else
             ' Key is cleared so the object is not taken for a loaded record.
