@@ -34,11 +34,13 @@ Public Class CsBackflow
             Return pSymRef
         End Get
         Set(ByVal Value As CsSymbolReference)
+            Dim oldSymRef As CsSymbolReference = pSymRef
             pSymRef = Value
             ' This attaches DataVisual to the symbol's visual tree. Any failure, such as a Nothing
             ' reference or a visual that already has a parent, is swallowed, and the reference
             ' stays assigned.
             Try
+                If oldSymRef IsNot Nothing Then oldSymRef.EntityVisual.Children.Remove(DataVisual)
                 pSymRef.EntityVisual.Children.Add(DataVisual)
             Catch ex As System.Exception
 
