@@ -69,8 +69,10 @@ Public Class CsValve
             ' pSymRef is stored even when the Add below fails. If value is Nothing, or
             ' DataVisual already has a visual parent, the exception is swallowed and the
             ' visual is not attached.
+            Dim oldSymRef As CsSymbolReference = pSymRef
             pSymRef = value
             Try
+                If oldSymRef IsNot Nothing Then oldSymRef.EntityVisual.Children.Remove(DataVisual)
                 'add visual to entity visual collection
                 pSymRef.EntityVisual.Children.Add(DataVisual)
             Catch ex As Exception
