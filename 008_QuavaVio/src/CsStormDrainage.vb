@@ -350,8 +350,7 @@ Public Class CsDrainageEquipment
         SupplierCode = br.ReadString
     End Sub
     ''' <summary>
-    ''' TiedAssembly, SymbolLabel and the symbol reference are not copied, so the clone has an empty
-    ''' TiedAssembly and no attached visual.
+    ''' SymbolLabel and the symbol reference are not copied, so the clone has no attached visual.
     ''' </summary>
     Public Function Clone() As CsDrainageEquipment
         Dim se As New CsDrainageEquipment
@@ -367,6 +366,7 @@ Public Class CsDrainageEquipment
         se.EquipmentCode = EquipmentCode
         se.PartNumber = PartNumber
         se.SupplierCode = SupplierCode
+        se.TiedAssembly = TiedAssembly
         se.ReportQuantity = ReportQuantity
         se.ReportKey = ReportKey
         se.LegendColor = LegendColor
@@ -539,8 +539,7 @@ Public Class CsDrainagePipe
         SupplierCode = br.ReadString
     End Sub
     ''' <summary>
-    ''' TiedAssembly and SymbolLabel are not copied, and the clone has no parent entity, so its
-    ''' Length is 0.
+    ''' SymbolLabel is not copied, and the clone has no parent entity, so its Length is 0.
     ''' </summary>
     Public Function Clone() As CsDrainagePipe
         Dim se As New CsDrainagePipe
@@ -556,6 +555,7 @@ Public Class CsDrainagePipe
         se.EquipmentCode = EquipmentCode
         se.PartNumber = PartNumber
         se.SupplierCode = SupplierCode
+        se.TiedAssembly = TiedAssembly
         se.ReportQuantity = ReportQuantity
         se.ReportKey = ReportKey
         se.LegendColor = LegendColor
