@@ -68,6 +68,7 @@ Public Class CsPipe
             Dim oldParent As CsEntity = pParent
             pParent = value
             If pParent IsNot Nothing Then
+                If oldParent IsNot Nothing Then oldParent.EntityVisual.Children.Remove(DataVisual)
                 pParent.EntityVisual.Children.Add(DataVisual)
                 ' Once the parent has a document, the layer for this Type is registered and the
                 ' parent is moved onto it. The layer name uses Type, Key and CategoryName as they
