@@ -61,6 +61,7 @@ Public Class CsPlant
             Dim oldParent As CsEntity = pParent
             pParent = Value
             If Not pParent Is Nothing Then
+                If oldParent IsNot Nothing Then oldParent.EntityVisual.Children.Remove(DataVisual)
                 pParent.EntityVisual.Children.Add(DataVisual)
                 pParent.Document.SetLayer(LayerName, CsLayer.CsLayerType.General)
                 pParent.Layer = LayerName
