@@ -41,6 +41,7 @@ Public Class CsAccessory
             Return pSymRef
         End Get
         Set(ByVal value As CsSymbolReference)
+            If pSymRef IsNot Nothing Then pSymRef.EntityVisual.Children.Remove(DataVisual)
             pSymRef = value
             Try
                 pSymRef.EntityVisual.Children.Add((DataVisual))
