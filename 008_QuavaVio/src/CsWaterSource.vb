@@ -67,6 +67,7 @@ Public Class CsWaterSource
             Return pSymRef
         End Get
         Set(ByVal value As CsSymbolReference)
+            If pSymRef IsNot Nothing Then pSymRef.EntityVisual.Children.Remove(DataVisual)
             ' pSymRef is stored even when the Add below fails; the exception is swallowed.
             pSymRef = value
             Try
