@@ -42,6 +42,7 @@ Public Class CsTransformer
     Private pSymRef As CsSymbolReference
     Public Property SymbolReference As CsSymbolReference
         Set(value As CsSymbolReference)
+            If pSymRef IsNot Nothing Then pSymRef.EntityVisual.Children.Remove(DataVisual)
             pSymRef = value
             ' Any failure, such as a Nothing value or EntityVisual, is ignored. pSymRef is kept
             ' even when DataVisual was not attached.
