@@ -73,6 +73,10 @@ Public Class CsSprinkler
             Return pSymRef
         End Get
         Set(ByVal value As CsSymbolReference)
+            If pSymRef IsNot Nothing Then
+                pSymRef.EntityVisual.Children.Remove(DataVisual)
+                pSymRef.EntityVisual.Children.Remove(pArcVisual)
+            End If
             pSymRef = value
             Try
                 pSymRef.EntityVisual.Children.Add(DataVisual)
