@@ -11,7 +11,7 @@ Public Class CsPipeSizing
     ''' the document even without OK.
     ''' </summary>
     Private Sub FormCalcPipeSizing_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        SaveFormSettings(Me)
+        If doc IsNot Nothing Then SaveFormSettings(Me)
         If doc IsNot Nothing Then saveRunsets()
     End Sub
 
