@@ -190,6 +190,7 @@ Public Class CsBackup
 
             'Get all of the backup files
             Dim backupFileList = From f In di.GetFiles(drawingFileName & "-*.ixrorio", System.IO.SearchOption.TopDirectoryOnly)
+                                 Where f.Name.Substring(0, f.Name.LastIndexOf("-")).Equals(drawingFileName, StringComparison.OrdinalIgnoreCase)
                                  Order By f.LastWriteTime Descending
 
             For Each f As IO.FileInfo In backupFileList
