@@ -1066,19 +1066,17 @@ Class CsSnap
                                 prevPoint = currentPolySegment.Points(currentPolySegment.Points.Count - 1)
                             ElseIf TypeOf currentPath.Segments.Item(i) Is LineSegment Then
                                 currentSegment = currentPath.Segments.Item(i)
-                                For j = 0 To 0
-                                    currentD = nearestPointDistance(wPoint, prevPoint, currentSegment.Point)
-                                    If Not nearestPointFound Then
+                                currentD = nearestPointDistance(wPoint, prevPoint, currentSegment.Point)
+                                If Not nearestPointFound Then
+                                    nearestPoint = nearestPointToSegment(wPoint, prevPoint, currentSegment.Point)
+                                    nearestD = currentD
+                                    nearestPointFound = True
+                                Else
+                                    If currentD < nearestD Then
                                         nearestPoint = nearestPointToSegment(wPoint, prevPoint, currentSegment.Point)
                                         nearestD = currentD
-                                        nearestPointFound = True
-                                    Else
-                                        If currentD < nearestD Then
-                                            nearestPoint = nearestPointToSegment(wPoint, prevPoint, currentSegment.Point)
-                                            nearestD = currentD
-                                        End If
                                     End If
-                                Next
+                                End If
 
                                 prevPoint = currentSegment.Point
                             End If
