@@ -238,7 +238,7 @@ Partial Public Class CsApplication
             For Each file In files
                 ' The extension test ignores case, so a file ending in ".PNG" is kept;
                 ' files of other types are dropped without notice.
-                If file.EndsWith(".bmp", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".png", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".jpg", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".jpeg", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".tif", System.StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".tiff", System.StringComparison.OrdinalIgnoreCase) Then
+                If file.EndsWith(".bmp", StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".png", StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".jpg", StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".jpeg", StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".tif", StringComparison.OrdinalIgnoreCase) Or file.EndsWith(".tiff", StringComparison.OrdinalIgnoreCase) Then
                     sFiles.Add(file)
                 End If
             Next
