@@ -2017,17 +2017,11 @@ Public Class CsPolyline
         End If
 
         Dim center As Windows.Point = getPointPolar(point1, radius, arcCenterAngle)
-        ' For a negative bulge the arc is walked clockwise from point1, so the returned list
-        ' also starts at point1.
-        If buldge >= 0 Then
-            arcStartAngle = getAngle(center, point1)
-            arcEndAngle = getAngle(center, point2)
-            pc1.Add(point1)
-        Else
-            arcStartAngle = getAngle(center, point1)
-            arcEndAngle = getAngle(center, point2)
-            pc1.Add(point1)
-        End If
+        ' The arc is walked from point1, counterclockwise for a positive bulge and clockwise for
+        ' a negative one, so the returned list starts at point1.
+        arcStartAngle = getAngle(center, point1)
+        arcEndAngle = getAngle(center, point2)
+        pc1.Add(point1)
 
         ' One division per 5 degrees of arc, so 180 degrees gives 36 divisions. Under 5 degrees
         ' this is 0, the loop below does not run, and only the start point is returned.
