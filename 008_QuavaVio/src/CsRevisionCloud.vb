@@ -272,7 +272,7 @@ Public Class CsRevisionCloud
                 ' Parallel neighbouring edges have no intersection; the vertex then moves straight
                 ' out from the outgoing edge.
                 If temp Is Nothing Then
-                    temp = getPointPolar(pPoints(segDigit), offsetDistance, segmentAngle1 + perpDirection)
+                    temp = p0o1
                 End If
                 workingPoints(segDigit) = temp
             End If
