@@ -77,37 +77,37 @@ Public Class CsBackflow
             ' Otherwise the method returns False and leaves the object unchanged.
             If rstManufacturer.EOF = False And rstManufacturer.BOF = False Then
                 Try
-                Key = rst.Fields("Key").Value
-                Description = rst.Fields("Description").Value
-                ManufacturerName = rstManufacturer.Fields("Name").Value
-                ManufacturerKey = rst.Fields("ManufacturerKey").Value
+                    Key = rst.Fields("Key").Value
+                    Description = rst.Fields("Description").Value
+                    ManufacturerName = rstManufacturer.Fields("Name").Value
+                    ManufacturerKey = rst.Fields("ManufacturerKey").Value
 
-                ' The flow-loss table is kept in ascending flow order.
-                PerformanceSQL = "SELECT * FROM BackflowPerformance WHERE BackflowKey = '" & Replace(ValveKey, "'", "''") & "' ORDER BY Flow ASC"
-                rstPerformance.Open(PerformanceSQL, modMain.iConn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                    ' The flow-loss table is kept in ascending flow order.
+                    PerformanceSQL = "SELECT * FROM BackflowPerformance WHERE BackflowKey = '" & Replace(ValveKey, "'", "''") & "' ORDER BY Flow ASC"
+                    rstPerformance.Open(PerformanceSQL, modMain.iConn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
-                Do Until rstPerformance.EOF = True
-                    PerfRecord = New CsFlowLoss
-                    PerfRecord.Key = rstPerformance.Fields("Key").Value
-                    PerfRecord.Flow = rstPerformance.Fields("Flow").Value
-                    PerfRecord.Loss = rstPerformance.Fields("Loss").Value
-                    Performance.Add(PerfRecord)
-                    rstPerformance.MoveNext()
-                Loop
+                    Do Until rstPerformance.EOF = True
+                        PerfRecord = New CsFlowLoss
+                        PerfRecord.Key = rstPerformance.Fields("Key").Value
+                        PerfRecord.Flow = rstPerformance.Fields("Flow").Value
+                        PerfRecord.Loss = rstPerformance.Fields("Loss").Value
+                        Performance.Add(PerfRecord)
+                        rstPerformance.MoveNext()
+                    Loop
 
-                rstPerformance.Close()
+                    rstPerformance.Close()
 
-                Symbol = rst.Fields("Symbol").Value
-                Color = convStringToMediaColor(rst.Fields("Color").Value)
-                InletSize = rst.Fields("InletSize").Value
-                InletType = rst.Fields("InletType").Value
-                ListPrice = rst.Fields("ListPrice").Value
-                DiscountRate = rst.Fields("DiscountRate").Value
-                LaborRate = rst.Fields("LaborRate").Value
-                EquipmentCode = rst.Fields("EquipmentCode").Value
-                PartNumber = rst.Fields("PartNumber").Value
-                SupplierCode = rst.Fields("SupplierCode").Value
-                TiedAssembly = rst.Fields("TiedAssembly").Value
+                    Symbol = rst.Fields("Symbol").Value
+                    Color = convStringToMediaColor(rst.Fields("Color").Value)
+                    InletSize = rst.Fields("InletSize").Value
+                    InletType = rst.Fields("InletType").Value
+                    ListPrice = rst.Fields("ListPrice").Value
+                    DiscountRate = rst.Fields("DiscountRate").Value
+                    LaborRate = rst.Fields("LaborRate").Value
+                    EquipmentCode = rst.Fields("EquipmentCode").Value
+                    PartNumber = rst.Fields("PartNumber").Value
+                    SupplierCode = rst.Fields("SupplierCode").Value
+                    TiedAssembly = rst.Fields("TiedAssembly").Value
                 Catch
                     rstManufacturer.Close()
                     rst.Close()

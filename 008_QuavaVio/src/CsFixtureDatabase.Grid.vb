@@ -37,67 +37,67 @@ Partial Public Class CsFixtureDatabase
         ' again for each copied cell.
         cancelEvents = True
         Try
-        ' An edit is copied to every selected cell in the edited column, so one change can update
-        ' several fixtures.
-        For Each cell In dgFixtures.SelectedCells
-            If cell.ColumnIndex = e.ColumnIndex Then
-                col.Add(cell)
-            End If
-        Next
-        Select Case e.ColumnIndex
-            Case 0
-                sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
-                For Each cell In col
-                    cell.Value = sCell.Value
-                    liConn.Execute("UPDATE Fixtures SET PartNumber = '" & sqlText(sCell.Value) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
-                Next
-            Case 1
-                sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
-                For Each cell In col
-                    cell.Value = sCell.Value
-                    liConn.Execute("UPDATE Fixtures SET Description = '" & sqlText(sCell.Value) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
-                Next
-            Case 2
-                sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
-                For Each cell In col
-                    cell.Value = sCell.Value
-                    liConn.Execute("UPDATE Fixtures SET NumberOfLamps = '" & sqlText(sCell.Value) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
-                Next
-            Case 3
-                boolCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewCheckBoxCell)
-                For Each cell In col
-                    cell.Value = boolCell.Value
-                    If boolCell.Value = True Then
-                        liConn.Execute("UPDATE Fixtures SET LampIncluded = TRUE WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
-                    Else
-                        liConn.Execute("UPDATE Fixtures SET LampIncluded = FALSE WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
-                    End If
-                Next
-            Case 4
-                Dim lampKey As String
-                Dim lampPartNumber As String
-                sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
-                Try
-                    ' Fields(0) throws on an empty result, so a part number with no match for the
-                    ' current manufacturer lands in the Catch.
-                    lampKey = liConn.Execute("SELECT Key FROM Lamps WHERE PartNumber = '" & sqlText(sCell.Value) & "' AND PartNumber <> '' AND ManufacturerKey = '" & sqlText(cmbManufacturers.SelectedItem.Value) & "'").Fields(0).Value
-                    lampPartNumber = CStr(sCell.Value)
-                Catch ex As Exception
-                    ' An empty entry clears the lamp without a message.
-                    If sCell.Value <> "" Then
-                        MsgBox("Lamp part number not found.")
-                    End If
-                    ' An empty LampKey unlinks the lamp from each selected fixture.
-                    lampKey = ""
-                    lampPartNumber = ""
-                End Try
-                dgFixtures.EndEdit()
+            ' An edit is copied to every selected cell in the edited column, so one change can update
+            ' several fixtures.
+            For Each cell In dgFixtures.SelectedCells
+                If cell.ColumnIndex = e.ColumnIndex Then
+                    col.Add(cell)
+                End If
+            Next
+            Select Case e.ColumnIndex
+                Case 0
+                    sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
+                    For Each cell In col
+                        cell.Value = sCell.Value
+                        liConn.Execute("UPDATE Fixtures SET PartNumber = '" & sqlText(sCell.Value) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
+                    Next
+                Case 1
+                    sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
+                    For Each cell In col
+                        cell.Value = sCell.Value
+                        liConn.Execute("UPDATE Fixtures SET Description = '" & sqlText(sCell.Value) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
+                    Next
+                Case 2
+                    sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
+                    For Each cell In col
+                        cell.Value = sCell.Value
+                        liConn.Execute("UPDATE Fixtures SET NumberOfLamps = '" & sqlText(sCell.Value) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
+                    Next
+                Case 3
+                    boolCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewCheckBoxCell)
+                    For Each cell In col
+                        cell.Value = boolCell.Value
+                        If boolCell.Value = True Then
+                            liConn.Execute("UPDATE Fixtures SET LampIncluded = TRUE WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
+                        Else
+                            liConn.Execute("UPDATE Fixtures SET LampIncluded = FALSE WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
+                        End If
+                    Next
+                Case 4
+                    Dim lampKey As String
+                    Dim lampPartNumber As String
+                    sCell = CType(dgFixtures.Rows(e.RowIndex).Cells(e.ColumnIndex), System.Windows.Forms.DataGridViewTextBoxCell)
+                    Try
+                        ' Fields(0) throws on an empty result, so a part number with no match for the
+                        ' current manufacturer lands in the Catch.
+                        lampKey = liConn.Execute("SELECT Key FROM Lamps WHERE PartNumber = '" & sqlText(sCell.Value) & "' AND PartNumber <> '' AND ManufacturerKey = '" & sqlText(cmbManufacturers.SelectedItem.Value) & "'").Fields(0).Value
+                        lampPartNumber = CStr(sCell.Value)
+                    Catch ex As Exception
+                        ' An empty entry clears the lamp without a message.
+                        If sCell.Value <> "" Then
+                            MsgBox("Lamp part number not found.")
+                        End If
+                        ' An empty LampKey unlinks the lamp from each selected fixture.
+                        lampKey = ""
+                        lampPartNumber = ""
+                    End Try
+                    dgFixtures.EndEdit()
 
-                For Each cell In col
-                    cell.Value = lampPartNumber
-                    liConn.Execute("UPDATE Fixtures SET LampKey = '" & sqlText(lampKey) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
-                Next
-        End Select
+                    For Each cell In col
+                        cell.Value = lampPartNumber
+                        liConn.Execute("UPDATE Fixtures SET LampKey = '" & sqlText(lampKey) & "' WHERE Key = '" & sqlText(cell.OwningRow.Tag) & "'")
+                    Next
+            End Select
         Finally
             cancelEvents = False
         End Try

@@ -95,31 +95,31 @@ Public Class CsLinearDrain
 
         If Not Rs.EOF And Not Rs.BOF Then
             Try
-            Key = Rs.Fields("Key").Value
-            Description = Rs.Fields("Description").Value
-            ManufacturerKey = Rs.Fields("ManufacturerKey").Value
-            Dim MRs As ADODB.Recordset = Nothing
-            Try
-                ' A missing manufacturer row makes Fields(0) fail. The name becomes "" and the
-                ' load still succeeds.
-                MRs = dConn.Execute("SELECT Name FROM LinearDrainManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
-                ManufacturerName = MRs.Fields(0).Value
-            Catch ex As Exception
-                ManufacturerName = ""
-            Finally
-                If MRs IsNot Nothing Then MRs.Close()
-            End Try
-            SymbolLabel = Rs.Fields("SymbolLabel").Value
-            LineStyle = Rs.Fields("LineStyle").Value
-            LineThickness = Rs.Fields("LineThickness").Value
-            Color = convStringToMediaColor(Rs.Fields("Color").Value)
-            ListPrice = Rs.Fields("ListPrice").Value
-            DiscountRate = Rs.Fields("DiscountRate").Value
-            LaborRate = Rs.Fields("LaborRate").Value
-            EquipmentCode = Rs.Fields("EquipmentCode").Value
-            PartNumber = Rs.Fields("PartNumber").Value
-            SupplierCode = Rs.Fields("SupplierCode").Value
-            TiedAssembly = Rs.Fields("TiedAssembly").Value
+                Key = Rs.Fields("Key").Value
+                Description = Rs.Fields("Description").Value
+                ManufacturerKey = Rs.Fields("ManufacturerKey").Value
+                Dim MRs As ADODB.Recordset = Nothing
+                Try
+                    ' A missing manufacturer row makes Fields(0) fail. The name becomes "" and the
+                    ' load still succeeds.
+                    MRs = dConn.Execute("SELECT Name FROM LinearDrainManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                    ManufacturerName = MRs.Fields(0).Value
+                Catch ex As Exception
+                    ManufacturerName = ""
+                Finally
+                    If MRs IsNot Nothing Then MRs.Close()
+                End Try
+                SymbolLabel = Rs.Fields("SymbolLabel").Value
+                LineStyle = Rs.Fields("LineStyle").Value
+                LineThickness = Rs.Fields("LineThickness").Value
+                Color = convStringToMediaColor(Rs.Fields("Color").Value)
+                ListPrice = Rs.Fields("ListPrice").Value
+                DiscountRate = Rs.Fields("DiscountRate").Value
+                LaborRate = Rs.Fields("LaborRate").Value
+                EquipmentCode = Rs.Fields("EquipmentCode").Value
+                PartNumber = Rs.Fields("PartNumber").Value
+                SupplierCode = Rs.Fields("SupplierCode").Value
+                TiedAssembly = Rs.Fields("TiedAssembly").Value
             Catch
                 Rs.Close()
                 Throw

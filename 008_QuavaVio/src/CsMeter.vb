@@ -55,14 +55,14 @@ Public Class CsMeter
             ' Key takes the argument as passed, not the stored column value.
             Me.Key = MeterKey
             Try
-            Me.Description = rs.Fields("Description").Value
-            Me.TiedAssembly = rs.Fields("TiedAssembly").Value
-            Me.ListPrice = rs.Fields("ListPrice").Value
-            Me.DiscountRate = rs.Fields("DiscountRate").Value
-            Me.LaborRate = rs.Fields("LaborRate").Value
-            Me.EquipmentCode = rs.Fields("EquipmentCode").Value
-            Me.PartNumber = rs.Fields("PartNumber").Value
-            Me.SupplierCode = rs.Fields("SupplierCode").Value
+                Me.Description = rs.Fields("Description").Value
+                Me.TiedAssembly = rs.Fields("TiedAssembly").Value
+                Me.ListPrice = rs.Fields("ListPrice").Value
+                Me.DiscountRate = rs.Fields("DiscountRate").Value
+                Me.LaborRate = rs.Fields("LaborRate").Value
+                Me.EquipmentCode = rs.Fields("EquipmentCode").Value
+                Me.PartNumber = rs.Fields("PartNumber").Value
+                Me.SupplierCode = rs.Fields("SupplierCode").Value
             Catch
                 rs.Close()
                 Throw

@@ -170,28 +170,28 @@ Class CsReportWorker
         sql = "SELECT * FROM Layers ORDER BY Name ASC"
         dbRs.Open(sql, iConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Try
-        Do While Not dbRs.EOF
-            Dim thisItem As New CsLayerItem
-            ' Only enabled layers become layer items. Their prices come from the Layers table, and
-            ' their quantity is built up from plain geometry drawn on them.
-            If dbRs.Fields("Enabled").Value Then
-                thisItem.ReportKey = dbRs.Fields("Key").Value
-                thisItem.Name = dbRs.Fields("Name").Value
-                thisItem.ListPrice = dbRs.Fields("ListPrice").Value
-                thisItem.DiscountRate = dbRs.Fields("DiscountRate").Value
-                thisItem.LaborRate = dbRs.Fields("LaborRate").Value
-                thisItem.PartNumber = dbRs.Fields("PartNumber").Value
-                Try
-                    ' Keyed by layer name so that entities can find their layer item through Layer
-                    ' below. A later row with the same name is ignored, keeping the first one in
-                    ' Name order.
-                    drawnLayerItems.Add(thisItem, thisItem.Name)
-                Catch ex As Exception
-                    ' Do Not Add
-                End Try
-            End If
-            dbRs.MoveNext()
-        Loop
+            Do While Not dbRs.EOF
+                Dim thisItem As New CsLayerItem
+                ' Only enabled layers become layer items. Their prices come from the Layers table, and
+                ' their quantity is built up from plain geometry drawn on them.
+                If dbRs.Fields("Enabled").Value Then
+                    thisItem.ReportKey = dbRs.Fields("Key").Value
+                    thisItem.Name = dbRs.Fields("Name").Value
+                    thisItem.ListPrice = dbRs.Fields("ListPrice").Value
+                    thisItem.DiscountRate = dbRs.Fields("DiscountRate").Value
+                    thisItem.LaborRate = dbRs.Fields("LaborRate").Value
+                    thisItem.PartNumber = dbRs.Fields("PartNumber").Value
+                    Try
+                        ' Keyed by layer name so that entities can find their layer item through Layer
+                        ' below. A later row with the same name is ignored, keeping the first one in
+                        ' Name order.
+                        drawnLayerItems.Add(thisItem, thisItem.Name)
+                    Catch ex As Exception
+                        ' Do Not Add
+                    End Try
+                End If
+                dbRs.MoveNext()
+            Loop
         Finally
             dbRs.Close()
         End Try

@@ -32,19 +32,19 @@ Public Class CsSprayNozzleBody
         If rs.EOF = False And rs.BOF = False Then
             'empty recordset not allowed
             Try
-            Key = rs.Fields.Item("Key").Value
-            ManufacturerKey = rs.Fields.Item("ManufacturerKey").Value
-            Description = rs.Fields.Item("Description").Value
-            TiedAssembly = rs.Fields.Item("TiedAssembly").Value
-            InletSize = rs.Fields.Item("InletSize").Value
-            InletType = rs.Fields.Item("InletType").Value
-            BodyType = rs.Fields.Item("BodyType").Value
-            ListPrice = rs.Fields.Item("ListPrice").Value
-            DiscountRate = rs.Fields.Item("DiscountRate").Value
-            LaborRate = rs.Fields.Item("LaborRate").Value
-            EquipmentCode = rs.Fields.Item("EquipmentCode").Value
-            PartNumber = rs.Fields.Item("PartNumber").Value
-            SupplierCode = rs.Fields.Item("SupplierCode").Value
+                Key = rs.Fields.Item("Key").Value
+                ManufacturerKey = rs.Fields.Item("ManufacturerKey").Value
+                Description = rs.Fields.Item("Description").Value
+                TiedAssembly = rs.Fields.Item("TiedAssembly").Value
+                InletSize = rs.Fields.Item("InletSize").Value
+                InletType = rs.Fields.Item("InletType").Value
+                BodyType = rs.Fields.Item("BodyType").Value
+                ListPrice = rs.Fields.Item("ListPrice").Value
+                DiscountRate = rs.Fields.Item("DiscountRate").Value
+                LaborRate = rs.Fields.Item("LaborRate").Value
+                EquipmentCode = rs.Fields.Item("EquipmentCode").Value
+                PartNumber = rs.Fields.Item("PartNumber").Value
+                SupplierCode = rs.Fields.Item("SupplierCode").Value
             Catch
                 rs.Close()
                 Throw

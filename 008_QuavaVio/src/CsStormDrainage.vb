@@ -256,39 +256,39 @@ Public Class CsDrainageEquipment
         sSQL = "SELECT * FROM Equipment WHERE Key = '" & Replace(FixtureKey, "'", "''") & "'"
         rs.Open(sSQL, dConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Try
-        With rs
-            ' With no matching row this returns False and leaves every field unchanged.
-            If Not .EOF And Not .BOF Then
-                Dim tmpKey As String = .Fields("Key").Value
-                Key = tmpKey
-                Description = .Fields("Description").Value
-                ManufacturerKey = .Fields("ManufacturerKey").Value
-                Dim mrs As ADODB.Recordset = Nothing
-                Try
-                    ' A missing manufacturer row makes Fields(0) fail, which leaves the name
-                    ' empty.
-                    mrs = dConn.Execute("SELECT Name FROM EquipmentManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
-                    ManufacturerName = mrs.Fields(0).Value
-                Catch : ManufacturerName = ""
-                End Try
-                If mrs IsNot Nothing Then mrs.Close()
-                ' The columns below are assigned directly, so a Null in any of them fails the
-                ' conversion and the exception leaves the method.
-                SymbolLabel = .Fields("SymbolLabel").Value
-                Symbol = .Fields("Symbol").Value
-                Color = convStringToMediaColor(.Fields("Color").Value)
-                ListPrice = .Fields("ListPrice").Value
-                DiscountRate = .Fields("DiscountRate").Value
-                LaborRate = .Fields("LaborRate").Value
-                EquipmentCode = .Fields("EquipmentCode").Value
-                PartNumber = .Fields("PartNumber").Value
-                SupplierCode = .Fields("SupplierCode").Value
-                TiedAssembly = .Fields("TiedAssembly").Value
-                Return True
-            Else
-                Return False
-            End If
-        End With
+            With rs
+                ' With no matching row this returns False and leaves every field unchanged.
+                If Not .EOF And Not .BOF Then
+                    Dim tmpKey As String = .Fields("Key").Value
+                    Key = tmpKey
+                    Description = .Fields("Description").Value
+                    ManufacturerKey = .Fields("ManufacturerKey").Value
+                    Dim mrs As ADODB.Recordset = Nothing
+                    Try
+                        ' A missing manufacturer row makes Fields(0) fail, which leaves the name
+                        ' empty.
+                        mrs = dConn.Execute("SELECT Name FROM EquipmentManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                        ManufacturerName = mrs.Fields(0).Value
+                    Catch : ManufacturerName = ""
+                    End Try
+                    If mrs IsNot Nothing Then mrs.Close()
+                    ' The columns below are assigned directly, so a Null in any of them fails the
+                    ' conversion and the exception leaves the method.
+                    SymbolLabel = .Fields("SymbolLabel").Value
+                    Symbol = .Fields("Symbol").Value
+                    Color = convStringToMediaColor(.Fields("Color").Value)
+                    ListPrice = .Fields("ListPrice").Value
+                    DiscountRate = .Fields("DiscountRate").Value
+                    LaborRate = .Fields("LaborRate").Value
+                    EquipmentCode = .Fields("EquipmentCode").Value
+                    PartNumber = .Fields("PartNumber").Value
+                    SupplierCode = .Fields("SupplierCode").Value
+                    TiedAssembly = .Fields("TiedAssembly").Value
+                    Return True
+                Else
+                    Return False
+                End If
+            End With
         Finally
             rs.Close()
         End Try
@@ -454,34 +454,34 @@ Public Class CsDrainagePipe
         sSQL = "SELECT * FROM Pipe WHERE Key = '" & Replace(EquipmentKey, "'", "''") & "'"
         rs.Open(sSQL, dConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Try
-        With rs
-            If Not .EOF And Not .BOF Then
-                Dim tmpKey As String = .Fields("Key").Value
-                Key = tmpKey
-                Description = .Fields("Description").Value
-                ManufacturerKey = .Fields("ManufacturerKey").Value
-                Dim mrs As ADODB.Recordset = Nothing
-                Try
-                    mrs = dConn.Execute("SELECT Name FROM PipeManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
-                    ManufacturerName = mrs.Fields(0).Value
-                Catch : ManufacturerName = ""
-                End Try
-                If mrs IsNot Nothing Then mrs.Close()
-                SymbolLabel = .Fields("SymbolLabel").Value
-                Color = convStringToMediaColor(.Fields("Color").Value)
-                InsideDiameter = .Fields("InsideDiameter").Value
-                ListPrice = .Fields("ListPrice").Value
-                DiscountRate = .Fields("DiscountRate").Value
-                LaborRate = .Fields("LaborRate").Value
-                EquipmentCode = .Fields("EquipmentCode").Value
-                PartNumber = .Fields("PartNumber").Value
-                SupplierCode = .Fields("SupplierCode").Value
-                TiedAssembly = .Fields("TiedAssembly").Value
-                Return True
-            Else
-                Return False
-            End If
-        End With
+            With rs
+                If Not .EOF And Not .BOF Then
+                    Dim tmpKey As String = .Fields("Key").Value
+                    Key = tmpKey
+                    Description = .Fields("Description").Value
+                    ManufacturerKey = .Fields("ManufacturerKey").Value
+                    Dim mrs As ADODB.Recordset = Nothing
+                    Try
+                        mrs = dConn.Execute("SELECT Name FROM PipeManufacturers WHERE Key = '" & Replace(ManufacturerKey, "'", "''") & "'")
+                        ManufacturerName = mrs.Fields(0).Value
+                    Catch : ManufacturerName = ""
+                    End Try
+                    If mrs IsNot Nothing Then mrs.Close()
+                    SymbolLabel = .Fields("SymbolLabel").Value
+                    Color = convStringToMediaColor(.Fields("Color").Value)
+                    InsideDiameter = .Fields("InsideDiameter").Value
+                    ListPrice = .Fields("ListPrice").Value
+                    DiscountRate = .Fields("DiscountRate").Value
+                    LaborRate = .Fields("LaborRate").Value
+                    EquipmentCode = .Fields("EquipmentCode").Value
+                    PartNumber = .Fields("PartNumber").Value
+                    SupplierCode = .Fields("SupplierCode").Value
+                    TiedAssembly = .Fields("TiedAssembly").Value
+                    Return True
+                Else
+                    Return False
+                End If
+            End With
         Finally
             rs.Close()
         End Try

@@ -35,15 +35,15 @@ Public Class CsSupply
         If rsSupply.EOF = False And rsSupply.BOF = False Then
             ' A NULL in a string field cannot convert from DBNull and raises an error.
             Try
-            key = rsSupply.Fields("Key").Value
-            description = rsSupply.Fields("Description").Value
-            ' quantity is not loaded here. Callers such as CsTiedAssembly set it afterwards.
-            listPrice = rsSupply.Fields("ListPrice").Value
-            discountRate = rsSupply.Fields("DiscountRate").Value
-            laborRate = rsSupply.Fields("LaborRate").Value
-            equipmentCode = rsSupply.Fields("EquipmentCode").Value
-            partNumber = rsSupply.Fields("PartNumber").Value
-            supplierCode = rsSupply.Fields("SupplierCode").Value
+                key = rsSupply.Fields("Key").Value
+                description = rsSupply.Fields("Description").Value
+                ' quantity is not loaded here. Callers such as CsTiedAssembly set it afterwards.
+                listPrice = rsSupply.Fields("ListPrice").Value
+                discountRate = rsSupply.Fields("DiscountRate").Value
+                laborRate = rsSupply.Fields("LaborRate").Value
+                equipmentCode = rsSupply.Fields("EquipmentCode").Value
+                partNumber = rsSupply.Fields("PartNumber").Value
+                supplierCode = rsSupply.Fields("SupplierCode").Value
             Catch
                 rsSupply.Close()
                 Throw

@@ -115,39 +115,39 @@ Public Class CsValve
             If mfrRecordset.EOF = False And mfrRecordset.BOF = False Then
                 'build valve type object
                 Try
-                Key = iRecordset.Fields("Key").Value
-                Description = iRecordset.Fields("Description").Value
-                ManufacturerName = mfrRecordset.Fields("Name").Value
-                ManufacturerKey = iRecordset.Fields("ManufacturerKey").Value
-                Dim fl As CsFlowLoss
-                Dim perfRecordset As New ADODB.Recordset
-                Dim perfsql As String
-                ' Points are appended in ascending flow order.
-                perfsql = "SELECT * FROM ControlValvePerformance WHERE ControlValveKey = '" & Replace(ValveKey, "'", "''") & "' ORDER BY Flow ASC"
-                perfRecordset.Open(perfsql, iConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
-                Do Until perfRecordset.EOF
-                    fl = New CsFlowLoss
-                    fl.Key = perfRecordset.Fields("Key").Value
-                    fl.Flow = perfRecordset.Fields("Flow").Value
-                    fl.Loss = perfRecordset.Fields("Loss").Value
-                    ' Calling LoadRecord twice on one object adds the same points twice.
-                    Performance.Add(fl)
-                    perfRecordset.MoveNext()
-                Loop
-                perfRecordset.Close()
-                Symbol = iRecordset.Fields("Symbol").Value
-                Color = convStringToMediaColor(iRecordset.Fields("Color").Value)
-                InletSize = iRecordset.Fields("InletSize").Value
-                InletType = iRecordset.Fields("InletType").Value
-                OutletSize = iRecordset.Fields("OutletSize").Value
-                OutletType = iRecordset.Fields("OutletType").Value
-                ListPrice = iRecordset.Fields("ListPrice").Value
-                DiscountRate = iRecordset.Fields("DiscountRate").Value
-                LaborRate = iRecordset.Fields("LaborRate").Value
-                EquipmentCode = iRecordset.Fields("EquipmentCode").Value
-                PartNumber = iRecordset.Fields("PartNumber").Value
-                SupplierCode = iRecordset.Fields("SupplierCode").Value
-                TiedAssembly = iRecordset.Fields("TiedAssembly").Value
+                    Key = iRecordset.Fields("Key").Value
+                    Description = iRecordset.Fields("Description").Value
+                    ManufacturerName = mfrRecordset.Fields("Name").Value
+                    ManufacturerKey = iRecordset.Fields("ManufacturerKey").Value
+                    Dim fl As CsFlowLoss
+                    Dim perfRecordset As New ADODB.Recordset
+                    Dim perfsql As String
+                    ' Points are appended in ascending flow order.
+                    perfsql = "SELECT * FROM ControlValvePerformance WHERE ControlValveKey = '" & Replace(ValveKey, "'", "''") & "' ORDER BY Flow ASC"
+                    perfRecordset.Open(perfsql, iConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+                    Do Until perfRecordset.EOF
+                        fl = New CsFlowLoss
+                        fl.Key = perfRecordset.Fields("Key").Value
+                        fl.Flow = perfRecordset.Fields("Flow").Value
+                        fl.Loss = perfRecordset.Fields("Loss").Value
+                        ' Calling LoadRecord twice on one object adds the same points twice.
+                        Performance.Add(fl)
+                        perfRecordset.MoveNext()
+                    Loop
+                    perfRecordset.Close()
+                    Symbol = iRecordset.Fields("Symbol").Value
+                    Color = convStringToMediaColor(iRecordset.Fields("Color").Value)
+                    InletSize = iRecordset.Fields("InletSize").Value
+                    InletType = iRecordset.Fields("InletType").Value
+                    OutletSize = iRecordset.Fields("OutletSize").Value
+                    OutletType = iRecordset.Fields("OutletType").Value
+                    ListPrice = iRecordset.Fields("ListPrice").Value
+                    DiscountRate = iRecordset.Fields("DiscountRate").Value
+                    LaborRate = iRecordset.Fields("LaborRate").Value
+                    EquipmentCode = iRecordset.Fields("EquipmentCode").Value
+                    PartNumber = iRecordset.Fields("PartNumber").Value
+                    SupplierCode = iRecordset.Fields("SupplierCode").Value
+                    TiedAssembly = iRecordset.Fields("TiedAssembly").Value
                 Catch
                     mfrRecordset.Close()
                     iRecordset.Close()

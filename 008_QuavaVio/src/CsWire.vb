@@ -243,17 +243,17 @@ Public Class CsWire
         If Not rs.EOF And Not rs.BOF Then
             ' A Null column fails to convert to String and raises an error here.
             Try
-            Key = rs.Fields("Key").Value
-            Description = rs.Fields("Description").Value
-            Label = rs.Fields("WireLabel").Value
-            Resistance = rs.Fields("Resistance").Value
-            Color = convStringToMediaColor(rs.Fields("Color").Value)
-            ListPrice = rs.Fields("ListPrice").Value
-            DiscountRate = rs.Fields("DiscountRate").Value
-            LaborRate = rs.Fields("LaborRate").Value
-            EquipmentCode = rs.Fields("EquipmentCode").Value
-            PartNumber = rs.Fields("PartNumber").Value
-            SupplierCode = rs.Fields("SupplierCode").Value
+                Key = rs.Fields("Key").Value
+                Description = rs.Fields("Description").Value
+                Label = rs.Fields("WireLabel").Value
+                Resistance = rs.Fields("Resistance").Value
+                Color = convStringToMediaColor(rs.Fields("Color").Value)
+                ListPrice = rs.Fields("ListPrice").Value
+                DiscountRate = rs.Fields("DiscountRate").Value
+                LaborRate = rs.Fields("LaborRate").Value
+                EquipmentCode = rs.Fields("EquipmentCode").Value
+                PartNumber = rs.Fields("PartNumber").Value
+                SupplierCode = rs.Fields("SupplierCode").Value
             Catch
                 rs.Close()
                 Throw

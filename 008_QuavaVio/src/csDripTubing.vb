@@ -253,26 +253,26 @@ Public Class CsDripTubing
 
         If tmpRs.EOF = False And tmpRs.BOF = False Then
             Try
-            Key = tmpRs.Fields("Key").Value
-            CategoryKey = tmpRs.Fields("TubingCategoryKey").Value
-            Description = tmpRs.Fields("Description").Value
-            CFactor = tmpRs.Fields("CFactor").Value
-            Color = convStringToMediaColor(tmpRs.Fields("Color").Value)
-            EmitterSpacing = tmpRs.Fields("EmitterSpacing").Value
-            ' No row spacing is read from the catalogue, so rows are assumed to be as far apart as
-            ' emitters.
-            RowSpacing = EmitterSpacing
-            InsideDiameter = tmpRs.Fields("InsideDiameter").Value
-            DiameterType = tmpRs.Fields("DiameterType").Value
-            InletSize = tmpRs.Fields("InletSize").Value
-            InletType = tmpRs.Fields("InletType").Value
-            ListPrice = tmpRs.Fields("ListPrice").Value
-            DiscountRate = tmpRs.Fields("DiscountRate").Value
-            LaborRate = tmpRs.Fields("LaborRate").Value
-            EquipmentCode = tmpRs.Fields("EquipmentCode").Value
-            PartNumber = tmpRs.Fields("PartNumber").Value
-            SupplierCode = tmpRs.Fields("SupplierCode").Value
-            PSI = tmpRs.Fields("DefaultPerformanceKey").Value
+                Key = tmpRs.Fields("Key").Value
+                CategoryKey = tmpRs.Fields("TubingCategoryKey").Value
+                Description = tmpRs.Fields("Description").Value
+                CFactor = tmpRs.Fields("CFactor").Value
+                Color = convStringToMediaColor(tmpRs.Fields("Color").Value)
+                EmitterSpacing = tmpRs.Fields("EmitterSpacing").Value
+                ' No row spacing is read from the catalogue, so rows are assumed to be as far apart as
+                ' emitters.
+                RowSpacing = EmitterSpacing
+                InsideDiameter = tmpRs.Fields("InsideDiameter").Value
+                DiameterType = tmpRs.Fields("DiameterType").Value
+                InletSize = tmpRs.Fields("InletSize").Value
+                InletType = tmpRs.Fields("InletType").Value
+                ListPrice = tmpRs.Fields("ListPrice").Value
+                DiscountRate = tmpRs.Fields("DiscountRate").Value
+                LaborRate = tmpRs.Fields("LaborRate").Value
+                EquipmentCode = tmpRs.Fields("EquipmentCode").Value
+                PartNumber = tmpRs.Fields("PartNumber").Value
+                SupplierCode = tmpRs.Fields("SupplierCode").Value
+                PSI = tmpRs.Fields("DefaultPerformanceKey").Value
             Catch
                 tmpRs.Close()
                 Throw
