@@ -43,7 +43,7 @@ Public Class CsDatabaseDriverInstallation
                 pbMain.Value = 0
                 lblFileName.Content = "AccessDatabaseEngine_x64_Setup.exe"
                 startDownloadTime = DateTime.Now
-                pWebClient.DownloadFileAsync(New Uri("http://www.vendor-downloads.example/downloads/AccessDatabaseEngine_x64_Setup.exe"), My.Application.Info.DirectoryPath & "\data\AccessDatabaseEngine_x64_Setup.exe")
+                pWebClient.DownloadFileAsync(New Uri("https://www.vendor-downloads.example/downloads/AccessDatabaseEngine_x64_Setup.exe"), My.Application.Info.DirectoryPath & "\data\AccessDatabaseEngine_x64_Setup.exe")
             Catch ex As Exception
                 panelAuto.Visibility = Windows.Visibility.Collapsed
                 panelManual.Visibility = Windows.Visibility.Visible
