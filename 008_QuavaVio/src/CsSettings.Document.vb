@@ -235,7 +235,10 @@ Partial Public Class CsSettings
             ' or Y on the copy returned by the getter does not reach this setter, so assign a new
             ' Point to have the change recorded.
             _FillRadialGradiantCenter = value
-            If cancelChangedPropertiesEvent = False Then changedProperties.Add("FillRadialGradiantCenter")
+            If cancelChangedPropertiesEvent = False Then
+                changedProperties.Add("FillRadialGradiantCenterX")
+                changedProperties.Add("FillRadialGradiantCenterY")
+            End If
         End Set
     End Property
 

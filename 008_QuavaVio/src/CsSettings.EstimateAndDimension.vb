@@ -255,10 +255,8 @@ Partial Public Class CsSettings
             ' recorded. The index is passed through here without a check.
             pMeFieldKey(index) = value
             If Me.cancelChangedPropertiesEvent = False Then
-                ' Unlike CustomColors, the recorded name carries no index. A change to slot 0
-                ' and a change to slot 5 both add the same "MeFieldKey" entry, so the list of
-                ' changed names cannot say which slot changed.
-                Me.changedProperties.Add("MeFieldKey")
+                ' As with CustomColors, the recorded name carries the index, e.g. "MeFieldKey5".
+                Me.changedProperties.Add("MeFieldKey" & CStr(index))
             End If
         End Set
     End Property
@@ -274,9 +272,8 @@ Partial Public Class CsSettings
             ' index records nothing.
             pMeFieldChecked(index) = value
             If Me.cancelChangedPropertiesEvent = False Then
-                ' As with MeFieldKey, the recorded name has no index, so every slot shares the
-                ' single name "MeFieldChecked".
-                Me.changedProperties.Add("MeFieldChecked")
+                ' As with MeFieldKey, the recorded name carries the index.
+                Me.changedProperties.Add("MeFieldChecked" & CStr(index))
             End If
         End Set
     End Property

@@ -845,10 +845,13 @@ Partial Public Class CsSettings
       End Get
       Set(ByVal value As System.Windows.Point)
          _SleevingFillRadialGradiantCenter = value
-         ' Unlike the colours, the point is recorded under one key, not one key per coordinate.
+         ' Like the colours, the point is recorded under one key per coordinate.
          ' System.Windows.Point is a structure, so changing X or Y on the value returned by the
          ' getter does not update the setting.
-         If cancelChangedPropertiesEvent = False Then changedProperties.Add("SleevingFillRadialGradiantCenter")
+         If cancelChangedPropertiesEvent = False Then
+            changedProperties.Add("SleevingFillRadialGradiantCenterX")
+            changedProperties.Add("SleevingFillRadialGradiantCenterY")
+         End If
       End Set
    End Property
 

@@ -568,10 +568,8 @@ Partial Public Class CsSettings
         ' or an IndexOutOfRangeException stops the save after the earlier keys are already
         ' written.
         For i = 0 To 8
-            ' These keys use the prefix MaterialEstimateField, not Me like the other material
-            ' estimate settings. Code that reads them back has to use this exact prefix.
-            SaveSetting("MaterialEstimateFieldKey" & CStr(i), MeFieldKey(i))
-            SaveSetting("MaterialEstimateFieldChecked" & CStr(i), MeFieldChecked(i))
+            SaveSetting("MeFieldKey" & CStr(i), MeFieldKey(i))
+            SaveSetting("MeFieldChecked" & CStr(i), MeFieldChecked(i))
         Next
 
         SaveSetting("MeFieldLabelMaterialTakeoff", MeFieldLabelMaterialTakeoff)

@@ -79,8 +79,7 @@ Partial Public Class CsSettings
     End Property
 
     ''' <summary>
-    ''' Each index is its own width, but every index records the same name, so a caller reading
-    ''' changedProperties cannot tell which index changed.
+    ''' Each index is its own width and records its own name, the key Save writes it under.
     ''' </summary>
     Public Property DwDoorWindowWidth(i As Integer) As Double
         Get
@@ -91,7 +90,7 @@ Partial Public Class CsSettings
             ' anything is recorded.
             _DwDoorWindowWidth(i) = value
             If Not cancelChangedPropertiesEvent Then
-                changedProperties.Add("DwDoorWindowWidth")
+                changedProperties.Add("DwDoorWindowWidth-" & i)
             End If
         End Set
     End Property

@@ -726,7 +726,7 @@ Partial Public Class CsSettings
 		Set(ByVal Value As Integer)
 			Me._FeetDisplayFormat = Value
 			If Not cancelChangedPropertiesEvent Then
-				changedProperties.Add("FeetDisplayFormat")
+				changedProperties.Add("FeetFormat")
 			End If
 		End Set
 	End Property
