@@ -180,6 +180,7 @@ Partial Public Class CsSettings
         Set(value As Color)
             _FillSolidColor = value
             If cancelChangedPropertiesEvent = False Then
+                changedProperties.Add("FillSolidColor-A")
                 changedProperties.Add("FillSolidColor-R")
                 changedProperties.Add("FillSolidColor-G")
                 changedProperties.Add("FillSolidColor-B")
@@ -194,6 +195,7 @@ Partial Public Class CsSettings
         Set(value As Color)
             _FillGradiantColor1 = value
             If cancelChangedPropertiesEvent = False Then
+                changedProperties.Add("FillGradiantColor1-A")
                 changedProperties.Add("FillGradiantColor1-R")
                 changedProperties.Add("FillGradiantColor1-G")
                 changedProperties.Add("FillGradiantColor1-B")
@@ -208,6 +210,7 @@ Partial Public Class CsSettings
         Set(value As Color)
             _FillGradiantColor2 = value
             If cancelChangedPropertiesEvent = False Then
+                changedProperties.Add("FillGradiantColor2-A")
                 changedProperties.Add("FillGradiantColor2-R")
                 changedProperties.Add("FillGradiantColor2-G")
                 changedProperties.Add("FillGradiantColor2-B")
@@ -281,6 +284,7 @@ Partial Public Class CsSettings
         Set(value As Color)
             _FillHatchColor = value
             If cancelChangedPropertiesEvent = False Then
+                changedProperties.Add("FillHatchColor-A")
                 changedProperties.Add("FillHatchColor-R")
                 changedProperties.Add("FillHatchColor-G")
                 changedProperties.Add("FillHatchColor-B")
@@ -295,6 +299,7 @@ Partial Public Class CsSettings
         Set(value As Color)
             _FillHatchBackgroundColor = value
             If cancelChangedPropertiesEvent = False Then
+                changedProperties.Add("FillHatchBackgroundColor-A")
                 changedProperties.Add("FillHatchBackgroundColor-R")
                 changedProperties.Add("FillHatchBackgroundColor-G")
                 changedProperties.Add("FillHatchBackgroundColor-B")

@@ -787,9 +787,10 @@ Partial Public Class CsSettings
       End Get
       Set(ByVal value As Color)
          _SleevingFillSolidColor = value
-         ' Each sleeving colour adds its own three keys. Changing SleevingFillType does not record
+         ' Each sleeving colour adds its own four keys. Changing SleevingFillType does not record
          ' any of the colour keys.
          If cancelChangedPropertiesEvent = False Then
+            changedProperties.Add("SleevingFillSolidColor-A")
             changedProperties.Add("SleevingFillSolidColor-R")
             changedProperties.Add("SleevingFillSolidColor-G")
             changedProperties.Add("SleevingFillSolidColor-B")
@@ -806,6 +807,7 @@ Partial Public Class CsSettings
          ' This is the first of the two gradient colours. Each is recorded under its own prefix,
          ' so setting one never marks the other as changed.
          If cancelChangedPropertiesEvent = False Then
+            changedProperties.Add("SleevingFillGradiantColor1-A")
             changedProperties.Add("SleevingFillGradiantColor1-R")
             changedProperties.Add("SleevingFillGradiantColor1-G")
             changedProperties.Add("SleevingFillGradiantColor1-B")
@@ -820,6 +822,7 @@ Partial Public Class CsSettings
       Set(ByVal value As Color)
          _SleevingFillGradiantColor2 = value
          If cancelChangedPropertiesEvent = False Then
+            changedProperties.Add("SleevingFillGradiantColor2-A")
             changedProperties.Add("SleevingFillGradiantColor2-R")
             changedProperties.Add("SleevingFillGradiantColor2-G")
             changedProperties.Add("SleevingFillGradiantColor2-B")
@@ -883,6 +886,7 @@ Partial Public Class CsSettings
       Set(ByVal value As Color)
          _SleevingFillHatchColor = value
          If cancelChangedPropertiesEvent = False Then
+            changedProperties.Add("SleevingFillHatchColor-A")
             changedProperties.Add("SleevingFillHatchColor-R")
             changedProperties.Add("SleevingFillHatchColor-G")
             changedProperties.Add("SleevingFillHatchColor-B")
@@ -897,6 +901,7 @@ Partial Public Class CsSettings
       Set(ByVal value As Color)
          _SleevingFillHatchBackgroundColor = value
          If cancelChangedPropertiesEvent = False Then
+            changedProperties.Add("SleevingFillHatchBackgroundColor-A")
             changedProperties.Add("SleevingFillHatchBackgroundColor-R")
             changedProperties.Add("SleevingFillHatchBackgroundColor-G")
             changedProperties.Add("SleevingFillHatchBackgroundColor-B")
