@@ -213,7 +213,7 @@ Partial Public Class CsSettings
         LampFilterType = LoadPreloadedSetting("LampFilterType", 0)
         LastFixtureManufacturer = LoadPreloadedSetting("LastFixtureManufacturer", "")
         LastFixtureCategory = LoadPreloadedSetting("LastFixtureCategory", "")
-        LastFixtureBase = LoadPreloadedSetting("LastFixture", "")
+        LastFixtureBase = LoadPreloadedSetting("LastFixtureBase", "")
         LastFixture = LoadPreloadedSetting("LastFixture", "")
         LastLampManufacturer = LoadPreloadedSetting("LastLampManufacturer", "")
         LastTransformerManufacturer = LoadPreloadedSetting("LastTransformerManufacturer", "")
@@ -490,12 +490,12 @@ Partial Public Class CsSettings
         ASLDescriptionType = LoadPreloadedSetting("ASLDescriptionType", 0)
         ASLUseFullDescription = LoadPreloadedSetting("ASLUseFullDescription", False)
         ASLLabelOffset = LoadPreloadedSetting("ASLLabelOffset", 1)
-        ASLLabelAngle = LoadPreloadedSetting("ASPLabelAngle", 0)
+        ASLLabelAngle = LoadPreloadedSetting("ASLLabelAngle", 0)
         ASLTextFont = LoadPreloadedSetting("ASLTextFont", "Arial")
         ASLTextBold = LoadPreloadedSetting("ASLTextBold", False)
         ASLTextItalic = LoadPreloadedSetting("ASLTextItalic", False)
         ASLTextUnderline = LoadPreloadedSetting("ASLTextUnderline", False)
-        AdjustDensogram = LoadPreloadedSetting("DensogramType", False)
+        AdjustDensogram = LoadPreloadedSetting("AdjustDensogram", False)
 
 
         ' array tool defaults
