@@ -1809,7 +1809,7 @@ Public Class CsLegend
             'Header 
             lPoint.X = colRight + rowMargin
             lPoint.Y = y - hm * 1.25
-            DrawText(csApp.LanguageSettings.LandscapeAccessories, sectionTextSize, TextColor, True, lPoint, CsTextAlignment.MiddleLeft)
+            DrawText(csApp.LanguageSettings.FillMaterials, sectionTextSize, TextColor, True, lPoint, CsTextAlignment.MiddleLeft)
             y = y - h * 1.25
 
             'grid
