@@ -458,6 +458,9 @@ Partial Public Class CsQuickSelect
                                 ' For example, 100 square feet at depth 6 gives 50 cubic feet,
                                 ' then 1.85185, which rounds to 1.852.
                                 areaOut = areaOut * 0.037037
+                            ElseIf cmbProperties.SelectedItem = "Square Yards" Then
+                                ' There are 9 square feet in a square yard.
+                                areaOut = areaOut / 9
                             End If
 
                             Select Case ValueOperator
