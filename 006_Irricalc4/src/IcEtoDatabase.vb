@@ -83,9 +83,9 @@ Public Class IcEtoDatabase
             nodarea = tvMain.Nodes.Add(rs("Name").Value, rs("Name").Value)
             ' The Id in Tag is what the rename and delete statements use to find the row.
             nodarea.Tag = rs("Id").Value
-            ' Rows whose Area starts with this name are set to exactly this name, because the
-            ' query below matches locations to the area by equality.
-            conn.Execute("UPDATE EtoLocations SET Area = '" & sqlText(rs("Name").Value) & "' WHERE Area LIKE '" & sqlText(rs("Name").Value) & "%'")
+            ' Rows whose Area starts with this name, and names no other area, are set to exactly
+            ' this name, because the query below matches locations to the area by equality.
+            conn.Execute("UPDATE EtoLocations SET Area = '" & sqlText(rs("Name").Value) & "' WHERE Area LIKE '" & sqlText(rs("Name").Value) & "%' AND Area NOT IN (SELECT Name FROM EtoAreas)")
             sql = "SELECT * FROM EtoLocations WHERE Area = '" & sqlText(rs("Name").Value) & "' ORDER BY Location ASC"
             rs2.Open(sql, conn)
 
