@@ -710,11 +710,11 @@ Public Class IcController
                             tDDADbPiece = pStation.Minutes(j) * pStation.Cycles(j) * (getNumberOfDays(j) / 7 * thisProgram.DTI(j))
                         Else
                             ' Without a DTI, watering days = getNumberOfDays(j) / DBI. For
-                            ' example, 30 / 3 = 10 days. A DBI of 0 gives Infinity, which is
-                            ' dropped below.
+                            ' example, 30 / 3 = 10 days. A DBI of 0 gives Infinity, or NaN with
+                            ' zero minutes, which is dropped below.
                             tDDADbPiece = pStation.Minutes(j) * pStation.Cycles(j) * (getNumberOfDays(j) / pStation.DBI(j))
                         End If
-                        If System.Double.IsInfinity(tDDADbPiece) Then tDDADbPiece = 0
+                        If System.Double.IsInfinity(tDDADbPiece) Or System.Double.IsNaN(tDDADbPiece) Then tDDADbPiece = 0
                         tDDADb = tDDADb + tDDADbPiece
                     Next
                 Next
