@@ -310,7 +310,7 @@ Public Class IcEtoDatabase
             ln = New IcEtoData
 
             ln.Area = rs("Area").Value
-            ln.Location = rs("Name").Value
+            ln.Location = rs("Location").Value
 
             For i = 0 To 11
                 ln.Rate(i) = rs("Rate" & CStr(i)).Value
