@@ -130,6 +130,8 @@ Public Class SFPanel
             Return pCollapsed
         End Get
         Set(ByVal Value As Boolean)
+            ' A set to the value it already has changes nothing, so the saved height stays.
+            If Value = pCollapsed Then Return
             pCollapsed = Value
 
             ' The repaint happens before the height change. The Resize handler repaints again once
@@ -139,10 +141,8 @@ Public Class SFPanel
             If pCollapsed Then
                 ' Hide the controls if visible.
                 heightBeforeCollapse = Height
-                ' Each set to True overwrites heightBeforeCollapse with the current Height, so a second
-                ' collapse in a row stores the header-only height, and expanding afterwards
-                ' restores that. The collapsed height equals Padding.Top, which Paint keeps at the
-                ' header height plus 3.
+                ' The collapsed height equals Padding.Top, which Paint keeps at the header height
+                ' plus 3.
                 Height = Padding.Top
             Else
                 ' Show the controls if hidden.

@@ -51,4 +51,16 @@ Public Class PanelTests
         Assert.Equal(150, p.Height)
     End Sub
 
+    <Fact>
+    Public Sub SettingCollapsedToItsValueKeepsTheHeightToRestore()
+        Dim p = NewPanel(Nothing)
+        Paint(p)
+        p.Collapsed = False
+        Assert.Equal(150, p.Height)
+        p.Collapsed = True
+        p.Collapsed = True
+        p.Collapsed = False
+        Assert.Equal(150, p.Height)
+    End Sub
+
 End Class
