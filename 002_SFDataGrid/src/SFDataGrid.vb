@@ -265,8 +265,9 @@ Public Class SFDataGrid
         Dim rArgs As RecordEventArgs
         Dim tB As Boolean
         cancelLostFocusEvent = True
-        ' Unchanged text returns True at once, with no write and no RecordChanged event.
-        If CStr(Records(selectedRowIndex).Fields(selectedColumnIndex - 1)) = txtEdit.Text Then
+        ' Text unchanged from what setTextEdit shows (numbers rounded to 3 places) returns True at
+        ' once, with no write and no RecordChanged event.
+        If CStr(If(Columns(selectedColumnIndex).isNumeric, Math.Round(Records(selectedRowIndex).Fields(selectedColumnIndex - 1), 3), Records(selectedRowIndex).Fields(selectedColumnIndex - 1))) = txtEdit.Text Then
             tB = True
         Else
             ' DataType 3 and 4 store the text as typed, 2 stores a Double, 0 an Integer and 1 a

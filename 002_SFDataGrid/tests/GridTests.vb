@@ -67,6 +67,18 @@ Public Class GridTests
         Assert.Equal(raised, String.Join(",", events))
     End Sub
 
+    <Fact>
+    Public Sub LeavingANumberShownRoundedUntypedKeepsItAndRaisesNothing()
+        Dim g = NewGrid(SFDataType.DataDouble)
+        g.Records(1).Fields(1) = 1.23456
+        Dim events As New List(Of String)
+        AddHandler g.RecordChanged, Sub(s, e) events.Add(e.RecordKey)
+        Click(g, 65, 5)
+        Click(g, 5, 20)
+        Assert.Equal(1.23456, CDbl(g.Records(1).Fields(1)))
+        Assert.Empty(events)
+    End Sub
+
     <Theory>
     <InlineData(5, 20, 2, 1)>
     <InlineData(60, 5, 1, 2)>
