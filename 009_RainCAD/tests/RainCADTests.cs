@@ -209,6 +209,15 @@ public class RainCADTests
         Assert.Equal(4.085, pipe.Velocity, 3);
     }
 
+    [Theory]
+    [InlineData(RcUnitType.Feet, 2)]
+    [InlineData(RcUnitType.Meters, 5.08)]
+    public void FeetToUnitsInchesOrCm_GivesCentimetersOnlyInMetric(RcUnitType unit, double expected)
+    {
+        RcSettings.UnitType = unit;
+        Assert.Equal(expected, Conv.FeetToUnitsInchesOrCm(2), 9);
+    }
+
     static RcPipeRun Run(int from, int to, double len, double flow)
     {
         var r = new RcPipeRun { FNode = new RcPipeNode { Id = from }, TNode = new RcPipeNode { Id = to }, Flow = flow, FlowDirection = Forward };

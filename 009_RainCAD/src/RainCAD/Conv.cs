@@ -188,18 +188,18 @@ namespace RainCAD
         }
 
         /// <summary>
-        /// Here the imperial branch is the one that scales (2 gives 5.08) and metric returns its
-        /// input unchanged.
+        /// Passes inches through in imperial modes; in metric modes it gives centimeters, so 2
+        /// becomes 5.08.
         /// </summary>
         public static double FeetToUnitsInchesOrCm(double distance)
         {
             if (RcSettings.UnitType == RcUnitType.Architectural || RcSettings.UnitType == RcUnitType.Feet)
             {
-                return distance * 2.54;
+                return distance;
             }
             else
             {
-                return distance;
+                return distance * 2.54;
             }
         }
 
