@@ -237,6 +237,9 @@ Public Class CsLayer
         ' swallowed.
         Clone = New CsLayer(Nothing)
         Clone.Name = Name
+        ' Type is assigned before the line settings, so the copied thickness, style and scale
+        ' replace the settings defaults that the Type setter puts in.
+        Clone.Type = Type
         ' A copy always starts visible and unlocked, whatever this layer's state is.
         Clone.Visible = True
         Clone.Locked = False
@@ -244,10 +247,6 @@ Public Class CsLayer
         Clone.LineStyle = LineStyle
         Clone.LineScale = LineScale
         Clone.LineThickness = LineThickness
-        ' Type is assigned after the line settings, so for General and pipe types the settings
-        ' defaults replace the copied thickness, and for mainline and drainage also the style and
-        ' scale.
-        Clone.Type = Type
         Clone.IsDWGLayer = IsDWGLayer
     End Function
 
