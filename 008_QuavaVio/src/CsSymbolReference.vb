@@ -949,9 +949,11 @@ Public Class CsSymbolReference
         cloneSymbolReference.SheetNumber = SheetNumber
         cloneSymbolReference.Layer = Layer
         ' InsertionPoint is copied before Scale and Rotation. Those setters pivot about it and
-        ' apply only the difference from the clone's own values.
+        ' apply only the difference from the clone's own values. A non-uniform reference then
+        ' takes the rest of its stored factors.
         cloneSymbolReference.InsertionPoint = InsertionPoint
         cloneSymbolReference.Scale = Scale
+        If useNonUniformScale Then cloneSymbolReference.ScaleEntity2(InsertionPoint, nuScaleX / Scale, nuScaleY / Scale)
         cloneSymbolReference.useNonUniformScale = useNonUniformScale
         cloneSymbolReference.nuScaleX = nuScaleX
         cloneSymbolReference.nuScaleY = nuScaleY
@@ -1109,8 +1111,10 @@ Public Class CsSymbolReference
         If LineThickness.Inherited = False Then LineThickness.Thickness = LineThickness.Thickness * ScaleFactor
 
         ' pScale is the product of all factors applied. A factor of 2 followed by 0.5 leaves it at
-        ' 1.
+        ' 1. The stored non-uniform factors take the factor too.
         pScale *= ScaleFactor
+        nuScaleX *= ScaleFactor
+        nuScaleY *= ScaleFactor
 
 
         If DataObject IsNot Nothing Then
@@ -1146,15 +1150,14 @@ Public Class CsSymbolReference
             End If
         End If
 
+        ' The stored factors are the products of all factors applied, uniform ones included, and
+        ' a reference once scaled non-uniformly stays so. pScale takes only the uniform factors.
+        nuScaleX *= ScaleFactorX
+        nuScaleY *= ScaleFactorY
         If ScaleFactorX = ScaleFactorY Then ' is uniform scaling
-            useNonUniformScale = False
             pScale *= ScaleFactorX
         Else
             useNonUniformScale = True
-            ' The stored factors are the latest ones passed, not a product of earlier calls.
-            ' pScale is left unchanged by non-uniform scaling.
-            nuScaleX = ScaleFactorX
-            nuScaleY = ScaleFactorY
         End If
 
 
