@@ -815,13 +815,14 @@ Public Class CsSymbolReference
 
         ' Each setter applies only the difference from the current value, which on a new reference
         ' is 0 degrees and scale 1. That way the saved rotation and scale are reached exactly
-        ' once.
-        Rotation = ro
+        ' once. Rotation follows the scale, as on import and in Clone, so a non-uniform reference
+        ' is not skewed.
         If useNonUniformScale = False Then
             Scale = sc
         Else
             ScaleEntity2(pt, nuScaleX, nuScaleY)
         End If
+        Rotation = ro
         InsertionPoint = pt
 
         LineThickness = lt.Clone
