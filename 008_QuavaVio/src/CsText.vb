@@ -1740,10 +1740,10 @@ Partial Friend Class CsText
                     acTxt.VerticalAlignment = WW.Cad.Model.Entities.TextVerticalAlignment.Bottom
             End Select
             acTxt.PromptString = Text
-            acTxt.TagString = ""
-            ' For example, "Lot A 1" is written as "LotA1"; an ID made only of spaces is written
-            ' as empty text.
-            acTxt.Text = AttributeID.Replace(" ", "") 'Replace any empty spaces with nothing because they are not allowed
+            ' For example, "Lot A 1" is written as the tag "LotA1"; an ID made only of spaces is
+            ' written as an empty tag.
+            acTxt.TagString = AttributeID.Replace(" ", "") 'Replace any empty spaces with nothing because they are not allowed
+            acTxt.Text = Text
             acTxt.Height = TextSize
             acTxt.Rotation = convDegreeToRadian(Rotation)
             Export = acTxt
