@@ -206,8 +206,7 @@ Public Class CsPipe
     End Property
 
     ''' <summary>
-    ''' For arcs this is the straight chord between the end points, not the curve length. Any
-    ''' failure returns 0.
+    ''' For arcs this is the curve length. Any failure returns 0.
     ''' </summary>
     Public ReadOnly Property Length() As Double
         Get
@@ -221,9 +220,9 @@ Public Class CsPipe
                             Dim a As CsArc = ParentEntity
                             Select Case a.Type
                                 Case CsArcType.CenterPoint
-                                    Return modFormulas.getDistance(a.Point2, a.Point3)
+                                    Return a.Length
                                 Case CsArcType.ThroughPoint
-                                    Return modFormulas.getDistance(a.Point1, a.Point3)
+                                    Return a.Length
                             End Select
                     End Select
                 Else

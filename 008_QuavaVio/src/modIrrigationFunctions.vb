@@ -98,9 +98,9 @@ Module modIrrigationFunctions
                     Case CsArcType.CenterPoint
                         rcPipe.StartPoint = convPointToRcPoint(entity.Point2)
                         rcPipe.EndPoint = convPointToRcPoint(entity.Point3)
-                        ' Length is the straight-line distance from Point2 to Point3, converted to
-                        ' feet. Only those two points are sent as vertices.
-                        rcPipe.Length = convUnitsToFeet(getDistance(entity.Point2, entity.Point3))
+                        ' Length is the arc length, converted to feet. Only Point2 and Point3 are
+                        ' sent as vertices.
+                        rcPipe.Length = convUnitsToFeet(entity.Length)
                         point = New RcPoint(entity.Point2.X, entity.Point2.Y, 0)
                         rcPipe.Points.Add(point)
                         point = New RcPoint(entity.Point3.X, entity.Point3.Y, 0)
