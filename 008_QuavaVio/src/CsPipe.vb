@@ -219,9 +219,7 @@ Public Class CsPipe
                         Case "CsArc"
                             Dim a As CsArc = ParentEntity
                             Select Case a.Type
-                                Case CsArcType.CenterPoint
-                                    Return a.Length
-                                Case CsArcType.ThroughPoint
+                                Case CsArcType.CenterPoint, CsArcType.ThroughPoint
                                     Return a.Length
                             End Select
                     End Select
