@@ -2580,6 +2580,7 @@ Public Class ReportDocument
                     ' the inch. A 0.75 in tall logo from a 300 by 100 image is 2.25 in wide and is
                     ' drawn at 162 by 54 points.
                     gfx.DrawImage(xi, clRect.X * 72, clRect.Y * 72, clRect.Width * 72, clRect.Height * 72)
+                    gfx.Dispose()
                 End If
 
                 If Settings.ReportType = ReportType.PlantCare Then
