@@ -175,7 +175,8 @@ Public Class ReportDocument
 
     ''' <summary>
     ''' Builds the report file synchronously, then opens it or offers to copy it. An empty item list
-    ''' stops with a message before any file is written.
+    ''' stops with a message before any file is written, and a failed build with a message before
+    ''' the file is opened or copied.
     ''' </summary>
     Public Sub CalculateReport()
 
@@ -229,6 +230,11 @@ Public Class ReportDocument
             Case ReportFormat.PDF
                 buildPDFReport()
         End Select
+
+        If ReportFailed Then
+            MsgBox("Error creating report file.")
+            Exit Sub
+        End If
 
         Select Case Settings.ReportOutput
             Case ReportOutput.View
@@ -2526,8 +2532,9 @@ Public Class ReportDocument
 
         ' startXpsThread returns only after the XPS worker sets ReportCompleted or about 60
         ' seconds pass. The XPS file is written to FileName, or to a generated name under BasePath
-        ' when FileName is empty.
+        ' when FileName is empty. A failed or timed-out XPS pass ends the PDF build here.
         startXpsThread()
+        If ReportFailed Then Exit Sub
 
         ' xpsFileName is assigned only after the XPS worker has finished. Only copyXpsFile and the
         ' converter use it.
@@ -2546,7 +2553,7 @@ Public Class ReportDocument
         Dim i As Integer
 
         ' Polls every 500 ms. After 21 polls, about ten and a half seconds, the copy is marked
-        ' failed and the conversion below still runs.
+        ' failed and nothing is converted.
         Do While ReportCompleted = False
             i += 1
             Thread.Sleep(500)
@@ -2555,6 +2562,7 @@ Public Class ReportDocument
                 ReportCompleted = True
             End If
         Loop
+        If ReportFailed Then Exit Sub
 
 
         ' The PdfReader.Open of pdfFileName below relies on the converter writing the PDF beside
