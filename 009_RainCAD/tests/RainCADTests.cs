@@ -218,6 +218,13 @@ public class RainCADTests
         Assert.Equal(expected, Conv.FeetToUnitsInchesOrCm(2), 9);
     }
 
+    [Fact]
+    public void UnitsToFeet_InvertsFeetToUnitsInArchitecturalInches()
+    {
+        RcSettings.UnitType = RcUnitType.Architectural;
+        Assert.Equal(10, Conv.UnitsToFeet(Conv.FeetToUnits(10)), 9);
+    }
+
     static RcPipeRun Run(int from, int to, double len, double flow)
     {
         var r = new RcPipeRun { FNode = new RcPipeNode { Id = from }, TNode = new RcPipeNode { Id = to }, Flow = flow, FlowDirection = Forward };

@@ -32,15 +32,14 @@ namespace RainCAD
         }
 
         /// <summary>
-        /// Drawing units to feet. Architectural returns its input unchanged, so it is not the
-        /// inverse of FeetToUnits (120 gives 120, not 10).
+        /// Drawing units to feet, the inverse of FeetToUnits: Architectural 120 gives 10.
         /// </summary>
         public static double UnitsToFeet(double drawingUnits)
         {
             switch (RcSettings.UnitType)
             {
                 case RcUnitType.Architectural:
-                    return (drawingUnits);
+                    return (drawingUnits / 12.0);
                 case RcUnitType.Feet:
                     return (drawingUnits);
                 case RcUnitType.MM:
