@@ -434,9 +434,8 @@ Public Class CsDrainagePipe
                         l = CType(ParentEntity, CsPolyline).Length
                     Case "CsArc"
                         Dim arc As CsArc = ParentEntity
-                        ' For an arc this is the straight chord between the endpoints, not the arc
-                        ' length. For a half circle of radius 1 the result is 2, not about 3.14.
-                        l = getDistance(arc.startPoint, arc.endPoint)
+                        ' The arc length, not the chord: a half circle of radius 1 gives about 3.14.
+                        l = arc.Length
                 End Select
 
             Catch ex As Exception
