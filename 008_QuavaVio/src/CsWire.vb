@@ -188,7 +188,7 @@ Public Class CsWire
     End Property
     ''' <summary>
     ''' There is no Try here, so a missing parent throws. Unmatched types return 0. An arc counts
-    ''' its chord, not its curve. Example: a 120 ft polyline with Extension 5 gives 125.
+    ''' its curve, not its chord. Example: a 120 ft polyline with Extension 5 gives 125.
     ''' </summary>
     Public ReadOnly Property Length() As Double
         Get
@@ -201,7 +201,7 @@ Public Class CsWire
                     Return pCurve.Length + Extension
                 Case "CsArc"
                     Dim pArc As CsArc = ParentEntity
-                    Return getDistance(pArc.startPoint, pArc.endPoint) + Extension
+                    Return pArc.Length + Extension
             End Select
         End Get
     End Property
