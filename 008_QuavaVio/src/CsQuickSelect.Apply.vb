@@ -441,13 +441,16 @@ Partial Public Class CsQuickSelect
                             ' Otherwise the plain area is compared, so an area with no depth
                             ' behaves as if depth were 1.
                             If (cmbProperties.SelectedItem = "Cubic Feet" Or cmbProperties.SelectedItem = "Cubic Yards" Or cmbProperties.SelectedItem = "Cubic Meters") And deepVol > 0 Then
+                                ' The depth takes the unit family of the area: in English units a
+                                ' depth of 6 gives 0.5 ft, or 0.1524 m for Cubic Meters. A metric
+                                ' depth of 30 gives 0.3 m, or 0.984 ft for Cubic Feet and Yards.
                                 If csApp.ActiveDocument.Units = CsUnits.English Then
-                                    ' In English units a depth of 6 gives 0.5 and multiplies the
-                                    ' area by half. A metric depth of 30 gives 0.3.
                                     deepVol = deepVol / 12
+                                    If cmbProperties.SelectedItem = "Cubic Meters" Then deepVol = deepVol * 0.3048
 
                                 Else
                                     deepVol = deepVol / 100
+                                    If cmbProperties.SelectedItem <> "Cubic Meters" Then deepVol = deepVol / 0.3048
                                 End If
 
                                 areaOut = areaOut * deepVol
