@@ -332,9 +332,14 @@ Public Class CsPlant
 
         ' AddNew puts the cursor on a new row, so the check below passes. Without Create and with
         ' no matching row, nothing is written to Plants.
-        If Create = True Then rs.AddNew()
+        If Create = True Then
+            rs.AddNew()
+            rs.Fields("Key").Value = Key
+            rs.Fields("PlantCategoryKey").Value = PlantCategoryKey
+        End If
 
-        ' Key, PlantCategoryKey and LastPlantSize are not written by this method.
+        ' Key and PlantCategoryKey are written only to a new row; LastPlantSize is not written by
+        ' this method.
         If Not rs.EOF And Not rs.BOF Then
             rs.Fields("CommonName").Value = CommonName
             rs.Fields("BotanicalName").Value = BotanicalName
