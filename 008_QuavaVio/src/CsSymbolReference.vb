@@ -365,6 +365,9 @@ Public Class CsSymbolReference
                                         Else
                                             Select Case rSprinkler.ArcPattern
                                                 Case "CST"
+                                                    ' The grip sits at half of Radius2, so the
+                                                    ' dragged distance is doubled.
+                                                    newDistance = newDistance * 2
                                                     If newDistance > rSprinkler.CurrentPerformance.MaxRadius2 Then
                                                         newDistance = rSprinkler.CurrentPerformance.MaxRadius2
                                                     End If
@@ -375,7 +378,7 @@ Public Class CsSymbolReference
                                                     ' The dragged radius is clamped to its own limits,
                                                     ' and the other radius keeps the same fraction of
                                                     ' its maximum. With MaxRadius2 20, MaxRadius 10 and
-                                                    ' a drag to 15, Radius2 becomes 15 and Radius
+                                                    ' a drag to 7.5, Radius2 becomes 15 and Radius
                                                     ' becomes 7.5.
                                                     rSprinkler.CurrentPerformance.Radius2 = newDistance
                                                     rSprinkler.CurrentPerformance.Radius = rSprinkler.CurrentPerformance.Radius2 _
