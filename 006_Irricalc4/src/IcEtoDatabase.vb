@@ -11,9 +11,9 @@ Public Class IcEtoDatabase
         Set(value As IcEtoData)
             selEto = value
             Try
-                Dim nodarea As TreeNode = tvMain.Nodes.Item(selEto.Area)
+                Dim nodarea As TreeNode = tvMain.Nodes.Find(selEto.Area, False)(0)
                 Try
-                    Dim nodloc As TreeNode = nodarea.Nodes.Item(selEto.Location)
+                    Dim nodloc As TreeNode = nodarea.Nodes.Find(selEto.Location, False)(0)
                     tvMain.SelectedNode = nodloc
                 Catch ex As Exception   'location not found
                     ' An unknown location falls back to its area node and clears Location, so the
