@@ -487,7 +487,7 @@ Public Class IcReport
                 Case 2
                     ' The PDF is made by converting an XPS copy placed next to the chosen file.
                     ' The result is then opened at the dialog's own file name.
-                    Dim tmpXPS As String = exportDialog.FileName.Replace(".pdf", ".xps")
+                    Dim tmpXPS As String = IO.Path.ChangeExtension(exportDialog.FileName, ".xps")
                     Dim tmpXPSExists As Boolean = False
                     Dim writeLogo As Boolean = False
                     ' Records whether an XPS already existed at that path, so the temporary copy
