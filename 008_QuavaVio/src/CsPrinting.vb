@@ -374,10 +374,8 @@ Public Class CsPrintingGDIPlus
             Next
         Next
 
-        If gridVisible Then
-            doc.Grid.Visible = True
-            doc.Grid.Update(False)
-        End If
+        doc.Grid.Visible = gridVisible
+        doc.Grid.Update(False)
 
         CloseProgress()
 
