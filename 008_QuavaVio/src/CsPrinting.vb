@@ -290,12 +290,12 @@ Public Class CsPrintingGDIPlus
 
         Dim transforms As TransformGroup = New TransformGroup
         ' WPF renders at 96 device-independent units per inch, so this is WPF units per drawing
-        ' unit. It uses the raw ratio without the millimetre conversion used above.
-        Dim scaleOutput As Double = 96 / (doc.ActiveSheet.Paper.PaperScaleUnits / doc.ActiveSheet.Paper.PaperScaleOutput)
+        ' unit. A millimetre output is converted to inches first, as above.
+        Dim scaleOutput As Double = 96 / (doc.ActiveSheet.Paper.PaperScaleUnits / If(doc.ActiveSheet.Paper.PaperUnits = CsPaperUnits.Inches, doc.ActiveSheet.Paper.PaperScaleOutput, convMmToInches(doc.ActiveSheet.Paper.PaperScaleOutput)))
         ' One tile covers 5 inches of paper. At 48 units per inch that is 240 drawing units.
         ' Medium (2000 px at 400 dpi) and High (3000 px at 600 dpi) bitmaps both span exactly 5
         ' inches.
-        Dim chunkSize As Double = (doc.ActiveSheet.Paper.PaperScaleUnits / doc.ActiveSheet.Paper.PaperScaleOutput) * 5
+        Dim chunkSize As Double = 5 * 96 / scaleOutput
         ' Ceiling adds a partial tile at the edge. A width of 1000 units with 240-unit tiles needs
         ' 5 tiles across.
         Dim horzChunks As Integer = Math.Ceiling(doc.ActiveSheet.Paper.DrawingWidth / chunkSize)
