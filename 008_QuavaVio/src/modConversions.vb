@@ -572,7 +572,10 @@ Module modConversions
             Dim binaryEncoder = New Windows.Media.Imaging.BmpBitmapEncoder()
             binaryEncoder.Frames.Add(Windows.Media.Imaging.BitmapFrame.Create(sBitmap))
             binaryEncoder.Save(stream)
-            convBitmapSource2Bitmap = New System.Drawing.Bitmap(stream)
+            ' A bitmap read from a stream needs the stream for its whole life, so a copy is returned.
+            Using tmp As New System.Drawing.Bitmap(stream)
+                convBitmapSource2Bitmap = New System.Drawing.Bitmap(tmp)
+            End Using
         End Using
     End Function
 End Module
