@@ -361,13 +361,14 @@ Public Class CsPrintingGDIPlus
                 ' The PNG round trip turns the WPF bitmap into a System.Drawing bitmap that GDI+
                 ' can draw.
                 draw_bmp = CType(System.Drawing.Image.FromStream(stream), Bitmap)
-                stream.Close()
 
                 Dim xD As Double = x
                 ' Negated to match the unflipped page: the tile's top edge lands at -y.
                 Dim yD As Double = -y
 
                 g.DrawImage(draw_bmp, New PointF(xD, yD))
+                ' The bitmap reads from the stream, so the stream is closed only after drawing.
+                stream.Close()
 
                 SetProgress(chunkCnt / totalChunks * 100, "")
 
