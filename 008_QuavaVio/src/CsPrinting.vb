@@ -367,7 +367,8 @@ Public Class CsPrintingGDIPlus
                 Dim yD As Double = -y
 
                 g.DrawImage(draw_bmp, New PointF(xD, yD))
-                ' The bitmap reads from the stream, so the stream is closed only after drawing.
+                ' The bitmap reads from the stream, so both are released only after drawing.
+                draw_bmp.Dispose()
                 stream.Close()
 
                 SetProgress(chunkCnt / totalChunks * 100, "")
