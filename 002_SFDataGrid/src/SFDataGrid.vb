@@ -340,7 +340,7 @@ Public Class SFDataGrid
     End Function
 
     Private Sub txtEdit_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEdit.LostFocus
-        If cancelLostFocusEvent = False Then
+        If cancelLostFocusEvent = False And txtEdit.Visible = True Then
             If validateEditBox() = True Then
                 txtEdit.Visible = False
             End If

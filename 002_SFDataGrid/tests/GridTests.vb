@@ -109,6 +109,7 @@ Public Class GridTests
         g.clear()
         Assert.Equal({2, 0}, {g.Columns.Count, g.Records.Count})
         Assert.False(Find(Of TextBox)(g).Visible)
+        Raise(Find(Of TextBox)(g), "LostFocus", EventArgs.Empty)
     End Sub
 
     <Theory>
