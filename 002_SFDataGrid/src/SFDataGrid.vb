@@ -352,12 +352,12 @@ Public Class SFDataGrid
         For i = 1 To selectedColumnIndex - 1
             iX = iX + Columns(i).Width
         Next
-        ' The box sits 6 pixels into the column and 2 pixels below the row top, shifted by the
-        ' scroll offsets. Row 3 unscrolled gives Top = 34.
-        txtEdit.Left = iX + 6 + panelData.AutoScrollPosition.X
-        txtEdit.Top = selectedRowIndex * 16 - 14 + panelData.AutoScrollPosition.Y
-        txtEdit.Width = Columns(selectedColumnIndex).Width - 7
         Try
+            ' The box sits 6 pixels into the column and 2 pixels below the row top, shifted by the
+            ' scroll offsets. Row 3 unscrolled gives Top = 34.
+            txtEdit.Left = iX + 6 + panelData.AutoScrollPosition.X
+            txtEdit.Top = selectedRowIndex * 16 - 14 + panelData.AutoScrollPosition.Y
+            txtEdit.Width = Columns(selectedColumnIndex).Width - 7
             If Columns(selectedColumnIndex).isNumeric = True Then
                 txtEdit.Text = Math.Round(Records(selectedRowIndex).Fields(selectedColumnIndex - 1), 3)
             Else

@@ -27,8 +27,12 @@ Public Class GridTests
         Return g
     End Function
 
+    ' A message box that the click brings up is closed as soon as it shows.
     Private Shared Sub Click(g As Grid, x As Integer, y As Integer)
-        Raise(Find(Of PictureBox)(g), "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Using t As New Timer With {.Interval = 50, .Enabled = True}
+            AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form)().ToList().ForEach(Sub(f) f.Close())
+            Raise(Find(Of PictureBox)(g), "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        End Using
     End Sub
 
     <Fact>
@@ -79,15 +83,17 @@ Public Class GridTests
         Assert.Empty(events)
     End Sub
 
+    ' A button held down from a cell and let go right of the last column opens no box.
     <Theory>
     <InlineData(5, 20, 2, 1)>
     <InlineData(60, 5, 1, 2)>
     <InlineData(140, 5, 1, 2)>
+    <InlineData(141, 5, 1, -1)>
     Public Sub ClickOpensTheEditBoxOnTheCellUnderThePointer(x As Integer, y As Integer, row As Integer, column As Integer)
         Dim g = NewGrid(SFDataType.DataInteger)
         Click(g, x, y)
         Assert.Equal({row, column}, {g.selectedRowIndex, g.selectedColumnIndex})
-        Assert.True(Find(Of TextBox)(g).Visible)
+        Assert.Equal(column > 0, Find(Of TextBox)(g).Visible)
     End Sub
 
     <Fact>
