@@ -305,7 +305,7 @@ Public Class SFDataGrid
                     txtEdit.Focus()
                 End If
             ElseIf Columns(selectedColumnIndex).DataType = SFDataType.DataInteger Then
-                If IsNumeric(txtEdit.Text) Then
+                If IsNumeric(txtEdit.Text) AndAlso Math.Round(CDbl(txtEdit.Text)) >= Integer.MinValue AndAlso Math.Round(CDbl(txtEdit.Text)) <= Integer.MaxValue Then
                     Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = CInt(txtEdit.Text)
                     updateSelectedRow()
                     rArgs = New RecordEventArgs
@@ -319,7 +319,7 @@ Public Class SFDataGrid
                     txtEdit.Focus()
                 End If
             ElseIf Columns(selectedColumnIndex).DataType = SFDataType.DataSingle Then
-                If IsNumeric(txtEdit.Text) Then
+                If IsNumeric(txtEdit.Text) AndAlso Math.Abs(CDbl(txtEdit.Text)) <= Single.MaxValue Then
                     Records(selectedRowIndex).Fields(selectedColumnIndex - 1) = CSng(txtEdit.Text)
                     updateSelectedRow()
                     rArgs = New RecordEventArgs

@@ -60,6 +60,8 @@ Public Class GridTests
     <InlineData(SFDataType.DataString, "abc", "abc", "k1@1")>
     <InlineData(SFDataType.DataObject, "abc", "abc", "k1@1")>
     <InlineData(SFDataType.DataInteger, "1", 1, "")>
+    <InlineData(SFDataType.DataInteger, "3000000000", 1, "")>
+    <InlineData(SFDataType.DataSingle, "1e39", 1, "")>
     Public Sub EditingACellStoresTheTypedValueAndRaisesRecordChanged(dataType As Integer, typed As String, expected As Object, raised As String)
         Dim g = NewGrid(dataType)
         Dim events As New List(Of String)
@@ -69,6 +71,8 @@ Public Class GridTests
         Click(g, 5, 20)
         Assert.Equal(expected, g.Records(1).Fields(1))
         Assert.Equal(raised, String.Join(",", events))
+        ' Escape closes a box that refused its text, so no later focus change validates it again.
+        Raise(Find(Of TextBox)(g), "KeyDown", New KeyEventArgs(Keys.Escape))
     End Sub
 
     <Fact>
