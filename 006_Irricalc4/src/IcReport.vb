@@ -499,6 +499,7 @@ Public Class IcReport
                         IO.File.Copy(reportFileName, tmpXPS, True)
                     Catch ex As Exception
                         MsgBox("Error initializing PDF document:  " & ex.Message)
+                        Exit Sub
                     End Try
 
                     PdfSharp.Xps.XpsConverter.Convert(tmpXPS)
